@@ -1,0 +1,63 @@
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents tbAudioFile0 As System.Windows.Forms.TextBox
+    Public WithEvents tbAudioFile1 As System.Windows.Forms.TextBox
+	Public WithEvents tbbCrop As System.Windows.Forms.ToolBarButton
+    Public WithEvents tbbPreview As System.Windows.Forms.ToolBarButton
+	Public WithEvents tbbCompTest As System.Windows.Forms.ToolBarButton
+	Public WithEvents tbbOptions As System.Windows.Forms.ToolBarButton
+	Public WithEvents tbbHelp As System.Windows.Forms.ToolBarButton
+	Public WithEvents labTarget As System.Windows.Forms.Label
+	Public WithEvents tbbJobs As System.Windows.Forms.ToolBarButton
+    Public WithEvents tbbDecrypt As System.Windows.Forms.ToolBarButton
+    Friend WithEvents lblTip As System.Windows.Forms.Label
+	Public WithEvents gbTrack0 As System.Windows.Forms.GroupBox
+	Friend WithEvents gbTrack1 As System.Windows.Forms.GroupBox
+	Friend WithEvents lbTrack1Source As System.Windows.Forms.Label
+	Friend WithEvents lbTrack0Source As System.Windows.Forms.Label
+	Public WithEvents il32 As System.Windows.Forms.ImageList
+	Friend WithEvents il16 As System.Windows.Forms.ImageList
+	Public WithEvents bNext As System.Windows.Forms.Button
+	Public WithEvents bOpenSourceFile As System.Windows.Forms.Button
+	Public WithEvents bOpenTargetDir As System.Windows.Forms.Button
+	Public WithEvents bOpenAudio0 As System.Windows.Forms.Button
+	Public WithEvents bOpenAudio1 As System.Windows.Forms.Button
+	Public WithEvents lSource As System.Windows.Forms.Label
+	Public WithEvents tbSource As System.Windows.Forms.TextBox
+	Public WithEvents tbTarget As System.Windows.Forms.TextBox
+	Public WithEvents gbAviSynthMenu3 As System.Windows.Forms.GroupBox
+	Public WithEvents gbAviSynthMenu2 As System.Windows.Forms.GroupBox
+	Public WithEvents gbAviSynthMenu0 As System.Windows.Forms.GroupBox
+	Public WithEvents gbAviSynthMenu1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lAudioProfile0 As System.Windows.Forms.Label
+    Friend WithEvents lAudioProfile1 As System.Windows.Forms.Label
+    Friend WithEvents lAudioStream0 As System.Windows.Forms.Label
+    Friend WithEvents lAudioStream1 As System.Windows.Forms.Label
+    Friend WithEvents lAudioLanguage0 As System.Windows.Forms.Label
+    Friend WithEvents lAudioLanguage1 As System.Windows.Forms.Label
+    Friend WithEvents gbSubtitles As System.Windows.Forms.GroupBox
+    Friend WithEvents clbSubtitles As System.Windows.Forms.CheckedListBox
+    Friend WithEvents cbAudiostream0 As System.Windows.Forms.ComboBox
+    Friend WithEvents cbAudiostream1 As System.Windows.Forms.ComboBox
+    Public WithEvents cbAudioProfiles0 As System.Windows.Forms.ComboBox
+    Public WithEvents cbAudioProfiles1 As System.Windows.Forms.ComboBox
+    Public WithEvents gbPath As System.Windows.Forms.GroupBox
+    Public WithEvents gbAssistant As System.Windows.Forms.GroupBox
+    Friend WithEvents cbLanguage0 As System.Windows.Forms.ComboBox
+    Friend WithEvents cbLanguage1 As System.Windows.Forms.ComboBox
+	Public WithEvents tbbOpenProject As System.Windows.Forms.ToolBarButton
+	Public WithEvents tbbAviSynthEditor As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ToolBarButtonTranslationProvider As ToolBarButtonTranslationProvider
+	Public WithEvents tbbSeperator0 As System.Windows.Forms.ToolBarButton
+	Public WithEvents tbbSaveProject As System.Windows.Forms.ToolBarButton
+	Public WithEvents tbbSeperator1 As System.Windows.Forms.ToolBarButton
+    Friend WithEvents ControlTranslationProvider As ControlTranslationProvider
+    Friend WithEvents MenuItemTranslationProvider As MenuItemTranslationProvider
+    Public WithEvents tb As System.Windows.Forms.ToolBar
+	Friend WithEvents tbbEncoder As System.Windows.Forms.ToolBarButton
+    Friend WithEvents cmSubtitles As System.Windows.Forms.ContextMenu
+    Friend WithEvents miMoveToTop As System.Windows.Forms.MenuItem
+    Public WithEvents TheMainMenu As ImageMainMenu
+
+End Class

@@ -1,0 +1,54 @@
+Partial Public Class OptionsForm
+    Inherits OptionsBaseForm
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer. 
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        '
+        'bCancel
+        '
+        bCancel.Location = New System.Drawing.Point(416, 400)
+        bCancel.Name = "bCancel"
+        '
+        'bOK
+        '
+        bOK.Location = New System.Drawing.Point(328, 400)
+        bOK.Name = "bOK"
+        '
+        'bHelp
+        '
+        bHelp.Location = New System.Drawing.Point(504, 400)
+        bHelp.Name = "bHelp"
+        '
+        'gbControls
+        '
+        gbControls.Name = "gbControls"
+        gbControls.Size = New System.Drawing.Size(448, 384)
+        '
+        'tvSettings
+        '
+        tvSettings.Name = "tvSettings"
+        tvSettings.Size = New System.Drawing.Size(120, 376)
+        '
+        'OptionsForm
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
+        Me.ClientSize = New System.Drawing.Size(594, 432)
+        Me.Name = "OptionsForm"
+    End Sub
+
+End Class

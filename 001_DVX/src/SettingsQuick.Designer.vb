@@ -1,0 +1,50 @@
+Partial Class SettingsQuick
+
+    'UserControl1 overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents pg_Grid As System.Windows.Forms.PropertyGrid
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Me.pg_Grid = New System.Windows.Forms.PropertyGrid
+        Me.SuspendLayout()
+        '
+        'pg_Grid
+        '
+        Me.pg_Grid.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.pg_Grid.CommandsVisibleIfAvailable = True
+        Me.pg_Grid.LargeButtons = False
+        Me.pg_Grid.LineColor = System.Drawing.SystemColors.ScrollBar
+        Me.pg_Grid.Location = New System.Drawing.Point(8, 8)
+        Me.pg_Grid.Name = "pg_Grid"
+        Me.pg_Grid.Size = New System.Drawing.Size(280, 216)
+        Me.pg_Grid.TabIndex = 0
+        Me.pg_Grid.Text = "PropertyGrid"
+        Me.pg_Grid.ViewBackColor = System.Drawing.SystemColors.Window
+        Me.pg_Grid.ViewForeColor = System.Drawing.SystemColors.WindowText
+        '
+        'SettingsQuick
+        '
+        Me.Controls.Add(Me.pg_Grid)
+        Me.Name = "SettingsQuick"
+        Me.Size = New System.Drawing.Size(296, 232)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

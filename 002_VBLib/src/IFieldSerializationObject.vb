@@ -1,0 +1,3 @@
+Public Interface IFieldSerializationObject
+    Sub Init()
+End Interface
