@@ -190,6 +190,11 @@ Public Class StringHelp
     Return Microsoft.VisualBasic.IsNumeric(value)
   End Function
 
+  Public Shared Function ToTitleCase(ByVal value As String) As String
+    ' Example: ToTitleCase("CTRL") returns "Ctrl".
+    Return Globalization.CultureInfo.InvariantCulture.TextInfo.ToTitleCase(value.ToLower)
+  End Function
+
   Public Shared Function DeleteRight(ByVal value As String, ByVal index As Integer) As String
     If value = "" OrElse value Is Nothing Then
       Return ""
