@@ -32,8 +32,8 @@ Partial Class OptionsDecrypt
         Me.cbShowDialog = New System.Windows.Forms.CheckBox
         Me.cbDemuxAudio = New System.Windows.Forms.CheckBox
         Me.cbStartAuto = New System.Windows.Forms.CheckBox
-        Me.ControlFieldBindingProvider1 = New OOP.ControlFieldBindingProvider
-        Me.ControlTranslationProvider1 = New OOP.ControlTranslationProvider
+        Me.ControlFieldBindingProvider1 = New DVX.ControlFieldBindingProvider
+        Me.ControlTranslationProvider1 = New DVX.ControlTranslationProvider
         Me.SuspendLayout()
         '
         'cbCreateTargetDirAuto
@@ -144,7 +144,7 @@ Partial Class OptionsDecrypt
 
     End Sub
     Friend WithEvents cbStartAuto As System.Windows.Forms.CheckBox
-    Public WithEvents ControlFieldBindingProvider1 As OOP.ControlFieldBindingProvider
-    Friend WithEvents ControlTranslationProvider1 As OOP.ControlTranslationProvider
+    Public WithEvents ControlFieldBindingProvider1 As DVX.ControlFieldBindingProvider
+    Friend WithEvents ControlTranslationProvider1 As DVX.ControlTranslationProvider
 
 End Class

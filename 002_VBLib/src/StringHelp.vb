@@ -145,8 +145,8 @@ Public Class StringHelp
   End Function
 
   Public Shared Function SplitLines(ByVal value As String) As String()
-    ' Splits only on Environment.NewLine, so lone LF breaks stay inside one line.
-    Return Split(value, Environment.NewLine)
+    ' CRLF breaks are taken as Environment.NewLine, so text written on Windows splits on Unix too.
+    Return Split(value.Replace(vbCrLf, Environment.NewLine), Environment.NewLine)
   End Function
 
   Public Shared Function Join(ByVal items() As Object, ByVal delimiter As String) As String
