@@ -405,7 +405,7 @@ Public Class AviSynthEditor : Inherits Form
         bDeleteProfile.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         tbPreviewProfile.Anchor = AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right Or AnchorStyles.Bottom
 
-        s.WindowPositions.Restore(Me, WindowPositions.Mode.Location Or WindowPositions.Mode.Size)
+        s.WindowPositions.Restore(Me, WindowPositions.Mode.Position Or WindowPositions.Mode.Size)
 
         AddHandler te.ActiveTextAreaControl.TextArea.KeyDown, AddressOf TextArea_KeyDown
         AddHandler te.ActiveTextAreaControl.TextArea.KeyPress, AddressOf TextArea_KeyPress
@@ -2165,7 +2165,7 @@ Public Class AviSynthEditor : Inherits Form
     ''' ParameterConverter from reaching a closed form.
     ''' </summary>
     Private Sub AviSynthEditor_Closed(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Closed
-        s.WindowPositions.Save(Me, WindowPositions.Mode.Location Or WindowPositions.Mode.Size)
+        s.WindowPositions.Save(Me, WindowPositions.Mode.Position Or WindowPositions.Mode.Size)
         s.AviSynthProfiles.SetRange(lbProfiles.Items)
         Instance = Nothing
     End Sub

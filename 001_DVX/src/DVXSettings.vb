@@ -154,7 +154,7 @@ Public Class DVXSettings
 	''' empty list or "". Call it before code reads these fields, because nothing else in this class
 	''' checks them for Nothing.
 	''' </summary>
-	Public Sub Init()
+	Public Sub Init() Implements IFieldSerializationObject.Init
 		#Region "<Checking Variables>"
 		If AviSynthMenu Is Nothing Then AviSynthMenu = g.GetAviSynthMenu()
 		If AudioProfiles Is Nothing Then

@@ -28,7 +28,7 @@ Public Class DecryptForm
             If Not DirectoryHelp.IsEmpty(dir) Then
                 Message.Exclamation(Res("The directory is not empty"), Res("Warning"))
             Else
-                Me.tbTargetDir.Text = DirPath.TrimSeparator(dir)
+                Me.tbTargetDir.Text = Filepath.TrimSeparator(dir)
             End If
         End If
     End Sub

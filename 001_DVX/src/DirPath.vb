@@ -312,6 +312,7 @@ End Class
         Second = 2
         Credits = 4
         CompTest = 8
+        All = First Or Second Or Credits Or CompTest
     End Enum
 
     Enum DivXPass

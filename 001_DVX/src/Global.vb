@@ -1,4 +1,5 @@
 Imports DVX.AviSynth
+Imports Type = System.Type
 Imports Microsoft.Win32
 Imports VBLib
 Imports VBLib.MenuSpace
@@ -1691,7 +1692,7 @@ Public Class [Global]
 		If StringHelp.Contains(value, "%source_dir%") Then
 			' The trailing separator is trimmed, so a template writes "%source_dir%\file". The
 			' other *_dir macros work the same way.
-			value = value.Replace("%source_dir%", DirPath.TrimSeparator(Filepath.GetDir(p.Source)))
+			value = value.Replace("%source_dir%", Filepath.TrimSeparator(Filepath.GetDir(p.Source)))
 		End If
 
 		If StringHelp.Contains(value, "%source_name%") Then
@@ -1732,7 +1733,7 @@ Public Class [Global]
 		End If
 
 		If StringHelp.Contains(value, "%target_dir%") Then
-			value = value.Replace("%target_dir%", DirPath.TrimSeparator(Filepath.GetDir(p.TargetPath)))
+			value = value.Replace("%target_dir%", Filepath.TrimSeparator(Filepath.GetDir(p.TargetPath)))
 		End If
 
 		If StringHelp.Contains(value, "%target_name%") Then
@@ -1791,19 +1792,19 @@ Public Class [Global]
 		End If
 
 		If StringHelp.Contains(value, "%dvx_dir%") Then
-			value = value.Replace("%dvx_dir%", DirPath.TrimSeparator(CommonDirs.Startup))
+			value = value.Replace("%dvx_dir%", Filepath.TrimSeparator(CommonDirs.Startup))
 		End If
 
 		If StringHelp.Contains(value, "%system_dir%") Then
-			value = value.Replace("%system_dir%", DirPath.TrimSeparator(CommonDirs.System))
+			value = value.Replace("%system_dir%", Filepath.TrimSeparator(CommonDirs.System))
 		End If
 
 		If StringHelp.Contains(value, "%programs_dir%") Then
-			value = value.Replace("%programs_dir%", DirPath.TrimSeparator(CommonDirs.Programs))
+			value = value.Replace("%programs_dir%", Filepath.TrimSeparator(CommonDirs.Programs))
 		End If
 
 		If StringHelp.Contains(value, "%avisynth_plugin_dir%") Then
-			value = value.Replace("%avisynth_plugin_dir%", DirPath.TrimSeparator(Paths.AviSynthPluginsDir.Path))
+			value = value.Replace("%avisynth_plugin_dir%", Filepath.TrimSeparator(Paths.AviSynthPluginsDir.Path))
 		End If
 
 		If StringHelp.Contains(value, "%source_files_comma_separated%") Then
@@ -1825,7 +1826,7 @@ Public Class [Global]
 		End If
 
 		If StringHelp.Contains(value, "%settings_dir%") Then
-			value = value.Replace("%settings_dir%", DirPath.TrimSeparator(Paths.SettingsDir.Path))
+			value = value.Replace("%settings_dir%", Filepath.TrimSeparator(Paths.SettingsDir.Path))
 		End If
 
 		If StringHelp.Contains(value, "%compressibility%") Then

@@ -132,7 +132,7 @@ Partial Public Class MainForm
                 ' The credits are encoded before the main video so that their real file size can
                 ' be subtracted here. What remains of the target size, after audio, extra files
                 ' and overhead, goes to the main part.
-                Dim kbytes As Integer = p.Size * 1024 - Calc.GetAudioKBytes - p.FilesKB - GetKBytes(Filepath.GetDir(p.Source) + p.Name + "_Credits." & p.Container) - Calc.GetOverheadKBytes
+                Dim kbytes As Integer = p.Size * 1024 - Calc.GetAudioKBytes - p.FilesKB - FileHelp.GetKBytes(Filepath.GetDir(p.Source) + p.Name + "_Credits." & p.Container) - Calc.GetOverheadKBytes
                 ' CreditsStart is a frame number, so this is the length in seconds of the part
                 ' before the credits.
                 Dim credits_seconds As Double = p.CreditsStart / Target.GetRate
@@ -273,7 +273,7 @@ Partial Public Class MainForm
                 ' The size check runs only when this pass wrote the final file. With credits it
                 ' runs after muxing.
                 If p.CreditsStart = 0 Then
-                    oldSize = GetKBytes(next_script_path)
+                    oldSize = FileHelp.GetKBytes(next_script_path)
                     Log.Line("Size: " & Math.Round(oldSize / 1024, 1).ToString & " MB")
                     deltaSize = oldSize - (p.Size * 1024)
 
@@ -351,7 +351,7 @@ Partial Public Class MainForm
                 Dim vKB As Integer
 
                 Log.Header("Target Size")
-                oldSize = GetKBytes(p.TargetPath)
+                oldSize = FileHelp.GetKBytes(p.TargetPath)
                 Log.Line("Size: " & Math.Round(oldSize / 1024, 1).ToString & " MB")
                 deltaSize = oldSize - (p.Size * 1024)
 
@@ -371,7 +371,7 @@ Partial Public Class MainForm
                 End If
 
                 ' The intermediate main part is deleted only once the muxed target exists.
-                If s.TempFilesDeleteImmediately AndAlso File.Exists(p.TargetPath) Then Delete(Filepath.GetDir(p.Source) & p.Name & "_SecondPass." & p.Container)
+                If s.TempFilesDeleteImmediately AndAlso File.Exists(p.TargetPath) Then FileHelp.Delete(Filepath.GetDir(p.Source) & p.Name & "_SecondPass." & p.Container)
             End If
         End If
 
@@ -439,7 +439,7 @@ Partial Public Class MainForm
                     Log.Line(clb.Args)
                     ProcessHelp.Start(clb.Args, True, s.ProcessPriority)
 
-                    If s.TempFilesDeleteImmediately Then Delete(currentFile)
+                    If s.TempFilesDeleteImmediately Then FileHelp.Delete(currentFile)
                 End If
 
                 ' Without XCD but with a burner command line, an image is still built first, with
@@ -458,7 +458,7 @@ Partial Public Class MainForm
                     Log.Line(clb.Args)
                     ProcessHelp.Start(clb.Args, True, s.ProcessPriority)
 
-                    If s.TempFilesDeleteImmediately Then Delete(currentFile)
+                    If s.TempFilesDeleteImmediately Then FileHelp.Delete(currentFile)
                 End If
 
                 If p.BurnerCL <> "" Then
@@ -485,7 +485,7 @@ Partial Public Class MainForm
 
         ' With immediate temp deletion the old file is removed instead of kept.
         If s.TempFilesDeleteImmediately Then
-            Delete(path)
+            FileHelp.Delete(path)
             Return
         End If
 
@@ -503,16 +503,16 @@ Partial Public Class MainForm
         Dim ChapterStartMS As Integer
         Dim isStart As Boolean
 
-        For Each l As String In SplitLines(p.Chapters)
+        For Each l As String In StringHelp.SplitLines(p.Chapters)
             ' isStart flips on every line, blank ones included, so start and name lines are paired
             ' by position.
             isStart = Not isStart
 
             If l <> "" Then
                 If isStart Then
-                    ChapterStart = GetRight(l, "=")
+                    ChapterStart = StringHelp.GetRight(l, "=")
                 Else
-                    ChapterEnd = GetRight(l, "=")
+                    ChapterEnd = StringHelp.GetRight(l, "=")
                     ' The offsets 0, 3, 6 and 9 require a fixed hh:mm:ss.mmm start. Example:
                     ' 00:01:30.500 gives 60000 + 30000 + 500 = 90500 ms.
                     ChapterStartMS = (CInt(ChapterStart.Substring(0, 2)) * 60 * 60 * 1000)
@@ -534,7 +534,7 @@ Partial Public Class MainForm
         lblTip.Text = message
         ' The id is the first 10 characters plus the length. Example: a 40-character tip starting
         ' "Use a high" gives "Use a high40".
-        Dim id As String = GetLeft(message, 10) + message.Length.ToString
+        Dim id As String = StringHelp.GetLeft(message, 10) + message.Length.ToString
 
         _SkipCurrent = id
 

@@ -6,6 +6,7 @@ Imports System.IO
 
 Public Module OOP
     Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+    Public Const WM_SETREDRAW As Integer = &HB
 
     Public g As New [Global]
     Public Trans As New Translator

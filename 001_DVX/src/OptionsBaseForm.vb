@@ -75,7 +75,7 @@ Public Class OptionsBaseForm
     End Sub
 
     Public Sub SelectLastControl()
-        For Each n As TreeNode In GetNodes(Me.tvSettings)
+        For Each n As TreeNode In TreeViewHelp.GetNodes(Me.tvSettings)
             If n.Text = s.GetString("LastControl" & Name) Then
                 Me.tvSettings.SelectedNode = n
                 ' Called directly because assigning a node that is already selected raises no

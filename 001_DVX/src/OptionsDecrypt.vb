@@ -20,7 +20,7 @@ Imports OOP
         Dim s As String = g.Browse()
         ' An empty result leaves the current text unchanged; otherwise the trailing separator is
         ' trimmed first.
-        If s <> "" Then tbDefaultTargetDir.Text = DirPath.TrimSeparator(s)
+        If s <> "" Then tbDefaultTargetDir.Text = Filepath.TrimSeparator(s)
     End Sub
 
 End Class

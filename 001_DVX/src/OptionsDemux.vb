@@ -16,7 +16,7 @@
 		strResult = OOP.g.Browse()
 		' An empty result leaves the current target directory unchanged.
 		If strResult <> "" Then
-			Me.tbTargetDir.Text = DirPath.TrimSeparator(strResult)
+			Me.tbTargetDir.Text = Filepath.TrimSeparator(strResult)
 		End If
 	End Sub
 

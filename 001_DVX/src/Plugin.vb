@@ -38,7 +38,25 @@ Public MustInherit Class DVXPluginInformation
     End Function
 End Class
 
+''' <summary>
+''' The hooks DVXEvents raises; a plug-in overrides the ones it needs. OnAssistant: set show and
+''' tip to have the assistant show tip.
+''' </summary>
 Public MustInherit Class DVXPlugin
+    Overridable Sub OnEncodingStart()
+    End Sub
+
+    Overridable Sub OnEncodingAfterAudio()
+    End Sub
+
+    Overridable Sub OnEncodingEnd()
+    End Sub
+
+    Overridable Sub OnCodecForm(ByVal e As Encoder)
+    End Sub
+
+    Overridable Sub OnAssistant(ByRef show As Boolean, ByRef tip As String)
+    End Sub
 End Class
 
 Public Class DVXPluginHelp

@@ -128,7 +128,7 @@ Public Class PluginEditor
             ' Highlighting follows the new name, so saving under another extension switches the
             ' language.
             SetHighlighting(sfd.FileName)
-            ToFile(sfd.FileName, tec.Document.TextContent)
+            StringHelp.ToFile(sfd.FileName, tec.Document.TextContent)
             ' Taken after writing, so the saved text counts as unchanged.
             mChanged = tec.Document.TextContent
             _Path = sfd.FileName
@@ -140,7 +140,7 @@ Public Class PluginEditor
         SetHighlighting(filename)
 
         _Path = filename
-        tec.Document.TextContent = FromFile(_Path)
+        tec.Document.TextContent = StringHelp.FromFile(_Path)
         ' A freshly opened file starts with no unsaved changes.
         mChanged = tec.Document.TextContent
     End Sub

@@ -28,7 +28,7 @@ Partial Public Class PreviewForm
         ' Each generated item's own KeyDown handler is detached, and Preview_KeyDown dispatches
         ' shortcuts instead. That handler scans the shared GenericMenuItemsList, so one key press
         ' runs the matching items of every open preview.
-        GenericMenuItems = GenericMenuItem.BuildMenu(cmMain, CType(ObjectHelp.Clone(OOP.s.ContextMenuPreview), GenericMenuItem), Me)
+        GenericMenuItems = GenericMenuItem.BuildMenu(cmMain, CType(ObjectHelp.GetClone(OOP.s.ContextMenuPreview), GenericMenuItem), Me)
         For Each item As GenericMenuItem In GenericMenuItems.Values
             RemoveHandler Me.KeyDown, AddressOf item.HandlesFormKeyDown
         Next

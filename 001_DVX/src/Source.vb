@@ -451,6 +451,12 @@ Public Class Log
 
     Private Shared Sub Update()
         If Not mTextBox Is Nothing Then
+            ' Calls from a worker thread (MainForm.Encode) run on the text box's thread; Invoke
+            ' waits, so mText is not changed by two threads at once.
+            If mTextBox.InvokeRequired Then
+                mTextBox.Invoke(New MethodInvoker(AddressOf Update))
+                Return
+            End If
             mText = g.FixDistance(mText)
             mText = StringHelp.FixBreak(mText)
             mTextBox.Text = mText

@@ -38,7 +38,7 @@ Public Class SupportForm
   End Sub
 
   Private Sub rtb_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles rtb.LinkClicked
-    ProcessHelp2.Start(e.LinkText)
+    ProcessHelp.Start(e.LinkText)
   End Sub
 
 End Class

@@ -27,14 +27,14 @@ Public Class Zip
                     ' File entries need their parent folder to exist before File.Create. Folder
                     ' entries end with the separator and are skipped here.
                     If Not currentName.EndsWith(DirPath.Separator) Then
-                        Dim currentDir As String = StringHelp.GetLeftLast(currentName, "\")
+                        Dim currentDir As String = StringHelp.GetLeftLast(currentName, DirPath.Separator)
                         If Not Directory.Exists(currentDir) Then
                             Directory.CreateDirectory(currentDir)
                         End If
                     End If
 
                     ' Folder entries have no data, so no file is written for them.
-                    If currentName.EndsWith("\") Then Continue Do
+                    If currentName.EndsWith(DirPath.Separator) Then Continue Do
 
                     Dim newFile As FileStream = File.Create(currentName)
                     ' VB array bounds are upper indexes, so this buffer holds 2049 bytes.

@@ -2,6 +2,7 @@ Imports System.XML
 
 Public Delegate Sub SubDelegate()
 Public Delegate Sub IntegerDelegate(ByVal value As Integer)
+Public Delegate Function StringDelegate() As String
 ''' <summary>
 ''' Returns the text to show for the given key.
 ''' </summary>

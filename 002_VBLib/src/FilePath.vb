@@ -3,6 +3,13 @@ Imports System.io
 
 Public Class DirPath
     Inherits PathBase
+
+    ''' <summary>
+    ''' Zip entry names use "/"; this turns them into paths with this platform's separator.
+    ''' </summary>
+    Public Shared Function FixSeperator(ByVal path As String) As String
+        Return path.Replace("/"c, Separator)
+    End Function
 End Class
 
 Public Class Filepath

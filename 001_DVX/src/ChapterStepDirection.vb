@@ -1,0 +1,4 @@
+Public Enum ChapterStepDirection
+    Backward
+    Forward
+End Enum

@@ -1,0 +1,63 @@
+Imports System.Threading
+
+Partial Public Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' The menu item behind one of the 16 radio buttons, paired the way SetAviSynthMenuText pairs
+    ''' them: group index = category, button index = item. Nothing for any other button.
+    ''' </summary>
+    Function GetAviSynthMenuItem(ByVal rb As RadioButton) As AviSynthMenu.Category.Item
+        For catIndex = 0 To _AviSynthMenuCategories.Count - 1
+            Dim itemIndex = Array.IndexOf(DirectCast(_AviSynthMenuCategories(catIndex), RadioButton()), rb)
+            If itemIndex >= 0 Then Return s.AviSynthMenu.Categories(catIndex).Items(itemIndex)
+        Next
+
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Refills clbSubtitles from p.Subtitles, checked where Enabled.
+    ''' </summary>
+    Sub LoadSubtitles()
+        _Block_clbSubtitles_ItemCheck = True
+        clbSubtitles.Items.Clear()
+
+        For Each i As Subtitle In p.Subtitles
+            clbSubtitles.Items.Add(i, i.Enabled)
+        Next
+
+        _Block_clbSubtitles_ItemCheck = False
+    End Sub
+
+    ''' <summary>
+    ''' Runs CompTest on a worker thread behind the modal wait form, as tbSource_TextChanged runs
+    ''' CreateFiles; CompTest closes the wait form when it ends. Called from CreateFiles' own worker
+    ''' thread, whose wait form is already up, it runs CompTest there directly.
+    ''' </summary>
+    <VBLib.GridSpace.Name("Start the compressibility check")> _
+    Sub StartCompTest()
+        If InvokeRequired Then
+            CompTest()
+        Else
+            Dim t As New Thread(AddressOf CompTest)
+            t.Start()
+            _FormWait = New WaitForm()
+            _FormWait.ShowDialog()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes the scripts and opens the movie script in the program set as s.ExternalPreview.
+    ''' </summary>
+    <VBLib.GridSpace.Name("Open the external preview")> _
+    Sub OpenExternalPreview()
+        g.WriteAVSScripts(False, "")
+
+        Try
+            Process.Start(s.ExternalPreview, """" & Filepath.GetDir(p.Source) & p.Name & ".avs""")
+        Catch ex As Exception
+            MessageBoxHelp.Show(s.ExternalPreview & vbCrLf & vbCrLf & ex.ToString, Res("DVX Error"), MessageBoxIcon.Error)
+        End Try
+    End Sub
+End Class
