@@ -1,0 +1,11 @@
+#!/bin/bash
+# Starts DVX under Mono (README: "Start"). Builds it first when needed. Arguments go to DVX.exe.
+cd "$(dirname "$0")"
+HERE=$(pwd)
+BIN=001_DVX/src/bin/Debug/net48
+if [ ! -f $BIN/DVX.exe ] || [ -n "$(find 001_DVX/src 002_VBLib/src stubs -newer $BIN/DVX.exe -type f -not -path '*/bin/*' -not -path '*/obj/*' | head -1)" ]; then
+  dotnet build DVX.sln -nologo -v q -clp:ErrorsOnly >&2 || exit 1
+fi
+export LANG=C.UTF-8 MONO_IOMAP=all
+export PATH="$HERE/stubs/bin:$PATH"
+exec mono "$HERE/$BIN/DVX.exe" "$@"
