@@ -74,7 +74,7 @@ static char *run(char *const argv[], int fd, size_t *len)
         n += (size_t)r;
     }
     close(p[0]);
-    if (ok) waitpid(pid, NULL, 0);
+    while (ok && waitpid(pid, NULL, 0) < 0 && errno == EINTR) ;
     buf[n] = 0;
     *len = n;
     if (!ok) err("cannot run ", argv[0]);
@@ -409,10 +409,12 @@ static double num(const Clip *c, const char *text, double def)
     test(&e, &v);
     return v.n;
 }
-static void str(char *out, size_t size, const char *text) /* "x" -> x */
+static void str(const Clip *c, char *out, size_t size, const char *text)
 {
-    const char *s = text ? strchr(text, '"') : NULL, *e = s ? strchr(s + 1, '"') : NULL;
-    snprintf(out, size, "%.*s", s && e ? (int)(e - s - 1) : 0, s ? s + 1 : "");
+    Val v;
+    Expr e = {text ? text : "", c};
+    test(&e, &v);
+    snprintf(out, size, "%s", v.str ? v.s : "");
 }
 
 static int script(Clip *c, char *text, int depth);
@@ -420,7 +422,7 @@ static int script(Clip *c, char *text, int depth);
 static int source(Clip *c, const char *fn, Arg *a, int n)
 {
     char path[4096], buf[4096];
-    str(buf, sizeof buf, arg(a, n, 0, strcasecmp(fn, "mpeg2source") ? "file" : "d2v"));
+    str(c, buf, sizeof buf, arg(a, n, 0, strcasecmp(fn, "mpeg2source") ? "file" : "d2v"));
     if (!buf[0]) { err("no file named in ", fn); return -1; }
     fixpath(path, sizeof path, buf, c->dir);
     if (!strcasecmp(fn, "mpeg2source")) { /* the .d2v lists the MPEG files, one a line, maybe after a count */
@@ -474,7 +476,7 @@ static int call(Clip *c, const char *fn, char *args, int depth)
         return source(c, fn, a, n);
     if (!strcasecmp(fn, "import")) {
         char path[4096], buf[4096], *t;
-        str(buf, sizeof buf, arg(a, n, 0, "path"));
+        str(c, buf, sizeof buf, arg(a, n, 0, "path"));
         fixpath(path, sizeof path, buf, c->dir);
         if (depth > 8 || !(t = readfile(path))) { err("cannot import ", path); return -1; }
         int r = script(c, t, depth + 1);
