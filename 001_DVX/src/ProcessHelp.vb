@@ -68,6 +68,14 @@ Public Class ProcessHelp
 				' Without ".exe" the whole string is the file name, so no arguments are
 				' passed.
 				p.StartInfo.FileName = commandline
+
+				' Off Windows only programs start by themselves: a .bat file goes to the command
+				' interpreter, anything else (folder, link, document) to the desktop's opener.
+				If Environment.OSVersion.Platform = PlatformID.Unix Then
+					p.StartInfo.Arguments = """" & commandline.Trim(""""c) & """"
+					p.StartInfo.FileName = If(commandline.ToLower.TrimEnd(""""c).EndsWith(".bat"), "cmd", "xdg-open")
+					p.StartInfo.UseShellExecute = False
+				End If
 			End If
 
 			p.StartInfo.WindowStyle = windowStyle
