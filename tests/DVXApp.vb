@@ -41,11 +41,21 @@ Public Class DVXApp
     End Function
 
     Private Shared _Thread As Thread
+    Private Shared _Failure As Exception
 
     ''' <summary>
-    ''' Fresh settings folder and registry values, then the program's own start.
+    ''' Fresh settings folder and registry values, then the program's own start. With language ""
+    ''' the start stops at the setup dialog, so it does not wait for the main window.
     ''' </summary>
     Public Shared Sub Start(Optional ByVal language As String = "English")
+        Seed(language)
+        StartAgain(language <> "")
+    End Sub
+
+    ''' <summary>
+    ''' A fresh settings folder and the registry values a start reads.
+    ''' </summary>
+    Public Shared Sub Seed(Optional ByVal language As String = "English")
         Dim settings As String = IO.Path.Combine(IO.Path.GetTempPath, "dvx-" & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(settings)
         Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\DVX")
@@ -53,20 +63,39 @@ Public Class DVXApp
         key.SetValue("Language", language)
         key.SetValue("CorrectClosed", "close")
         key.Close()
-        StartAgain()
     End Sub
 
     ''' <summary>
     ''' The program's start with the registry and settings as they are.
     ''' </summary>
-    Public Shared Sub StartAgain()
+    Public Shared Sub StartAgain(Optional ByVal wait As Boolean = True)
         CommonDirs.Startup = BinDir
-        _Thread = New Thread(AddressOf DVX.MainForm.Main)
+        _Failure = Nothing
+        _Thread = New Thread(Sub()
+                                 Try
+                                     DVX.MainForm.Main()
+                                 Catch ex As Exception
+                                     _Failure = ex
+                                 End Try
+                             End Sub)
         _Thread.SetApartmentState(ApartmentState.STA)
         _Thread.IsBackground = True
         _Thread.Start()
+        If wait Then WaitForMain()
+    End Sub
+
+    Public Shared Sub WaitForMain()
         WaitFor(Function() DVX.OOP.g.Main IsNot Nothing AndAlso DVX.OOP.g.Main.IsHandleCreated AndAlso _
                     CBool(UI(Function() DVX.OOP.g.Calculator IsNot Nothing AndAlso DVX.OOP.g.Calculator.Visible)))
+    End Sub
+
+    ''' <summary>
+    ''' File > Exit, then waits until the program's thread has ended.
+    ''' </summary>
+    Public Shared Sub ExitProgram()
+        DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf DVX.OOP.g.Main.ExitDVX))
+        Assert.True(_Thread.Join(20000), "The program did not end.")
+        DVX.OOP.g.Main = Nothing
     End Sub
 
     ''' <summary>
@@ -92,6 +121,7 @@ Public Class DVXApp
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 30)
         Dim t As DateTime = DateTime.Now.AddSeconds(seconds)
         Do
+            If _Failure IsNot Nothing Then Throw New Exception("The program failed.", _Failure)
             Try
                 If condition() Then Exit Sub
             Catch
@@ -103,17 +133,58 @@ Public Class DVXApp
 
     ''' <summary>
     ''' Starts `open` on the UI thread without waiting (it may show a modal window), waits for an
-    ''' open form of type T and hands it to `act` on the UI thread.
+    ''' open form of type T and hands it to `act` on that form's thread.
     ''' </summary>
     Public Shared Function Dialog(Of T As Form)(ByVal open As Action, ByVal act As Action(Of T)) As IAsyncResult
         Dim r As IAsyncResult = DVX.OOP.g.Main.BeginInvoke(open)
-        Dim f As T = Nothing
-        WaitFor(Function()
-                    f = CType(UI(Function() Application.OpenForms.OfType(Of T).FirstOrDefault), T)
-                    Return f IsNot Nothing AndAlso f.Visible
-                End Function)
+        Dim f As T = WaitForForm(Of T)()
         f.Invoke(Sub() act(f))
         Return r
+    End Function
+
+    ''' <summary>
+    ''' Waits for a visible open form of type T.
+    ''' </summary>
+    Public Shared Function WaitForForm(Of T As Form)() As T
+        Dim f As T = Nothing
+        WaitFor(Function()
+                    f = Application.OpenForms.OfType(Of T).FirstOrDefault
+                    Return f IsNot Nothing AndAlso f.Visible AndAlso f.IsHandleCreated
+                End Function)
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' A control of a form by its name (the designers' fields are Friend).
+    ''' </summary>
+    Public Shared Function Ctl(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        Return DirectCast(parent.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>
+    ''' Runs DVX.exe as its own process on this display and registry, with the given arguments.
+    ''' </summary>
+    Public Shared Function StartProcess(ByVal args As String) As Process
+        Dim info As New ProcessStartInfo("mono", """" & BinDir & "DVX.exe"" " & args)
+        info.UseShellExecute = False
+        Return Process.Start(info)
+    End Function
+
+    ''' <summary>
+    ''' Waits for a top-level window with this exact title on the display; gives its X window id.
+    ''' </summary>
+    Public Shared Function WaitForWindow(ByVal title As String) As String
+        Dim id As String = ""
+        WaitFor(Function()
+                    Dim info As New ProcessStartInfo("xdotool", "search --name ""^" & title & "$""")
+                    info.UseShellExecute = False
+                    info.RedirectStandardOutput = True
+                    Dim x As Process = Process.Start(info)
+                    id = x.StandardOutput.ReadToEnd.Trim
+                    x.WaitForExit()
+                    Return id <> ""
+                End Function)
+        Return id.Split(ControlChars.Lf)(0)
     End Function
 
 End Class

@@ -1,20 +1,66 @@
+Imports Microsoft.Win32
+Imports DVX.OOP
+
 Public Class StartTests
 
-    <Fact()> Public Sub MainWindowOpensWithMenuToolbarAndCalculator()
-        DVXApp.Run(GetType(StartTests), NameOf(MainWindowBody))
+    <Fact()> Public Sub FirstStartAsksForTheLanguageThenOpensTheMainWindow()
+        DVXApp.Run(GetType(StartTests), NameOf(FirstStartBody))
     End Sub
 
-    Public Shared Sub MainWindowBody()
-        DVXApp.Start()
+    Public Shared Sub FirstStartBody()
+        DVXApp.Start("")
+        Dim setup As DVX.SetupForm = DVXApp.WaitForForm(Of DVX.SetupForm)()
+        setup.Invoke(Sub()
+                         Assert.Contains("English", DVXApp.Ctl(Of ComboBox)(setup, "cbLanguage").Items.Cast(Of String))
+                         DVXApp.Ctl(Of Button)(setup, "bnOK").PerformClick()
+                     End Sub)
+        DVXApp.WaitForMain()
         DVXApp.UI(Sub()
-                      Assert.True(DVX.OOP.g.Main.Visible)
-                      Assert.True(DVX.OOP.g.Main.Menu.MenuItems.Count > 3)
-                      Assert.True(DVX.OOP.g.Calculator.Visible)
+                      Assert.True(g.Main.Visible)
+                      Assert.Contains("Action", g.Main.Menu.MenuItems.Cast(Of MenuItem).Select(Function(i) i.Text.Replace("&", "")))
+                      Assert.True(DVXApp.Ctl(Of ToolBar)(g.Main, "tb").Buttons.Count > 10)
+                      Assert.True(g.Calculator.Visible)
                   End Sub)
     End Sub
 
-    <Fact()> Public Sub SecondStartInAnotherDomain()
-        DVXApp.Run(GetType(StartTests), NameOf(MainWindowBody))
+    <Fact()> Public Sub ExitSavesTheSettingsAndTheNextStartKeepsThem()
+        DVXApp.Run(GetType(StartTests), NameOf(ExitBody))
+        DVXApp.Run(GetType(StartTests), NameOf(SecondStartBody))
+    End Sub
+
+    Public Shared Sub ExitBody()
+        DVXApp.Start()
+        Dim where As Point = CType(DVXApp.UI(Function()
+                                                 g.Main.Location = New Point(120, 90)
+                                                 Return g.Main.Location
+                                             End Function), Point)
+        Environment.SetEnvironmentVariable("DVX_TEST_WHERE", where.X & "," & where.Y)
+        Dim settingsDir As String = Paths.SettingsDir.Path
+        Registry.LocalMachine.CreateSubKey("Software\DVX").SetValue("Language", "")
+        DVXApp.ExitProgram()
+
+        Assert.True(IO.File.Exists(settingsDir & "Settings.dat"))
+        Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\DVX")
+        Assert.Equal("English", key.GetValue("Language"))
+        Assert.Equal("close", key.GetValue("CorrectClosed"))
+    End Sub
+
+    Public Shared Sub SecondStartBody()
+        ' No setup dialog this time: the main window opens where it was left.
+        DVXApp.StartAgain()
+        Assert.Equal(Environment.GetEnvironmentVariable("DVX_TEST_WHERE"), DVXApp.UI(Function() g.Main.Left & "," & g.Main.Top))
+    End Sub
+
+    <Fact()> Public Sub CommandLineHelp()
+        DVXApp.Seed()
+        Dim dvx As Process = DVXApp.StartProcess("/?")
+        Try
+            Dim window As String = DVXApp.WaitForWindow("Command line")
+            Process.Start("xdotool", "key --window " & window & " Return").WaitForExit()
+            Assert.True(dvx.WaitForExit(20000))
+        Finally
+            If Not dvx.HasExited Then dvx.Kill()
+        End Try
     End Sub
 
 End Class

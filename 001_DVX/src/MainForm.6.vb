@@ -469,7 +469,7 @@ Partial Public Class MainForm
             ElseIf cl.Args <> "" Then
                 ' Without /s, the whole argument string, with its quotes trimmed, is treated as a
                 ' file to load if it exists.
-                If File.Exists(cl.Args.Trim(""""c)) Then LoadIfProfile(cl.Args.Trim(""""c))
+                If File.Exists(cl.Args.Trim(""""c, " "c)) Then LoadIfProfile(cl.Args.Trim(""""c, " "c))
             End If
         End If
 

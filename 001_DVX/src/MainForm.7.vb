@@ -60,4 +60,14 @@ Partial Public Class MainForm
             MessageBoxHelp.Show(s.ExternalPreview & vbCrLf & vbCrLf & ex.ToString, Res("DVX Error"), MessageBoxIcon.Error)
         End Try
     End Sub
+    Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+        ' FormMain_Closing saves the position, so the window opens where it was left.
+        s.WindowPositions.Restore(Me, WindowPositions.Mode.Position)
+    End Sub
+
+    <VBLib.GridSpace.Name("Exit")> _
+    Public Sub ExitDVX()
+        Close()
+    End Sub
+
 End Class

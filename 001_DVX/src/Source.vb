@@ -73,9 +73,11 @@ Public Class CommandlineBuilderOld
     Public Function GetArg(ByVal switch As String) As String
         ' Only the all-upper and all-lower spellings of the switch are folded to lower case.
         Dim ret As String = Replace(Args, switch.ToUpper, switch.ToLower)
-        ret = StringHelp.GetRight(ret, switch.ToLower)
-        If StringHelp.Contains(ret, "/") Then ret = StringHelp.GetLeft(ret, "/")
-        ' The value ends at the next "/" and loses surrounding quotes, spaces, ":" and "=", so
+        ' The switch and the next one are found after a space, so paths such as /home/x/a.vob
+        ' can follow a switch.
+        ret = StringHelp.GetRight(" " & ret, " " & switch.ToLower)
+        If StringHelp.Contains(ret, " /") Then ret = StringHelp.GetLeft(ret, " /")
+        ' The value ends at the next " /" and loses surrounding quotes, spaces, ":" and "=", so
         ' "/q=5 /b" with switch "/q" gives "5".
         Return ret.Trim(Chr(34), " "c, ":"c, "="c)
     End Function
