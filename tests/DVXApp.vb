@@ -75,6 +75,8 @@ Public Class DVXApp
     Public Shared Sub Quit()
         If _Thread Is Nothing OrElse Not _Thread.IsAlive Then Exit Sub
         Try
+            ' Leaves without the save prompt, as the program's own shutdown does (OldProfile = p).
+            DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(Sub() DVX.OOP.OldProfile = DVX.OOP.p))
             DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
         Catch
         End Try
