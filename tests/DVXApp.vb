@@ -109,7 +109,8 @@ Public Class DVXApp
             DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
         Catch
         End Try
-        _Thread.Join(10000)
+        ' A window still open (a message box, say) would keep the domain from unloading.
+        If Not _Thread.Join(10000) Then _Thread.Abort()
     End Sub
 
     Public Shared Function UI(ByVal f As Func(Of Object)) As Object
