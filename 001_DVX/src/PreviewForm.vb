@@ -10,6 +10,7 @@ Partial Public Class PreviewForm
     Public mMovie As New AVIFile
     Private mPath As String
     Private mInfo As Boolean
+    Private mError As String = ""
     Public mRangeStart As Integer = -1
     Private mSizeFactor As Double = 1
 
@@ -22,6 +23,20 @@ Partial Public Class PreviewForm
     Sub New(ByVal path As String)
         MyBase.New()
         InitializeComponent()
+        ' Normal sizes the window to the movie; scaling it to another system font (Mono) would
+        ' stretch the picture.
+        AutoScale = False
+
+        ' The buttons' pictures are not in the resources here, so they show signs as text.
+        If il2212.Images.Count = 0 Then
+            Dim buttons As Button() = {bBackward100, bBackward10, bBackward1, bRangeStart, bRangeEnd, bForward1, bForward10, bForward100, bRangeDelete, bExtras}
+            Dim signs As String() = {"<<<", "<<", "<", "[", "]", ">", ">>", ">>>", "X", "..."}
+            For i As Integer = 0 To buttons.Length - 1
+                buttons(i).ImageList = Nothing
+                buttons(i).Text = signs(i)
+                buttons(i).Font = New Font(Font.FontFamily, 7)
+            Next
+        End If
 
         ControlTranslationProvider.Translate()
         MenuItemTranslationProvider.Translate()
@@ -52,6 +67,10 @@ Partial Public Class PreviewForm
             ShowButtons(False)
             pTrack.Visible = False
         End If
+    End Sub
+
+    Private Sub pVideo_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles pVideo.Paint
+        If mError <> "" Then e.Graphics.DrawString(mError, Font, Brushes.White, pVideo.ClientRectangle)
     End Sub
 
     Sub RefreshScript(Optional ByVal start As Boolean = False)
@@ -85,12 +104,21 @@ Partial Public Class PreviewForm
 
         ' The temp copy "<dir><name>_Temp.avs" is written only when the text was changed. An
         ' unchanged script is opened from its own path.
-        If pure <> script Then
-            StringHelp.ToFile(Filepath.GetDirAndName(mPath) & "_Temp.avs", script)
-            mMovie.Open(Filepath.GetDirAndName(mPath) & "_Temp.avs", pVideo)
-        Else
-            mMovie.Open(mPath, pVideo)
-        End If
+        ' AviSynth shows a script's error as the clip's picture; here the open fails instead, so
+        ' the message is drawn in its place (pVideo_Paint).
+        mError = ""
+        Try
+            If pure <> script Then
+                StringHelp.ToFile(Filepath.GetDirAndName(mPath) & "_Temp.avs", script)
+                mMovie.Open(Filepath.GetDirAndName(mPath) & "_Temp.avs", pVideo)
+            Else
+                mMovie.Open(mPath, pVideo)
+            End If
+        Catch ex As Exception
+            mError = ex.Message
+            If mMovie.Size.IsEmpty Then mMovie.Size = New Size(640, 480)
+            pVideo.Invalidate()
+        End Try
 
         If WindowState = FormWindowState.Normal Then
             Normal()
