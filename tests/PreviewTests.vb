@@ -33,6 +33,7 @@ Public Class PreviewTests
             body()
         Finally
             DVXApp.UI(Sub() OOP.OldProfile = OOP.p)
+            Directory.Delete(dir, True)
         End Try
     End Sub
 
@@ -223,6 +224,7 @@ Public Class PreviewTests
         Dim script As String = Path.ChangeExtension(Source, ".avs")
         Assert.Equal(script, File.ReadAllText(log).Trim)
         Assert.Contains("AVISource(""" & Source & """)", File.ReadAllText(script))
+        Environment.SetEnvironmentVariable("MPLAYER2_LOG", Nothing)
     End Sub
 
     ''' <summary>
