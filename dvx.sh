@@ -8,4 +8,6 @@ if [ ! -f $BIN/DVX.exe ] || [ -n "$(find 001_DVX/src 002_VBLib/src stubs -newer 
 fi
 export LANG=C.UTF-8 MONO_IOMAP=all
 export PATH="$HERE/stubs/bin:$PATH"
+# The Video for Windows codecs the msvfw32 stand-in reports as installed (the encoder stand-in has both).
+export DVX_VFW_CODECS="${DVX_VFW_CODECS-XVID DIVX}"
 exec mono "$HERE/$BIN/DVX.exe" "$@"

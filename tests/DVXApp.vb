@@ -78,7 +78,18 @@ Public Class DVXApp
             DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
         Catch
         End Try
-        _Thread.Join(10000)
+        ' A project the test changed makes the close ask "Save Changes?": message boxes get No.
+        For i = 1 To 50
+            If _Thread.Join(200) Then Exit Sub
+            Try
+                UI(Sub()
+                       For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList
+                           f.DialogResult = DialogResult.No
+                       Next
+                   End Sub)
+            Catch
+            End Try
+        Next
     End Sub
 
     Public Shared Function UI(ByVal f As Func(Of Object)) As Object
