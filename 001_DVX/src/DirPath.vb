@@ -428,8 +428,12 @@ End Class
         ' For any other RegRoot nothing is written, but the value is still logged.
         If Me.RegRoot = RegRoot.CurrentUser Then
             Registry.CurrentUser.CreateSubKey(Me.RegKey).SetValue(name, value)
+            ' Mono writes registry changes to its files only seconds later, and the encoder
+            ' started next reads them from there.
+            Registry.CurrentUser.CreateSubKey(Me.RegKey).Flush()
         ElseIf Me.RegRoot = RegRoot.LocalMachine Then
             Registry.LocalMachine.CreateSubKey(Me.RegKey).SetValue(name, value)
+            Registry.LocalMachine.CreateSubKey(Me.RegKey).Flush()
         End If
 
         ' CStr throws for values such as byte arrays. Logging must not stop the registry
