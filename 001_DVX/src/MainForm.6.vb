@@ -441,6 +441,7 @@ Partial Public Class MainForm
 
             If StringHelp.Contains(cl.Args, "/?") Then
                 Message.Info(Res("ResCLInfo"), Res("Command line"))
+                RegistryHelp.LocalMachine.SetApplicationValue("CorrectClosed", "close")
                 End
             End If
 

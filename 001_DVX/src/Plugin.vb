@@ -76,6 +76,8 @@ Public Class DVXPluginHelp
         If RegistryHelp.LocalMachine.GetApplicationString("CorrectClosed") = "open" Then
             ' The count includes this process, so 1 means no other DVX instance is running.
             Dim length As Integer = (System.Diagnostics.Process.GetProcessesByName("DVX")).Length
+            ' A host process that runs DVX under another name counts as this DVX too.
+            If System.Diagnostics.Process.GetCurrentProcess.ProcessName <> "DVX" Then length += 1
 
             If length = 1 Then
                 MessageBoxHelp.Show(Res("ResCorrectClosed"), Res("DVX Warning"), MessageBoxIcon.Warning)

@@ -28,7 +28,8 @@ Public Class PluginEditor
             Select Case Filepath.GetExt(_Path)
                 Case ".cs" : provider = New Microsoft.CSharp.CSharpCodeProvider
                 Case ".vb" : provider = New Microsoft.VisualBasic.VBCodeProvider
-                Case ".js" : provider = New Microsoft.JScript.JScriptCodeProvider
+                ' Through the configured providers, as Mono has no Microsoft.JScript.
+                Case ".js" : provider = CodeDomProvider.CreateProvider("JScript")
             End Select
             'Create an instance of the Compiler
             Dim theCompiler As ICodeCompiler = provider.CreateCompiler
@@ -36,13 +37,13 @@ Public Class PluginEditor
             'Create the parameters the compiler will use to compile the code
             Dim parameters As New CompilerParameters
             parameters.GenerateExecutable = True
-            ' The host executable is referenced so plugin code can use the host's types.
-            parameters.ReferencedAssemblies.Add(Application.ExecutablePath)
+            ' The host executable is referenced so plugin code can use the host's types. It is
+            ' found by those types, as a process that hosts DVX has another executable.
+            parameters.ReferencedAssemblies.Add(GetType(DVXPlugin).Assembly.Location)
             For Each d As String In New String() { _
                                                 "System.Windows.Forms.dll", _
                                                 "System.Data.dll", _
                                                 "Accessibility.dll", _
-                                                "Microsoft.Vsa.dll", _
                                                 "System.Configuration.Install.dll", _
                                                 "System.Design.dll", _
                                                 "System.DirectoryServices.dll", _
@@ -59,7 +60,7 @@ Public Class PluginEditor
                                                 "System.Web.dll", _
                                                 "System.Web.RegularExpressions.dll", _
                                                 "System.Web.Services.dll", _
-                                                "System.XML.dll"}
+                                                "System.Xml.dll"}
                 ' A failing reference is reported and the loop goes on with the rest.
                 Try
                     parameters.ReferencedAssemblies.Add(d)
