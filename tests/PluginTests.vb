@@ -88,18 +88,102 @@ Public Class PluginTests
                   End Sub)
     End Sub
 
+    <Fact()> Public Sub SourceThatDoesNotCompileShowsItsErrorsAndMakesNoDll()
+        DVXApp.Run(GetType(PluginTests), NameOf(CompileErrorBody))
+    End Sub
+
+    ''' <summary>
+    ''' A Visual Basic plug-in opened in the editor: with an error in it, then as written.
+    ''' </summary>
+    Public Shared Sub CompileErrorBody()
+        DVXApp.Start()
+        Dim vb As String = IO.Path.GetTempFileName & "TipPlugin.vb"
+        Dim dll As String = DVX.Paths.PluginsDir.Replace("\", "/") & "TipPlugin.dll"
+        IO.File.WriteAllText(vb, "Public Class TipInformation" & vbLf & "    Inherits DVX.DVXPluginInformation" & vbLf & "End Class" & vbLf &
+                                 "Public Class TipPlugin" & vbLf & "    Inherits DVX.DVXPlugin ' the hooks" & vbLf & "End Class" & vbLf)
+        Dim editor As DVX.PluginEditor = OpenEditor()
+        Try
+            editor.BeginInvoke(New MethodInvoker(AddressOf editor.miOpen.PerformClick))
+            ProjectFileTests.FileDialog(vb)
+            DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() editor._Path)) = vb)
+            DVXApp.UI(Sub() editor.tec.Document.TextContent = editor.tec.Document.TextContent.Replace("DVXPlugin '", "DVXPlugins '"))
+            Compile(editor, dll)
+            Assert.Matches("5,\d+: error .*BC30002: Type 'DVX.DVXPlugins' is not defined", Answer())
+            Assert.False(IO.File.Exists(dll))
+
+            DVXApp.UI(Sub() editor.tec.Document.TextContent = IO.File.ReadAllText(vb))
+            Compile(editor, dll)
+            Assert.Contains(Res("Please restart DVX"), Answer())
+            Assert.True(IO.File.Exists(dll))
+        Finally
+            CloseEditor(editor)
+        End Try
+    End Sub
+
+    <Fact()> Public Sub WarningOnlyAfterARunThatDidNotClose()
+        DVXApp.Run(GetType(PluginTests), NameOf(KilledRunBody))
+        ' A start that ends on the command-line help closes properly too (and, started after a
+        ' closed run, shows no warning before its help).
+        Dim dvx As Process = DVXApp.StartProcess("/?")
+        Try
+            Process.Start("xdotool", "key --window " & DVXApp.WaitForWindow("Command line") & " Return").WaitForExit()
+            Assert.True(dvx.WaitForExit(20000))
+        Finally
+            If Not dvx.HasExited Then dvx.Kill()
+        End Try
+        DVXApp.Run(GetType(PluginTests), NameOf(NoWarningBody))
+    End Sub
+
+    ''' <summary>
+    ''' The example plug-in built into the Plugins folder, and the run before left "open" as a
+    ''' killed run leaves it.
+    ''' </summary>
+    Public Shared Sub KilledRunBody()
+        DVXApp.Seed()
+        Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\DVX")
+        Dim plugins As String = CStr(key.GetValue("SettingsDir")) & "Plugins/"
+        IO.Directory.CreateDirectory(plugins)
+        Process.Start("mcs", "-target:library -r:""" & DVXApp.BinDir & "DVX.exe"" -out:""" & plugins & "ExamplePlugin.dll"" """ & DVXApp.BinDir & "ExamplePlugin.cs""").WaitForExit()
+        key.SetValue("CorrectClosed", "open")
+        key.Close()
+
+        DVXApp.StartAgain(False)
+        Dim warning As String = Answer()
+        DVXApp.WaitForMain()
+        Assert.Contains(Res("ResCorrectClosed"), warning)
+        DVXApp.UI(Sub()
+                      Assert.Null(DVX.DVXPluginHelp.HelpObjects.Cast(Of DVX.DVXPluginHelp).Single.PluginInstance)
+                      Assert.Contains("ExamplePlugin", s.InactivePlugins.Cast(Of String))
+                  End Sub)
+        DVXApp.ExitProgram()
+    End Sub
+
+    Public Shared Sub NoWarningBody()
+        DVXApp.StartAgain()
+        Assert.False(CBool(DVXApp.UI(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.GetType.Name = "MessageBoxForm"))))
+        Assert.Equal("open", Registry.LocalMachine.OpenSubKey("Software\DVX").GetValue("CorrectClosed"))
+    End Sub
+
     Shared Function OpenEditor() As DVX.PluginEditor
         CodecTests.Click(AddressOf CodecTests.MainMenu, Res("Plugin Editor"))
         Return DVXApp.WaitForForm(Of DVX.PluginEditor)()
     End Function
 
+    ''' <summary>
+    ''' Closes the editor; the question about unsaved text gets No.
+    ''' </summary>
     Shared Sub CloseEditor(ByVal editor As DVX.PluginEditor)
-        editor.Invoke(New MethodInvoker(AddressOf editor.Close))
-        DVXApp.WaitFor(Function() CBool(DVXApp.UI(Function() Not Application.OpenForms.OfType(Of DVX.PluginEditor).Any)))
+        editor.BeginInvoke(New MethodInvoker(AddressOf editor.Close))
+        DVXApp.WaitFor(Function()
+                           For Each box In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
+                               box.Invoke(Sub() box.Controls.OfType(Of Button).First(Function(b) b.Text = "No").PerformClick())
+                           Next
+                           Return Not CBool(DVXApp.UI(Function() Application.OpenForms.OfType(Of DVX.PluginEditor).Any))
+                       End Function)
     End Sub
 
     ''' <summary>
-    ''' File > Compile, into the file the dialog offers, which must be dll.
+    ''' File > Compile, into dll (entered in the file dialog).
     ''' </summary>
     Shared Sub Compile(ByVal editor As DVX.PluginEditor, ByVal dll As String)
         editor.BeginInvoke(New MethodInvoker(AddressOf editor.miCompile.PerformClick))
@@ -133,8 +217,8 @@ Public Class PluginTests
                               package.SetPath(IO.Path.GetDirectoryName(source) & "/" & package.Filename)
                           End If
                       Next
-                      g.Main.tbSource.Text = source
                   End Sub)
+        g.Main.BeginInvoke(New MethodInvoker(Sub() g.Main.tbSource.Text = source))
         DVXApp.WaitFor(Function() CBool(DVXApp.UI(Function() p.SourceFrames > 0 AndAlso Not Application.OpenForms.OfType(Of DVX.WaitForm).Any)), 60)
         Return source
     End Function

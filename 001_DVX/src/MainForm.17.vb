@@ -7,6 +7,6 @@ Partial Public Class MainForm
     <Name("Plugin Editor")> _
     Public Sub OpenPluginEditor()
         Dim f As New PluginEditor
-        f.ShowDialog()
+        f.Show()
     End Sub
 End Class
