@@ -187,4 +187,29 @@ Public Class DVXApp
         Return id.Split(ControlChars.Lf)(0)
     End Function
 
+    ''' <summary>
+    ''' Clicks a main-menu item by its texts, e.g. "Help", "Changelog...", without waiting for it
+    ''' (it may open a modal window).
+    ''' </summary>
+    Public Shared Function ClickMenu(ByVal ParamArray texts As String()) As IAsyncResult
+        Return DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(Sub()
+                                                                Dim items As Menu = DVX.OOP.g.Main.Menu
+                                                                For Each t As String In texts
+                                                                    items = items.MenuItems.Cast(Of MenuItem).First(Function(i) i.Text.Replace("&", "").Split(ControlChars.Tab)(0) = t)
+                                                                Next
+                                                                DirectCast(items, MenuItem).PerformClick()
+                                                            End Sub))
+    End Function
+
+    ''' <summary>
+    ''' Puts tests/xdg-open first on PATH; it records what DVX asks the desktop to open.
+    ''' Gives the file it records into.
+    ''' </summary>
+    Public Shared Function RecordOpened() As String
+        Dim log As String = IO.Path.GetTempFileName
+        Environment.SetEnvironmentVariable("DVX_OPENED", log)
+        Environment.SetEnvironmentVariable("PATH", BinDir & "stubs:" & Environment.GetEnvironmentVariable("PATH"))
+        Return log
+    End Function
+
 End Class

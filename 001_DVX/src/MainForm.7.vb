@@ -70,4 +70,44 @@ Partial Public Class MainForm
         Close()
     End Sub
 
+    <VBLib.GridSpace.Name("Translation Editor")> _
+    Public Sub OpenTranslationEditor()
+        Dim f As New TranslationEditor
+        f.ShowDialog()
+    End Sub
+
+    <VBLib.GridSpace.Name("Help")> _
+    Public Sub OpenHelp(<VBLib.GridSpace.Name("Page")> ByVal page As String)
+        g.ShowHelp(page)
+    End Sub
+
+    ''' <summary>
+    ''' Starts a command line, a folder, a link or a document after solving its macros.
+    ''' </summary>
+    <VBLib.GridSpace.Name("Execute")> _
+    Public Sub Execute(<VBLib.GridSpace.Name("Command Line")> ByVal commandline As String)
+        ProcessHelp.Start(g.SolveMacros(commandline))
+    End Sub
+
+    ''' <summary>
+    ''' Shows a text embedded in DVX, e.g. DVX.Changelog.txt, in InfoForm.
+    ''' </summary>
+    <VBLib.GridSpace.Name("Info Dialog")> _
+    Public Sub OpenInfoDialog(<VBLib.GridSpace.Name("Resource")> ByVal resource As String, _
+                              <VBLib.GridSpace.Name("Title")> ByVal title As String)
+        Dim f As New InfoForm
+        Dim sr As New IO.StreamReader(Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(resource))
+        f.tb.Text = StringHelp.FixBreak(g.SolveMacros(sr.ReadToEnd))
+        sr.Close()
+        f.Text = g.SolveTranslateMacro(title)
+        f.ShowDialog()
+    End Sub
+
+    <VBLib.GridSpace.Name("Support Dialog")> _
+    Public Sub OpenSupportForm(<VBLib.GridSpace.Name("Topic")> ByVal topic As String)
+        Dim f As New SupportForm
+        f.cb.Text = g.SolveTranslateMacro(topic)
+        f.ShowDialog()
+    End Sub
+
 End Class

@@ -1,0 +1,102 @@
+Imports DVX.OOP
+
+Public Class HelpTests
+
+    <Fact()> Public Sub TranslationEditorSavesEnglishAndASecondLanguage()
+        Dim english As String = DVXApp.BinDir & "Languages/English.txt"
+        Dim testish As String = DVXApp.BinDir & "Languages/Testish.txt"
+        Dim kept As String = IO.File.ReadAllText(english)
+        Try
+            DVXApp.Run(GetType(HelpTests), NameOf(EditEnglishBody))
+            Assert.Contains("ResOK = Changed in English", IO.File.ReadAllText(english))
+            DVXApp.Run(GetType(HelpTests), NameOf(EditTestishBody))
+            Assert.Contains("Source File = Quelle", IO.File.ReadAllText(testish))
+            DVXApp.Run(GetType(HelpTests), NameOf(StartInTestishBody))
+        Finally
+            IO.File.WriteAllText(english, kept)
+            IO.File.Delete(testish)
+        End Try
+    End Sub
+
+    Private Shared Sub Edit(ByVal key As String, ByVal english As String, ByVal translation As String)
+        DVXApp.ClickMenu("Extras", "Translation Editor...")
+        Dim f As DVX.TranslationEditor = DVXApp.WaitForForm(Of DVX.TranslationEditor)()
+        f.Invoke(Sub()
+                     f.tbKey.Text = key
+                     f.tbEnglish.Text = english
+                     f.tbTranslation.Text = translation
+                     f.bSet.PerformClick()
+                     f.bOK.PerformClick()
+                 End Sub)
+    End Sub
+
+    Public Shared Sub EditEnglishBody()
+        DVXApp.Start()
+        Edit("ResOK", "Changed in English", "")
+    End Sub
+
+    Public Shared Sub EditTestishBody()
+        DVXApp.Start("Testish")
+        Edit("Source File", "", "Quelle")
+    End Sub
+
+    Public Shared Sub StartInTestishBody()
+        DVXApp.StartAgain()
+        Assert.Equal("Quelle:", DVXApp.UI(Function() DVXApp.Ctl(Of Label)(g.Main, "lSource").Text))
+    End Sub
+
+    <Fact()> Public Sub ChangelogAndInfoShowTheirTexts()
+        DVXApp.Run(GetType(HelpTests), NameOf(ChangelogBody))
+    End Sub
+
+    Public Shared Sub ChangelogBody()
+        DVXApp.Start()
+        For Each item As String() In New String()() {New String() {"Changelog...", "Changelog", "2026-12-15"}, _
+                                                     New String() {"Info...", "Info", "DVX " & Application.ProductVersion}}
+            DVXApp.ClickMenu("Help", item(0))
+            Dim f As DVX.InfoForm = DVXApp.WaitForForm(Of DVX.InfoForm)()
+            f.Invoke(Sub()
+                         Assert.Equal(item(1), f.Text)
+                         Assert.Contains(item(2), DVXApp.Ctl(Of TextBox)(f, "tb").Text)
+                         f.Close()
+                     End Sub)
+            DVXApp.WaitFor(Function() Not f.Visible)
+        Next
+    End Sub
+
+    <Fact()> Public Sub SupportTopicsAndFoldersReachTheOpener()
+        DVXApp.Run(GetType(HelpTests), NameOf(SupportBody))
+    End Sub
+
+    Public Shared Sub SupportBody()
+        Dim opened As String = DVXApp.RecordOpened()
+        DVXApp.Start()
+        DVXApp.ClickMenu("Support", "Donate")
+        Dim f As DVX.SupportForm = DVXApp.WaitForForm(Of DVX.SupportForm)()
+        f.Invoke(Sub()
+                     Dim rtb As RichTextBox = DVXApp.Ctl(Of RichTextBox)(f, "rtb")
+                     Assert.Equal(Res("ResSupportDonate"), rtb.Text)
+                     f.GetType.GetMethod("rtb_LinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                         .Invoke(f, New Object() {rtb, New LinkClickedEventArgs("http://www.videotools.example/dvx")})
+                     f.Close()
+                 End Sub)
+        DVXApp.UI(Sub() p.Source = "/tmp/dvx-source/movie.vob")
+        DVXApp.ClickMenu("Extras", "Directories", "Source File Directory")
+        DVXApp.WaitFor(Function() IO.File.ReadAllText(opened).Contains("/tmp/dvx-source/"))
+        Assert.Contains("http://www.videotools.example/dvx" & vbLf, IO.File.ReadAllText(opened))
+    End Sub
+
+    <Fact()> Public Sub HelpContentFindsTheEnglishHelpFile()
+        DVXApp.Run(GetType(HelpTests), NameOf(HelpBody))
+    End Sub
+
+    Public Shared Sub HelpBody()
+        DVXApp.Start()
+        Dim chm As String = Paths.SettingsDir.Path & "DVX Help English.chm"
+        IO.File.WriteAllText(chm, "")
+        DVXApp.UI(Sub() Paths.GetPackage("DVX Help").SetPath(chm))
+        DVXApp.ClickMenu("Help", "Content...").AsyncWaitHandle.WaitOne()
+        Assert.Equal(chm, DVXApp.UI(Function() Paths.GetPath("DVX Help")))
+    End Sub
+
+End Class
