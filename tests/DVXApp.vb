@@ -208,11 +208,15 @@ Public Class DVXApp
     ''' </summary>
     Public Shared Function ClickMenu(ByVal ParamArray texts As String()) As IAsyncResult
         Return DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(Sub()
-                                                                Dim items As Menu = DVX.OOP.g.Main.Menu
-                                                                For Each t As String In texts
-                                                                    items = items.MenuItems.Cast(Of MenuItem).First(Function(i) i.Text.Replace("&", "").Split(ControlChars.Tab)(0) = t)
-                                                                Next
-                                                                DirectCast(items, MenuItem).PerformClick()
+                                                                Try
+                                                                    Dim items As Menu = DVX.OOP.g.Main.Menu
+                                                                    For Each t As String In texts
+                                                                        items = items.MenuItems.Cast(Of MenuItem).First(Function(i) i.Text.Replace("&", "").Split(ControlChars.Tab)(0) = t)
+                                                                    Next
+                                                                    DirectCast(items, MenuItem).PerformClick()
+                                                                Catch ex As Exception
+                                                                    _Failure = ex
+                                                                End Try
                                                             End Sub))
     End Function
 
