@@ -128,7 +128,7 @@ Public Class OptionsChapters
         ' width 312, the columns are 58 and 194.
         If dgChapters.TableStyles.Count > 0 Then
             dgChapters.TableStyles(0).GridColumnStyles(0).Width = dgChapters.Width \ 4 - 20
-            dgChapters.TableStyles(0).GridColumnStyles(1).Width = dgChapters.Width \ 4 * 3 - 40
+            dgChapters.TableStyles(0).GridColumnStyles(1).Width = (dgChapters.Width \ 4) * 3 - 40
         End If
     End Sub
 End Class

@@ -39,16 +39,25 @@
 	End Sub
 
 	Private Sub bDVD2AVI_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bDVD2AVI.Click
-		Dim form As New CommandlineEditor(OOP.p.DVD2AVICommandlineDefinition)
+		Dim form As New CommandlineEditor(_DVD2AVI)
 		form.Text = "DVD2AVI"
 		form.ClientSize = New Size(320, 237)
 		form.ShowDialog()
 	End Sub
 
 	Private Sub bDGIndex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bDGIndex.Click
-		Dim form As New CommandlineEditor(OOP.p.DGIndexCommandlineDefinition)
+		Dim form As New CommandlineEditor(_DGIndex)
 		form.Text = "DGIndex"
 		form.ClientSize = New Size(320, 237)
 		form.ShowDialog()
+	End Sub
+
+	' The editors work on copies, so only the dialog's OK changes the project, as on the Codec page.
+	Private _DVD2AVI As CommandlineDefinition = ObjectHelp.GetClone(OOP.p.DVD2AVICommandlineDefinition)
+	Private _DGIndex As CommandlineDefinition = ObjectHelp.GetClone(OOP.p.DGIndexCommandlineDefinition)
+
+	Private Sub Demux_OK() Handles Me.OK
+		OOP.p.DVD2AVICommandlineDefinition = _DVD2AVI
+		OOP.p.DGIndexCommandlineDefinition = _DGIndex
 	End Sub
 End Class

@@ -75,6 +75,9 @@ Public Class ProcessHelp
 					p.StartInfo.Arguments = """" & commandline.Trim(""""c) & """"
 					p.StartInfo.FileName = If(commandline.ToLower.TrimEnd(""""c).EndsWith(".bat"), "cmd", "xdg-open")
 					p.StartInfo.UseShellExecute = False
+					' Both come from PATH, so their own folder is no working directory: a .bat runs
+					' in its folder, as on Windows, anything else where DVX runs.
+					If directory = "" Then directory = If(p.StartInfo.FileName = "cmd", Filepath.GetDir(commandline.Trim(""""c)), CurDir())
 				End If
 			End If
 
