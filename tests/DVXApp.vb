@@ -75,7 +75,11 @@ Public Class DVXApp
     Public Shared Sub Quit()
         If _Thread Is Nothing OrElse Not _Thread.IsAlive Then Exit Sub
         Try
-            DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
+            ' Without the question to save a changed project, which would keep the window open.
+            DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(Sub()
+                                                             DVX.OOP.OldProfile = DVX.OOP.p
+                                                             Application.Exit()
+                                                         End Sub))
         Catch
         End Try
         _Thread.Join(10000)
@@ -112,7 +116,15 @@ Public Class DVXApp
                     f = CType(UI(Function() Application.OpenForms.OfType(Of T).FirstOrDefault), T)
                     Return f IsNot Nothing AndAlso f.Visible
                 End Function)
-        f.Invoke(Sub() act(f))
+        ' A failing act closes the window, or its modal loop would keep the test from ending.
+        f.Invoke(Sub()
+                     Try
+                         act(f)
+                     Catch
+                         f.Close()
+                         Throw
+                     End Try
+                 End Sub)
         Return r
     End Function
 
