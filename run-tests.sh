@@ -8,6 +8,8 @@ T=$(mktemp -d)
 mkdir -p "$T/cfg" "$T/home"
 cp -r /etc/mono "$T/cfg/"
 export LANG=C.UTF-8 MONO_IOMAP=all MONO_CFG_DIR="$T/cfg" HOME="$T/home"
+# The command interpreter stand-in, and the tests' desktop opener that only records requests.
+export PATH="$PWD/stubs/bin:$PWD/tests/stubs:$PATH"
 set +e
 xvfb-run -a -s "-screen 0 1280x1024x24" sh -c "openbox >/dev/null 2>&1 & sleep 1; mono '$RUNNER' tests/bin/Debug/net48/DVX.Tests.dll -noshadow -parallel none -xml '$T/results.xml'; echo \$? > '$T/rc'"
 rc=$(cat "$T/rc" 2>/dev/null || echo 1)

@@ -75,7 +75,11 @@ Public Class DVXApp
     Public Shared Sub Quit()
         If _Thread Is Nothing OrElse Not _Thread.IsAlive Then Exit Sub
         Try
-            DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
+            ' A changed project would ask to be saved and keep the program open.
+            DVX.OOP.g.Main.BeginInvoke(Sub()
+                                           DVX.OOP.OldProfile = DirectCast(ObjectHelp.GetClone(DVX.OOP.p), DVX.DVXProject)
+                                           Application.Exit()
+                                       End Sub)
         Catch
         End Try
         _Thread.Join(10000)

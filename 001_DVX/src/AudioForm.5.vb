@@ -10,9 +10,10 @@ Partial Public Class AudioForm
 
         TheControlTranslationProvider.Translate()
 
-        tbSkew.Text = "0"
         mTrack = track
         mp = audioProfile
+        ' After mp is set: the text change writes mp.Skew.
+        tbSkew.Text = "0"
         Text = title
 
         lbBeSweet.Items.Add(pCore)

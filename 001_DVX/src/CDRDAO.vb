@@ -14,12 +14,9 @@ Public Class CDRDAO
 
             StringHelp.ToFile(scanbusFile, args)
 
-            Dim p As New Process
-            p.StartInfo.FileName = scanbusFile
-            p.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-            p.Start()
-            ' The log is read only after the batch has finished.
-            p.WaitForExit()
+            ' The log is read only after the batch has finished. Off Windows ProcessHelp hands the
+            ' batch file to the command interpreter.
+            ProcessHelp.Start(scanbusFile, True, ProcessPriorityClass.Normal, ProcessWindowStyle.Hidden)
 
             Dim content = StringHelp.FromFile(logFile)
             Dim drive As String

@@ -155,28 +155,34 @@ Public Module OOP
             start = Now
             g.Main.HideWindows()
             ProcessHelp.Start(GetBSArgs(p.Audio0), True, s.ProcessPriority)
-            ' Must follow the encoder run: GetBSArgs above still needs the original input path.
-            p.Audio0.File = GetTargetFile(p.Audio0.File, p.Audio0.BS)
-
-            ' When the target length differs from the source, the measured bitrate is based on the
-            ' source length.
-            If p.TargetSeconds <> p.SourceSeconds Then
-                p.Audio0.Bitrate = FileHelp.GetBitrate(p.Audio0.File, p.SourceSeconds)
+            ' A run that wrote nothing (the converter rejected the command line) leaves the track as
+            ' it was.
+            If Not File.Exists(GetTargetFile(p.Audio0.File, p.Audio0.BS)) Then
+                Log.Line("Output not found: " + GetTargetFile(p.Audio0.File, p.Audio0.BS))
             Else
-                p.Audio0.Bitrate = FileHelp.GetBitrate(p.Audio0.File, p.TargetSeconds)
-            End If
+                ' Must follow the encoder run: GetBSArgs above still needs the original input path.
+                p.Audio0.File = GetTargetFile(p.Audio0.File, p.Audio0.BS)
 
-            If p.CalcBitrate Then
-                ' Runs after the track's bitrate is updated, so the video bitrate accounts for the
-                ' new audio size.
-                p.Bitrate = CInt(Calc.GetBitrate() - Calc.GetAudioBitrate())
-            End If
+                ' When the target length differs from the source, the measured bitrate is based on the
+                ' source length.
+                If p.TargetSeconds <> p.SourceSeconds Then
+                    p.Audio0.Bitrate = FileHelp.GetBitrate(p.Audio0.File, p.SourceSeconds)
+                Else
+                    p.Audio0.Bitrate = FileHelp.GetBitrate(p.Audio0.File, p.TargetSeconds)
+                End If
 
-            Log.Header("Statistic first track")
-            Log.Time(start, CInt(p.TargetSeconds * Target.GetRate()))
-            Log.Line("Size: " + Math.Round(FileHelp.GetKBytes(p.Audio0.File) / 1024, 1).ToString() + " MB")
-            Log.Line("Bitrate: " + p.Audio0.Bitrate.ToString() + " KBit/s")
-            Log.Line("Video Bitrate: " + offset.ToString() + " -> " + p.Bitrate.ToString())
+                If p.CalcBitrate Then
+                    ' Runs after the track's bitrate is updated, so the video bitrate accounts for the
+                    ' new audio size.
+                    p.Bitrate = CInt(Calc.GetBitrate() - Calc.GetAudioBitrate())
+                End If
+
+                Log.Header("Statistic first track")
+                Log.Time(start, CInt(p.TargetSeconds * Target.GetRate()))
+                Log.Line("Size: " + Math.Round(FileHelp.GetKBytes(p.Audio0.File) / 1024, 1).ToString() + " MB")
+                Log.Line("Bitrate: " + p.Audio0.Bitrate.ToString() + " KBit/s")
+                Log.Line("Video Bitrate: " + offset.ToString() + " -> " + p.Bitrate.ToString())
+            End If
         ElseIf p.Audio0.File <> "" Then
             Log.Header("First audio file")
             Log.Line("Size: " + Math.Round(FileHelp.GetBytes(p.Audio0.File) / 1024 / 1024, 1).ToString() + " MB")
@@ -191,23 +197,29 @@ Public Module OOP
             start = Now
             g.Main.HideWindows()
             ProcessHelp.Start(GetBSArgs(p.Audio1), True, s.ProcessPriority)
-            p.Audio1.File = GetTargetFile(p.Audio1.File, p.Audio1.BS)
-
-            If p.TargetSeconds <> p.SourceSeconds Then
-                p.Audio1.Bitrate = FileHelp.GetBitrate(p.Audio1.File, p.SourceSeconds)
+            ' A run that wrote nothing (the converter rejected the command line) leaves the track as
+            ' it was.
+            If Not File.Exists(GetTargetFile(p.Audio1.File, p.Audio1.BS)) Then
+                Log.Line("Output not found: " + GetTargetFile(p.Audio1.File, p.Audio1.BS))
             Else
-                p.Audio1.Bitrate = FileHelp.GetBitrate(p.Audio1.File, p.TargetSeconds)
-            End If
+                p.Audio1.File = GetTargetFile(p.Audio1.File, p.Audio1.BS)
 
-            If p.CalcBitrate Then
-                p.Bitrate = CInt(Calc.GetBitrate() - Calc.GetAudioBitrate())
-            End If
+                If p.TargetSeconds <> p.SourceSeconds Then
+                    p.Audio1.Bitrate = FileHelp.GetBitrate(p.Audio1.File, p.SourceSeconds)
+                Else
+                    p.Audio1.Bitrate = FileHelp.GetBitrate(p.Audio1.File, p.TargetSeconds)
+                End If
 
-            Log.Header("Statistic second track")
-            Log.Time(start, CInt(p.TargetSeconds * Target.GetRate()))
-            Log.Line("Size: " + Math.Round(FileHelp.GetKBytes(p.Audio1.File) / 1024, 1).ToString() + " MB")
-            Log.Line("Bitrate: " + p.Audio1.Bitrate.ToString() + " KBit/s")
-            Log.Line("Video Bitrate: " + offset.ToString() + " -> " + p.Bitrate.ToString())
+                If p.CalcBitrate Then
+                    p.Bitrate = CInt(Calc.GetBitrate() - Calc.GetAudioBitrate())
+                End If
+
+                Log.Header("Statistic second track")
+                Log.Time(start, CInt(p.TargetSeconds * Target.GetRate()))
+                Log.Line("Size: " + Math.Round(FileHelp.GetKBytes(p.Audio1.File) / 1024, 1).ToString() + " MB")
+                Log.Line("Bitrate: " + p.Audio1.Bitrate.ToString() + " KBit/s")
+                Log.Line("Video Bitrate: " + offset.ToString() + " -> " + p.Bitrate.ToString())
+            End If
         ElseIf p.Audio1.File <> "" Then
             Log.Header("Second audio file")
             Log.Line("Size: " + Math.Round(FileHelp.GetBytes(p.Audio1.File) / 1024 / 1024, 1).ToString() + " MB")

@@ -75,6 +75,9 @@ Public Class ProcessHelp
 					p.StartInfo.Arguments = """" & commandline.Trim(""""c) & """"
 					p.StartInfo.FileName = If(commandline.ToLower.TrimEnd(""""c).EndsWith(".bat"), "cmd", "xdg-open")
 					p.StartInfo.UseShellExecute = False
+					' They start in the file's folder, or in the current one for what has none (a link).
+					Dim fileDir = Filepath.GetDir(commandline.Trim(""""c))
+					If directory = "" Then directory = If(IO.Directory.Exists(fileDir), fileDir, CurDir())
 				End If
 			End If
 

@@ -1,0 +1,252 @@
+Imports System.Diagnostics
+Imports System.Reflection
+Imports DVX
+Imports DVX.OOP
+
+''' <summary>
+''' Audio: AudioForm options and profiles, converting the tracks now, decoding, the batch text.
+''' The tracks are a WAV and an AC3 file made by ffmpeg, beside a 4 s AVI that stands for the
+''' source (p.Source, its script and length, as loading a source sets them).
+''' </summary>
+Public Class AudioTests
+
+    Const Seconds As Integer = 4
+    Shared Dir As String
+
+    ''' <summary>
+    ''' DVX started with BeSweet's stand-in found, a 4 s source and the two tracks chosen.
+    ''' </summary>
+    Shared Sub StartWithTracks(ByVal wav As String, ByVal ac3 As String)
+        Dir = IO.Path.Combine(IO.Path.GetTempPath, "dvx-audio-" & Guid.NewGuid.ToString("N")) & "/"
+        IO.Directory.CreateDirectory(Dir)
+        FFmpeg("-f lavfi -i anoisesrc=d=4:c=pink:r=44100:a=0.3 -ac 2 """ & Dir & "a.wav""")
+        FFmpeg("-f lavfi -i anoisesrc=d=4:c=pink:r=48000:a=0.3 -ac 2 -c:a ac3 -b:a 192k """ & Dir & "b.ac3""")
+        FFmpeg("-f lavfi -i testsrc=d=4:s=64x48:r=25 -c:v mpeg4 """ & Dir & "v.avi""")
+        DVXApp.Start()
+        Dim repo = IO.Path.GetFullPath(DVXApp.BinDir & "../../../../")
+        DVXApp.UI(Sub()
+                      Paths.GetPackage("BeSweet").SetPath(repo & "stubs/programs/BeSweet.exe")
+                      p.Source = Dir & "v.avi"
+                      p.Name = "v"
+                      p.AVS = "#Source" & vbCrLf & "AVISource(""" & Dir & "v.avi"")" & vbCrLf & "#End Source"
+                      p.SourceSeconds = Seconds
+                      g.Main.tbAudioFile0.Text = If(wav = "", "", Dir & wav)
+                      g.Main.tbAudioFile1.Text = If(ac3 = "", "", Dir & ac3)
+                  End Sub)
+    End Sub
+
+    Shared Sub FFmpeg(ByVal args As String)
+        Dim pr = Process.Start(New ProcessStartInfo("ffmpeg", "-v error -y " & args) With {.UseShellExecute = False})
+        pr.WaitForExit()
+        Assert.Equal(0, pr.ExitCode)
+    End Sub
+
+    ''' <summary>
+    ''' Opens "Advanced..." of a track, runs act on the dialog and waits until it is closed.
+    ''' </summary>
+    Shared Sub Advanced(ByVal track As Integer, ByVal act As Action(Of AudioForm))
+        Dim b As Button = If(track = 0, g.Main.bConfigAudio0, g.Main.bConfigAudio1)
+        Dim r = DVXApp.Dialog(Of AudioForm)(Sub() b.PerformClick(), act)
+        DVXApp.WaitFor(Function() r.IsCompleted)
+    End Sub
+
+    ''' <summary>
+    ''' A control of a form that DVX declares Friend.
+    ''' </summary>
+    Shared Function C(Of T)(ByVal form As Form, ByVal name As String) As T
+        Return CType(form.GetType.GetProperty(name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(form), T)
+    End Function
+
+    Shared Sub LoadProfile(ByVal f As AudioForm, ByVal name As String)
+        Dim lb = C(Of ListBox)(f, "lbProfiles")
+        lb.SelectedIndex = lb.FindStringExact(name)
+        f.bLoad.PerformClick()
+    End Sub
+
+    <Fact()> Public Sub RunConvertsBothTracksWithTheirProfiles()
+        DVXApp.Run(GetType(AudioTests), NameOf(RunConvertsBody))
+    End Sub
+
+    Public Shared Sub RunConvertsBody()
+        StartWithTracks("a.wav", "b.ac3")
+        Advanced(1, Sub(f)
+                        LoadProfile(f, "Ogg Vorbis 90 KBit/s")
+                        f.bOK.PerformClick()
+                    End Sub)
+        Dim form As AudioForm = Nothing
+        Dim r = DVXApp.Dialog(Of AudioForm)(Sub() g.Main.bConfigAudio0.PerformClick(),
+                                            Sub(f)
+                                                form = f
+                                                LoadProfile(f, "MP3 CBR 160 KBit/s")
+                                                f.bRun.PerformClick()
+                                            End Sub)
+        ' The run is over when the log, kept with no log window open, has the second track's
+        ' statistics (written after its file and bitrate are set).
+        DVXApp.WaitFor(Function()
+                           Log.Save()
+                           Return IO.File.ReadAllText(Dir & "v_DVX.log").Contains("Statistic second track")
+                       End Function)
+        form.Invoke(Sub() form.bOK.PerformClick())
+        DVXApp.WaitFor(Function() r.IsCompleted)
+
+        DVXApp.UI(Sub()
+                      Assert.Equal(Dir & "a.mp3", p.Audio0.File)
+                      Assert.Equal(Dir & "b.ogg", p.Audio1.File)
+                      Assert.InRange(p.Audio0.Bitrate, 150, 175)
+                      Assert.InRange(p.Audio1.Bitrate, 60, 120)
+                      Assert.True(IO.File.Exists(Dir & "a_BeSweet.log"))
+                      Assert.Equal(Dir & "a.mp3", g.Main.tbAudioFile0.Text)
+                      Assert.Equal(Dir & "b.ogg", g.Main.tbAudioFile1.Text)
+                      Assert.Equal(CInt(p.Audio0.Bitrate + p.Audio1.Bitrate).ToString, g.Calculator.lblAudio.Text)
+                  End Sub)
+    End Sub
+
+    <Fact()> Public Sub RejectedCommandLineLeavesTheTrack()
+        DVXApp.Run(GetType(AudioTests), NameOf(RejectedBody))
+    End Sub
+
+    ''' <summary>
+    ''' The first track's file is gone, so BeSweet rejects its command line; the second still runs.
+    ''' </summary>
+    Public Shared Sub RejectedBody()
+        StartWithTracks("gone.wav", "b.ac3")
+        Advanced(1, Sub(f)
+                        LoadProfile(f, "Ogg Vorbis 90 KBit/s")
+                        f.bOK.PerformClick()
+                    End Sub)
+        Advanced(0, Sub(f)
+                        LoadProfile(f, "MP3 CBR 160 KBit/s")
+                        f.bRun.PerformClick()
+                        f.bOK.PerformClick()
+                    End Sub)
+        DVXApp.WaitFor(Function() p.Audio1.File.EndsWith(".ogg") AndAlso p.Audio1.Bitrate <> 90)
+        DVXApp.UI(Sub()
+                      Assert.Equal(Dir & "gone.wav", p.Audio0.File)
+                      Assert.Equal(160.0, p.Audio0.Bitrate)
+                      Assert.False(IO.File.Exists(Dir & "gone.mp3"))
+                      Assert.Contains("input file not found", IO.File.ReadAllText(Dir & "gone_BeSweet.log"))
+                  End Sub)
+    End Sub
+
+    <Fact()> Public Sub OptionsCommandLineMacrosPlayAndLink()
+        DVXApp.Run(GetType(AudioTests), NameOf(OptionsBody))
+    End Sub
+
+    Public Shared Sub OptionsBody()
+        StartWithTracks("a.wav", "")
+        Dim opened = Dir & "xdg-open.log"
+        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", opened)
+        Dim form As AudioForm = Nothing
+        Dim r = DVXApp.Dialog(Of AudioForm)(Sub() g.Main.bConfigAudio0.PerformClick(),
+                                            Sub(f)
+                                                form = f
+                                                LoadProfile(f, "Disabled")
+                                                ' An option rebuilds the command line and the script ...
+                                                f.cbOGG.SelectedItem = "0.300"
+                                                Assert.Contains("-output ""%output%.ogg""", f.tbBS.Text)
+                                                Assert.Contains("-ogg( -q 0.300 )", f.tbBS.Text)
+                                                Assert.Contains("0x00000204", f.tbVD.Text)
+                                                Assert.Equal("104", f.tbBitrate.Text)
+                                                ' ... and typing in the command line sets the options.
+                                                f.tbBS.Text = f.tbBS.Text.Replace("-q 0.300", "-q 0.100").Replace(""" )", """ -2ch )")
+                                                Assert.Equal("0.100", f.cbOGG.Text)
+                                                Assert.True(f.cbx2ch.Checked)
+                                                C(Of TextBox)(f, "tbBatch").Text = "echo "
+                                            End Sub)
+        ' Each macro button inserts the chosen macro at the caret of its box.
+        ' (Batch first: a batch edit rebuilds the command line and the script from the options.)
+        For Each name In {"bBatchMacro", "bMacroBS", "bMacroVD"}
+            Dim button = C(Of Button)(form, name)
+            Dim box = C(Of TextBox)(form, If(name = "bBatchMacro", "tbBatch", "tb" & name.Substring(6)))
+            DVXApp.Dialog(Of MacrosForm)(Sub()
+                                             box.SelectionStart = box.TextLength
+                                             button.PerformClick()
+                                         End Sub,
+                                         Sub(m)
+                                             C(Of ListBox)(m, "lbMacros").SelectedItem = "%audio_file1%"
+                                             C(Of Button)(m, "bInsert").PerformClick()
+                                         End Sub)
+            DVXApp.WaitFor(Function() CBool(DVXApp.UI(Function() Not Application.OpenForms.OfType(Of MacrosForm).Any)))
+        Next
+        form.Invoke(Sub()
+                        Assert.Contains("%audio_file1%", form.tbBS.Text)
+                        Assert.Contains("%audio_file1%", form.tbVD.Text)
+                        Assert.Equal("echo %audio_file1%", C(Of TextBox)(form, "tbBatch").Text)
+                        form.bOpen.PerformClick()
+                        GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form.ll_BeSweet, {New LinkLabelLinkClickedEventArgs(Nothing)})
+                        form.bOK.PerformClick()
+                    End Sub)
+        DVXApp.WaitFor(Function() r.IsCompleted)
+        DVXApp.WaitFor(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Length = 2)
+        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", Nothing)
+        Assert.Contains(Dir & "a.wav", IO.File.ReadAllLines(opened))
+        Assert.Contains("http://dspguru.doom9.net", IO.File.ReadAllLines(opened))
+        DVXApp.UI(Sub()
+                      Assert.Contains("-2ch ) -ogg( -q 0.100 )", p.Audio0.BS)
+                      Assert.Contains("%audio_file1%", p.Audio0.BS)
+                      Assert.Equal("echo %audio_file1%", p.Audio0.Batch)
+                      Assert.Equal(Res("Customized"), g.Main.cbAudioProfiles0.Text)
+                  End Sub)
+    End Sub
+
+    <Fact()> Public Sub ProfilesSavedDeletedAndOrderedPersist()
+        DVXApp.Run(GetType(AudioTests), NameOf(ProfilesBody))
+        DVXApp.Run(GetType(AudioTests), NameOf(ProfilesAfterRestartBody))
+    End Sub
+
+    Public Shared Sub ProfilesBody()
+        DVXApp.Start()
+        Advanced(0, Sub(f)
+                        LoadProfile(f, "MP3 VBR 128 KBit/s")
+                        f.tbProfile.Text = "My MP3"
+                        f.bSave.PerformClick()
+                        Dim lb = C(Of ListBox)(f, "lbProfiles")
+                        lb.SelectedIndex = lb.FindStringExact("My MP3")
+                        C(Of Button)(f, "bUp").PerformClick()
+                        lb.SelectedIndex = lb.FindStringExact("Mux OGG")
+                        f.bDelete.PerformClick()
+                        f.bCancel.PerformClick()
+                    End Sub)
+        DVXApp.UI(Sub() g.Main.Close())
+        DVXApp.WaitFor(Function() g.Main.IsDisposed)
+    End Sub
+
+    Public Shared Sub ProfilesAfterRestartBody()
+        DVXApp.StartAgain()
+        DVXApp.UI(Sub()
+                      Dim names = s.AudioProfiles.ToArray.Select(Function(i) i.ToString).ToArray
+                      Assert.Equal("My MP3", names(names.Length - 2))
+                      Assert.DoesNotContain("Mux OGG", names)
+                      Dim profile = DirectCast(s.AudioProfiles(names.Length - 2), AudioSettings)
+                      Assert.Contains("--alt-preset %bitrate%", profile.BS)
+                      Assert.Equal(128.0, profile.Bitrate)
+                  End Sub)
+    End Sub
+
+    <Fact()> Public Sub DecodeMakesWavAndBatchTextRuns()
+        DVXApp.Run(GetType(AudioTests), NameOf(DecodeBody))
+    End Sub
+
+    ''' <summary>
+    ''' MPEG audio found while preparing a source becomes WAV (Decode); the track's batch text runs
+    ''' before its encode (ProcessBatch, as Encode calls it) with the macros solved.
+    ''' </summary>
+    Public Shared Sub DecodeBody()
+        StartWithTracks("", "")
+        FFmpeg("-f lavfi -i sine=d=2:r=48000 -ac 2 -c:a mp2 """ & Dir & "c.mp2""")
+        Advanced(0, Sub(f)
+                        C(Of TextBox)(f, "tbBatch").Text = "echo %audio_file1%> """ & Dir & "batch.txt"""
+                        f.bOK.PerformClick()
+                    End Sub)
+        DVXApp.UI(Sub()
+                      p.DemuxDecode = True
+                      g.Main.tbAudioFile0.Text = Dir & "c.mp2"
+                      g.Main.Decode()
+                      Assert.Equal(Dir & "c.wav", p.Audio0.File)
+                      GetType(MainForm).GetMethod("ProcessBatch", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(g.Main, {p.Audio0.Batch, p.Audio0.File})
+                  End Sub)
+        Assert.Equal("RIFF", IO.File.ReadAllText(Dir & "c.wav").Substring(0, 4))
+        Assert.Equal(Dir & "c.wav", IO.File.ReadAllText(Dir & "batch.txt").Trim)
+    End Sub
+
+End Class
