@@ -153,7 +153,15 @@ Public Class DVXApp
     Public Shared Function Dialog(Of T As Form)(ByVal open As Action, ByVal act As Action(Of T)) As IAsyncResult
         Dim r As IAsyncResult = DVX.OOP.g.Main.BeginInvoke(open)
         Dim f As T = WaitForForm(Of T)()
-        f.Invoke(Sub() act(f))
+        ' A failing act closes the window, or its modal loop would keep the test from ending.
+        f.Invoke(Sub()
+                     Try
+                         act(f)
+                     Catch
+                         f.Close()
+                         Throw
+                     End Try
+                 End Sub)
         Return r
     End Function
 
