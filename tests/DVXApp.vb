@@ -229,13 +229,11 @@ Public Class DVXApp
     End Function
 
     ''' <summary>
-    ''' Puts tests/xdg-open first on PATH; it records what DVX asks the desktop to open.
-    ''' Gives the file it records into.
+    ''' Gives the file in which tests/stubs/xdg-open records what DVX asks the desktop to open.
     ''' </summary>
     Public Shared Function RecordOpened() As String
         Dim log As String = IO.Path.GetTempFileName
-        Environment.SetEnvironmentVariable("DVX_OPENED", log)
-        Environment.SetEnvironmentVariable("PATH", BinDir & "stubs:" & Environment.GetEnvironmentVariable("PATH"))
+        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", log)
         Return log
     End Function
 

@@ -82,7 +82,7 @@ Public Class HelpTests
                  End Sub)
         DVXApp.UI(Sub() p.Source = "/tmp/dvx-source/movie.vob")
         DVXApp.ClickMenu("Extras", "Directories", "Source File Directory")
-        DVXApp.WaitFor(Function() IO.File.ReadAllText(opened).Contains("/tmp/dvx-source/"))
+        DVXApp.WaitFor(Function() IO.File.ReadAllText(opened).Contains("/tmp/dvx-source" & vbLf))
         Assert.Contains("http://www.videotools.example/dvx" & vbLf, IO.File.ReadAllText(opened))
     End Sub
 
