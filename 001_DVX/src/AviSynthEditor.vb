@@ -1982,6 +1982,27 @@ Public Class AviSynthEditor : Inherits Form
     End Sub
 
     ''' <summary>
+    ''' Edits this window's menu; OK keeps it in the settings and builds it anew. The new items
+    ''' take over the shown script and the stay-on-top state.
+    ''' </summary>
+    <VBLib.GridSpace.Name("Open the menu editor")> Sub OpenMainMenuEditor()
+        Dim f As New DVXMenuEditor(s.MainMenuAviSynthEditor, GetType(AviSynthEditor), AddressOf g.GetAviSynthEditorMainMenu)
+
+        If f.ShowDialog() = DialogResult.OK Then
+            Dim credits As Boolean = miCreditsScript IsNot Nothing AndAlso miCreditsScript.Checked
+            s.MainMenuAviSynthEditor = f.TheGenericMenuItem
+            GenericMenuItems = DVXMenuEditor.Rebuild(MainMenu, GenericMenuItems, s.MainMenuAviSynthEditor, Me)
+            miCut = Nothing : miCopy = Nothing : miStayOnTop = Nothing : miCreditsScript = Nothing : miMovieScript = Nothing
+            UpdateMenu()
+            If miMovieScript IsNot Nothing Then miMovieScript.Checked = Not credits
+            If miCreditsScript IsNot Nothing Then miCreditsScript.Checked = credits
+            If miStayOnTop IsNot Nothing Then miStayOnTop.Checked = s.AviSynthStayOnTop
+        End If
+
+        f.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' The word at the caret is tried first, then a whole selected call. Without either, the
     ''' general editor help opens.
     ''' </summary>

@@ -33,6 +33,18 @@ Public Class DVXMenuEditor
   End Sub
 
   ''' <summary>
+  ''' Builds the edited menu on the form anew. The old items' shortcut handlers are taken off the
+  ''' form first, so removed or changed hotkeys no longer fire.
+  ''' </summary>
+  Public Shared Function Rebuild(ByVal menu As Menu, ByVal oldItems As Hashtable, ByVal item As GenericMenuItem, ByVal form As Form) As Hashtable
+    For Each i As GenericMenuItem In oldItems.Values
+      RemoveHandler form.KeyDown, AddressOf i.HandlesFormKeyDown
+    Next
+
+    Return GenericMenuItem.BuildMenu(menu, item, form)
+  End Function
+
+  ''' <summary>
   ''' Makes the base editor open the translated template dialog.
   ''' </summary>
   Protected Overrides Function GetTemplateForm(ByVal item As GenericMenuItem) As MenuTemplateForm

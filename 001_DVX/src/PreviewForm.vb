@@ -533,6 +533,27 @@ Partial Public Class PreviewForm
         Me.Close()
     End Sub
 
+    ''' <summary>
+    ''' Edits the preview menu; OK keeps it in the settings and builds this window's menu anew,
+    ''' the way New builds it.
+    ''' </summary>
+    <Name("Open the menu editor")> _
+    Sub OpenMenuEditor()
+        Dim f As New DVXMenuEditor(OOP.s.ContextMenuPreview, GetType(PreviewForm), AddressOf OOP.g.GetPreviewMenu)
+
+        If f.ShowDialog() = DialogResult.OK Then
+            OOP.s.ContextMenuPreview = f.TheGenericMenuItem
+            GenericMenuItemsList.Remove(GenericMenuItems)
+            GenericMenuItems = GenericMenuItem.BuildMenu(cmMain, CType(ObjectHelp.GetClone(OOP.s.ContextMenuPreview), GenericMenuItem), Me)
+            For Each item As GenericMenuItem In GenericMenuItems.Values
+                RemoveHandler Me.KeyDown, AddressOf item.HandlesFormKeyDown
+            Next
+            GenericMenuItemsList.Add(GenericMenuItems)
+        End If
+
+        f.Dispose()
+    End Sub
+
     Sub AfterAction()
         Me.ActiveControl = Nothing
         OOP.g.PreviewLastPosition = mMovie.Position

@@ -1,0 +1,224 @@
+Imports System.Reflection
+Imports System.Text.RegularExpressions
+Imports DVX
+Imports DVX.OOP
+Imports Microsoft.Win32
+
+''' <summary>
+''' The AviSynth quick-choice buttons, the script editor and the filter description editor.
+''' </summary>
+Public Class AviSynthTests
+
+    ''' <summary>
+    ''' DVX's start with an AviSynth plug-ins folder (the editor reads user functions there).
+    ''' </summary>
+    Public Shared Sub Start()
+        Dim plugins = Path.Combine(Path.GetTempPath, "dvx-plugins-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(plugins)
+        Dim key = Registry.LocalMachine.CreateSubKey("SOFTWARE\AviSynth")
+        key.SetValue("plugindir2_5", plugins)
+        key.Close()
+        DVXApp.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the menu item whose text starts with text, without waiting (it may open a modal window).
+    ''' </summary>
+    Public Shared Function ClickMenu(ByVal menu As Menu, ByVal text As String) As IAsyncResult
+        Dim item = MenuHelp.GetItems(menu).Cast(Of MenuItem).First(Function(m) m.Text.StartsWith(text))
+        Return g.Main.BeginInvoke(New MethodInvoker(AddressOf item.PerformClick))
+    End Function
+
+    ''' <summary>
+    ''' Sets whether Mono takes Ctrl as held down (its keyboard state by virtual key).
+    ''' </summary>
+    Shared Sub SetCtrl(ByVal down As Boolean)
+        Dim keyboard = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim table = CType(keyboard.GetType.GetField("key_state_table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(keyboard), Byte())
+        table(Keys.ControlKey) = If(down, CByte(&H80), CByte(0))
+    End Sub
+
+    ''' <summary>
+    ''' Waits for a message box with that caption and answers it; returns its text.
+    ''' </summary>
+    Public Shared Function AnswerMessageBox(ByVal caption As String, ByVal answer As DialogResult) As String
+        Dim box As Form = Nothing
+        DVXApp.WaitFor(Function()
+                           box = CType(DVXApp.UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f.Text = caption AndAlso f.Visible)), Form)
+                           Return box IsNot Nothing
+                       End Function)
+        Return CStr(DVXApp.UI(Function()
+                                  Dim text = CStr(box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+                                  box.GetType.GetMethod(StrConv(answer.ToString, VbStrConv.ProperCase) & "Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {box, EventArgs.Empty})
+                                  Return text
+                              End Function))
+    End Function
+
+    Shared Function Region(ByVal script As String, ByVal name As String) As String
+        Return Regex.Match(script, "#" & name & "\r?\n([\s\S]*?)\r?\n?#End " & name).Groups(1).Value
+    End Function
+
+    <Fact()> Public Sub QuickChoiceButtonsSwitchRegions()
+        DVXApp.Run(GetType(AviSynthTests), NameOf(QuickChoiceButtonsBody))
+    End Sub
+
+    Public Shared Sub QuickChoiceButtonsBody()
+        Start()
+        Dim dir = Path.Combine(Path.GetTempPath, "dvx-" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(dir)
+        DVXApp.UI(Sub()
+                      p.Source = dir & "movie.avi"
+                      p.Name = "movie"
+                      g.Main.rbAviSynthMenu10.PerformClick()
+                      g.Main.rbAviSynthMenu15.PerformClick()
+                      g.WriteAVSScripts(False, "")
+                  End Sub)
+        Dim avs = CStr(DVXApp.UI(Function() p.AVS))
+        Assert.Equal("BicubicResize(%target_width%,%target_height%,0,0.5)", Region(avs, "Resize"))
+        Assert.Equal("FluxSmoothT(8)", Region(avs, "Noise"))
+        Assert.Equal("FluxSmoothT(8)", Region(CStr(DVXApp.UI(Function() p.AVSCredits)), "Noise"))
+        Dim written = File.ReadAllText(dir & "movie.avs")
+        Assert.Contains("BicubicResize(", written)
+        Assert.Contains("FluxSmoothT(8)", written)
+        Assert.DoesNotContain("%target_width%", written)
+
+        ' Ctrl+click edits the caption and value of "Low"; a click then writes the new value.
+        SetCtrl(True)
+        DVXApp.Dialog(Of AviSynthMenuEditor)(Sub() g.Main.rbAviSynthMenu13.PerformClick(),
+                                             Sub(f)
+                                                 SetCtrl(False)
+                                                 Assert.Equal("FluxSmoothT(2)", f.tbValue.Text)
+                                                 f.tbName.Text = "Light"
+                                                 f.tbValue.Text = "FluxSmoothT(3)"
+                                                 f.bOK.PerformClick()
+                                             End Sub)
+        DVXApp.WaitFor(Function() CBool(DVXApp.UI(Function() Not Application.OpenForms.OfType(Of AviSynthMenuEditor).Any)))
+        Assert.Equal("FluxSmoothT(8)", Region(CStr(DVXApp.UI(Function() p.AVS)), "Noise"))
+        DVXApp.UI(Sub()
+                      Assert.Equal("Light", g.Main.rbAviSynthMenu13.Text)
+                      g.Main.rbAviSynthMenu13.PerformClick()
+                  End Sub)
+        Assert.Equal("FluxSmoothT(3)", Region(CStr(DVXApp.UI(Function() p.AVS)), "Noise"))
+
+        ' A script without the Noise region: a warning, and the other regions still switch.
+        DVXApp.UI(Sub() p.AVS = Regex.Replace(p.AVS, "#Noise[\s\S]+#End Noise", ""))
+        g.Main.BeginInvoke(New MethodInvoker(AddressOf g.Main.rbAviSynthMenu9.PerformClick))
+        Assert.Contains("""Noise"" couldn't be found", AnswerMessageBox("DVX Warning", DialogResult.OK))
+        DVXApp.WaitFor(Function() Region(CStr(DVXApp.UI(Function() p.AVS)), "Resize").StartsWith("LanczosResize"))
+        Assert.DoesNotContain("FluxSmooth", CStr(DVXApp.UI(Function() p.AVS)))
+        Directory.Delete(dir, True)
+    End Sub
+
+    <Fact()> Public Sub EditorEditsTheProjectScripts()
+        DVXApp.Run(GetType(AviSynthTests), NameOf(EditorBody))
+    End Sub
+
+    Public Shared Sub EditorBody()
+        Start()
+        ClickMenu(g.Main.Menu, "AviSynth Editor")
+        DVXApp.WaitFor(Function() AviSynthEditor.Instance IsNot Nothing AndAlso CBool(DVXApp.UI(Function() AviSynthEditor.Instance.Visible)))
+        DVXApp.UI(Sub()
+                      Dim ed = AviSynthEditor.Instance
+                      Assert.Equal(p.AVS, ed.te.Document.TextContent)
+                      ' Filter names from FilterDefs are the highlighting's keywords.
+                      Dim rules = CType(CType(ed.te.Document.HighlightingStrategy, ICSharpCode.TextEditor.Document.DefaultHighlightingStrategy).Rules(0), ICSharpCode.TextEditor.Document.HighlightRuleSet)
+                      Assert.True(rules.KeyWords.ContainsKey("FluxSmoothT"))
+
+                      ' A new line after "#Noise", then FluxSmoothT inserted from the tree (by plug-in).
+                      Dim text = ed.te.Document.TextContent
+                      ed.SelectText(text.IndexOf("#Noise") + "#Noise".Length, 0)
+                      ed.te.ActiveTextAreaControl.TextArea.ExecuteDialogKey(Keys.Enter)
+                      ed.miViewByPlugin.PerformClick()
+                      Dim node = ed.tvFilters.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "FluxSmooth").Nodes(0)
+                      ed.tvFilters.SelectedNode = node
+                      GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ed.tvFilters, {EventArgs.Empty})
+                      Assert.Equal("FluxSmoothT()", Region(p.AVS, "Noise"))
+
+                      ' The call selected shows in the grid; a parameter changed there rewrites it.
+                      ed.SelectText(p.AVS.IndexOf("FluxSmoothT()"), "FluxSmoothT()".Length)
+                      Assert.Equal("FluxSmoothT", CType(ed.cbGridObjects.SelectedItem, AviSynth.Filter).Name)
+                      Dim item = ed.pgParameters.SelectedGridItem
+                      While item.Parent IsNot Nothing : item = item.Parent : End While
+                      Dim entry = item.GridItems.Cast(Of GridItem).First(Function(i) i.Label = "[temporal_threshold]")
+                      entry.GetType.GetMethod("SetValue").Invoke(entry, {"5", Nothing})
+                      Assert.Equal("FluxSmoothT(temporal_threshold=5)", Region(p.AVS, "Noise"))
+                      Assert.Equal(p.AVS, ed.te.Document.TextContent)
+                      ed.UndoLastEditorAction()
+                      Assert.Equal("FluxSmoothT()", Region(p.AVS, "Noise"))
+
+                      ' The credits script takes the edits made while it is shown.
+                      Dim movie = p.AVS
+                      ed.SwitchToCreditsScript()
+                      ed.SelectText(0, 0)
+                      ed.te.ActiveTextAreaControl.TextArea.InsertString("#credits" & vbCrLf)
+                      Assert.StartsWith("#credits", p.AVSCredits)
+                      Assert.Equal(movie, p.AVS)
+                  End Sub)
+    End Sub
+
+    <Fact()> Public Sub ProfileIsOfferedAfterRestart()
+        DVXApp.Run(GetType(AviSynthTests), NameOf(ProfileSaveBody))
+        DVXApp.Run(GetType(AviSynthTests), NameOf(ProfileLoadBody))
+    End Sub
+
+    Public Shared Sub ProfileSaveBody()
+        Start()
+        DVXApp.UI(Sub()
+                      g.Main.OpenAviSynthEditor()
+                      Dim ed = AviSynthEditor.Instance
+                      ed.SelectText(p.AVS.IndexOf("LanczosResize"), "LanczosResize(%target_width%,%target_height%)".Length)
+                      ed.dp_DockPanel.SelectedTab = ed.dcProfiles
+                      ed.tbNameProfile.Text = "Sharp"
+                      ed.bSaveSelectionProfile.PerformClick()
+                      ed.CloseEditor()
+                      g.Main.Close()
+                  End Sub)
+        DVXApp.WaitFor(Function() g.Main.IsDisposed)
+    End Sub
+
+    Public Shared Sub ProfileLoadBody()
+        DVXApp.StartAgain()
+        DVXApp.UI(Sub()
+                      g.Main.OpenAviSynthEditor()
+                      Dim ed = AviSynthEditor.Instance
+                      ed.dp_DockPanel.SelectedTab = ed.dcProfiles
+                      ed.lbProfiles.SelectedItem = ed.lbProfiles.Items.Cast(Of AviSynthProfile).First(Function(pr) pr.Name = "Sharp")
+                      ed.bLoadProfile.PerformClick()
+                      Assert.Equal("LanczosResize(%target_width%,%target_height%)", ed.te.Document.TextContent)
+                  End Sub)
+    End Sub
+
+    <Fact()> Public Sub FilterDescriptionIsSavedAndReloaded()
+        DVXApp.Run(GetType(AviSynthTests), NameOf(FilterDescriptionBody))
+    End Sub
+
+    Public Shared Sub FilterDescriptionBody()
+        Dim defs = DVXApp.BinDir & "FilterDefs"
+        Dim saved = Directory.GetFiles(defs).ToDictionary(Function(f) f, Function(f) File.ReadAllBytes(f))
+        Try
+            Start()
+            DVXApp.UI(Sub() g.Main.OpenAviSynthEditor())
+            DVXApp.Dialog(Of FilterEditor)(Sub() AviSynthEditor.Instance.OpenFilterDescriptionEditor(),
+                                           Sub(f)
+                                               f.lbPlugins.SelectedItem = f.lbPlugins.Items.Cast(Of AviSynth.Plugin).First(Function(pl) pl.Name = "FluxSmooth")
+                                               Assert.Equal("FluxSmoothT", f.tbFilterName.Text)
+                                               f.tbFilterDescription.Text = "Smooths over time."
+                                               f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                                           End Sub)
+            AnswerMessageBox("Save", DialogResult.Yes)
+            DVXApp.WaitFor(Function() CBool(DVXApp.UI(Function() Not Application.OpenForms.OfType(Of FilterEditor).Any)))
+            Assert.Contains("<description>Smooths over time.</description>", File.ReadAllText(defs & "/FluxSmooth.xml"))
+            DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() g.Filters.GetFilter("FluxSmoothT").Description)) = "Smooths over time.")
+            ' The types are written as the loader reads them.
+            Assert.Equal(AviSynth.Type.clip, CType(DVXApp.UI(Function() g.Filters.GetFilter("FluxSmoothT").Parameters(0).Type), AviSynth.Type))
+        Finally
+            For Each f In Directory.GetFiles(defs)
+                If Not saved.ContainsKey(f) Then File.Delete(f)
+            Next
+            For Each entry In saved
+                File.WriteAllBytes(entry.Key, entry.Value)
+            Next
+        End Try
+    End Sub
+
+End Class
