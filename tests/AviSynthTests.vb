@@ -107,6 +107,7 @@ Public Class AviSynthTests
         DVXApp.WaitFor(Function() Region(CStr(DVXApp.UI(Function() p.AVS)), "Resize").StartsWith("LanczosResize"))
         Assert.DoesNotContain("FluxSmooth", CStr(DVXApp.UI(Function() p.AVS)))
         Directory.Delete(dir, True)
+        DVXApp.UI(Sub() OldProfile = p) ' leaves without the save prompt
     End Sub
 
     <Fact()> Public Sub EditorEditsTheProjectScripts()
@@ -154,6 +155,7 @@ Public Class AviSynthTests
                       Assert.StartsWith("#credits", p.AVSCredits)
                       Assert.Equal(movie, p.AVS)
                   End Sub)
+        DVXApp.UI(Sub() OldProfile = p) ' leaves without the save prompt
     End Sub
 
     <Fact()> Public Sub ProfileIsOfferedAfterRestart()
@@ -186,6 +188,7 @@ Public Class AviSynthTests
                       ed.bLoadProfile.PerformClick()
                       Assert.Equal("LanczosResize(%target_width%,%target_height%)", ed.te.Document.TextContent)
                   End Sub)
+        DVXApp.UI(Sub() OldProfile = p) ' leaves without the save prompt
     End Sub
 
     <Fact()> Public Sub FilterDescriptionIsSavedAndReloaded()

@@ -78,18 +78,7 @@ Public Class DVXApp
             DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
         Catch
         End Try
-        ' Message boxes left open, or asked on the way out (save the project?), are answered No.
-        For i = 1 To 100
-            If _Thread.Join(100) Then Exit Sub
-            Try
-                UI(Sub()
-                       For Each box In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
-                           box.DialogResult = DialogResult.No
-                       Next
-                   End Sub)
-            Catch
-            End Try
-        Next
+        _Thread.Join(10000)
     End Sub
 
     Public Shared Function UI(ByVal f As Func(Of Object)) As Object

@@ -151,6 +151,7 @@ Public Class MenuEditorTests
                       GetType(Form).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ed, {New KeyEventArgs(Keys.Control Or Keys.T)})
                       Assert.Equal(onTop, s.AviSynthStayOnTop)
                   End Sub)
+        DVXApp.UI(Sub() OldProfile = p) ' leaves without the save prompt
     End Sub
 
     <Fact()> Public Sub PreviewMenuEdited()
@@ -190,6 +191,7 @@ Public Class MenuEditorTests
                       Assert.DoesNotContain("Info", menu)
                       Assert.Equal(New Object() {0.0F}, Item(s.ContextMenuPreview, "%translate:Zoom In%").Parameters.ToArray)
                   End Sub)
+        DVXApp.UI(Sub() OldProfile = p) ' leaves without the save prompt
         DVXApp.Quit()
         Directory.Delete(dir, True)
     End Sub
