@@ -1,5 +1,4 @@
 ' The tests reach the forms' Friend controls (designer fields) directly.
-<Assembly: Runtime.CompilerServices.InternalsVisibleTo("DVX.Tests")>
 
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
