@@ -74,11 +74,28 @@ Public Class DVXApp
     ''' </summary>
     Public Shared Sub Quit()
         If _Thread Is Nothing OrElse Not _Thread.IsAlive Then Exit Sub
-        Try
-            DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
-        Catch
-        End Try
-        _Thread.Join(10000)
+        For i = 1 To 20
+            Try
+                DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf CloseAll))
+            Catch
+                ' The main window is gone (closed inside a dialog's loop): unloading the AppDomain
+                ' ends the thread.
+                Exit Sub
+            End Try
+            If _Thread.Join(500) Then Exit Sub
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Dialogs left open (by a failed test, or a save prompt on leaving) would keep the program
+    ''' running: each is answered No; once none is left the program is left.
+    ''' </summary>
+    Private Shared Sub CloseAll()
+        Dim dialogs = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible).ToArray
+        For Each f In dialogs.Reverse
+            f.DialogResult = DialogResult.No
+        Next
+        If dialogs.Length = 0 Then Application.Exit()
     End Sub
 
     Public Shared Function UI(ByVal f As Func(Of Object)) As Object

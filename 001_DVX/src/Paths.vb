@@ -131,7 +131,7 @@ Public Class Paths
     End Function
 
     Shared Function ApplicationDir() As String
-        Dim ret = SettingsDir.Path & "Applications\"
+        Dim ret = SettingsDir.Path & "Applications" & DirPath.Separator
         If Not Directory.Exists(ret) Then Directory.CreateDirectory(ret)
         Return ret
     End Function
@@ -143,7 +143,7 @@ Public Class Paths
     End Function
 
     Shared Function PluginsDir() As String
-        Dim ret = SettingsDir.Path & "Plugins\"
+        Dim ret = SettingsDir.Path & "Plugins" & DirPath.Separator
         If Not Directory.Exists(ret) Then Directory.CreateDirectory(ret)
         Return ret
     End Function

@@ -11,6 +11,8 @@ Public Class PathsForm
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
+        ' The warning mark of the list; the form's resources carry no image list.
+        If ilStatus.Images.Count = 0 Then ilStatus.Images.Add(SystemIcons.Warning)
 
         'Set active window
         Package.ActiveForm = Me

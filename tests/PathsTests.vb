@@ -1,0 +1,381 @@
+Imports System.Collections.Generic
+Imports System.Diagnostics
+Imports System.Reflection
+Imports DVX
+
+''' <summary>
+''' Extras > Paths: the status of the packages, searching, downloading and installing them, and the
+''' settings folder; and the package check before an encode.
+''' </summary>
+Public Class PathsTests
+
+    <Fact()> Public Sub PathsDialogListsEveryPackageWithItsStatus()
+        DVXApp.Run(GetType(PathsTests), NameOf(ListBody))
+    End Sub
+
+    Public Shared Sub ListBody()
+        DVXApp.Start()
+        Dim opener = RecordOpener()
+        Dim dir = TempDir()
+        DVXApp.UI(Sub()
+                      Locate("Mode 2 CDMaker", dir)
+                      Locate("ProjectX", dir, "0.81.5")
+                      Locate("RV10 Plugin", dir)
+                  End Sub)
+        Dim pf = OpenPaths()
+        Assert.Equal(30, CInt(DVXApp.UI(Function() Find(Of ListBox)(pf, "lbPaths").Items.Count)))
+
+        Dim located = Status(pf, "Mode 2 CDMaker")
+        Assert.Equal("Everything OK", Entry(located, "Status"))
+        Assert.Equal(dir & "mode2cdmaker.exe", Entry(located, "Path"))
+        Assert.Equal("1.5.1", Entry(located, "Used Version"))
+
+        Dim wrongVersion = Status(pf, "ProjectX")
+        Assert.Equal("0.81.7", Entry(wrongVersion, "Required Version"))
+        Assert.Equal("0.81.5", Entry(wrongVersion, "Used Version"))
+
+        ' A DVX plug-in works only from DVX's plug-in folder.
+        Assert.Equal("The file must be located in the following directory: " & Paths.PluginsDir,
+                     Entry(Status(pf, "RV10 Plugin"), "Status"))
+
+        Dim unlocated = Status(pf, "AviSynth")
+        Assert.Equal("The file couldn't be located.", Entry(unlocated, "Status"))
+        Assert.Equal("Yes", Entry(unlocated, "Required by the current project"))
+
+        DVXApp.UI(Sub() Find(Of Button)(pf, "bWeb").PerformClick())
+        DVXApp.WaitFor(Function() IO.File.ReadAllText(opener).Contains("http://www.avisynth.org"), 10)
+        Close(pf)
+    End Sub
+
+    <Fact()> Public Sub SearchOfAChosenFolderStoresThePathKeptAfterARestart()
+        DVXApp.Run(GetType(PathsTests), NameOf(SearchBody))
+        DVXApp.Run(GetType(PathsTests), NameOf(AfterRestartBody))
+    End Sub
+
+    Public Shared Sub SearchBody()
+        DVXApp.Start()
+        Dim dir = TempDir()
+        Dim standIn = MakeFile(Paths.GetPackage("BeSweet"), dir & "audio" & IO.Path.DirectorySeparatorChar)
+        Dim pf = OpenPaths()
+        DVXApp.UI(Sub() Find(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("BeSweet"))
+        Dim sf As PackageSearchForm = Nothing
+        DVXApp.Dialog(Of PackageSearchForm)(Sub() Find(Of Button)(pf, "bFastSearch").PerformClick(), Sub(f) sf = f)
+        Dim list = Find(Of ListView)(sf, "TheListView")
+        ' The quick lookups (system and DVX folder) find nothing.
+        Assert.Equal("", CStr(DVXApp.UI(Function() String.Join("", list.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text)))))
+
+        sf.BeginInvoke(New MethodInvoker(AddressOf Find(Of Button)(sf, "bSearch").PerformClick))
+        PickFolder(dir)
+        DVXApp.WaitFor(Function() CInt(DVXApp.UI(Function() list.Items.Count)) = 1, 10)
+        DVXApp.UI(Sub()
+                      Assert.Equal(standIn, list.Items(0).SubItems(1).Text)
+                      list.Items(0).Selected = True
+                      Find(Of Button)(sf, "bOK").PerformClick()
+                  End Sub)
+        Assert.Equal(standIn, Entry(Status(pf, "BeSweet"), "Path"))
+        Leave(pf)
+        Environment.SetEnvironmentVariable("DVX_TEST_BESWEET", standIn)
+        Environment.SetEnvironmentVariable("DVX_TEST_SETTINGS", Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' DVX started again (in a new AppDomain, as a new process would) on the same registry.
+    ''' </summary>
+    Public Shared Sub AfterRestartBody()
+        DVXApp.StartAgain()
+        DVXApp.UI(Sub()
+                      Dim besweet = Environment.GetEnvironmentVariable("DVX_TEST_BESWEET")
+                      Dim settings = Environment.GetEnvironmentVariable("DVX_TEST_SETTINGS")
+                      If besweet <> "" Then Assert.Equal(besweet, Paths.GetPackage("BeSweet").GetPathDirect())
+                      If settings <> "" Then
+                          Assert.Equal(settings, Paths.SettingsDir.Path)
+                          Assert.True(IO.File.Exists(settings & "Settings.dat"))
+                          Assert.Equal("3128", OOP.s.ProxyPort)
+                      End If
+                  End Sub)
+    End Sub
+
+    <Fact()> Public Sub DownloadThroughTheProxyUnpacksTheZipAndLocatesThePackage()
+        DVXApp.Run(GetType(PathsTests), NameOf(DownloadBody))
+    End Sub
+
+    Public Shared Sub DownloadBody()
+        DVXApp.Start()
+        Dim server = StartServer(New List(Of String))
+        Try
+            Dim pf = OpenPaths()
+            DVXApp.UI(Sub() Find(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("DVX Help"))
+            DVXApp.Dialog(Of DownloadForm)(Sub() Find(Of Button)(pf, "bDownload").PerformClick(), Sub(d) Assert.Equal("DVX Help English.zip", d.Text))
+            DVXApp.WaitFor(Function() CBool(DVXApp.UI(Function() Not Application.OpenForms.OfType(Of DownloadForm).Any)), 10)
+
+            ' The zip's folder is kept inside the package's folder.
+            Dim installed = CStr(DVXApp.UI(Function() Paths.ApplicationDir)) & "DVX Help/DVX Help English/DVX Help English.chm"
+            Assert.True(IO.File.Exists(installed))
+            Dim st = Status(pf, "DVX Help")
+            Assert.Equal("Everything OK", Entry(st, "Status"))
+            Assert.Equal(installed, Entry(st, "Path"))
+            Close(pf)
+        Finally
+            server.Kill()
+        End Try
+    End Sub
+
+    <Fact()> Public Sub RefusedDownloadsInstallNothing()
+        DVXApp.Run(GetType(PathsTests), NameOf(RefusedBody))
+    End Sub
+
+    Public Shared Sub RefusedBody()
+        DVXApp.Start()
+        Dim log As New List(Of String)
+        Dim server = StartServer(log)
+        Try
+            ' The server has no BeSweet download.
+            Dim pf = OpenPaths()
+            DVXApp.UI(Sub() Find(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("BeSweet"))
+            Dim df As DownloadForm = Nothing
+            DVXApp.Dialog(Of DownloadForm)(Sub() Find(Of Button)(pf, "bDownload").PerformClick(), Sub(d) df = d)
+            DVXApp.WaitFor(Function() Lines(log).Any(Function(l) l IsNot Nothing AndAlso l.Contains("BeSweet.zip") AndAlso l.Contains(" 404 ")), 10)
+            Threading.Thread.Sleep(500)
+            DVXApp.UI(Sub()
+                          Assert.True(df.Visible)
+                          Find(Of Button)(df, "bCancel").PerformClick()
+                      End Sub)
+            Assert.Equal("The file couldn't be located.", Entry(Status(pf, "BeSweet"), "Status"))
+            Assert.Empty(IO.Directory.GetFileSystemEntries(CStr(DVXApp.UI(Function() Paths.ApplicationDir))))
+
+            ' DVX itself refuses to download a plug-in over one in its plug-in folder: that is loaded.
+            Dim existing = CStr(DVXApp.UI(Function() Paths.PluginsDir)) & "RV10.dll"
+            IO.File.WriteAllText(existing, "")
+            DVXApp.UI(Sub() Find(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("RV10 Plugin"))
+            pf.BeginInvoke(New MethodInvoker(AddressOf Find(Of Button)(pf, "bDownload").PerformClick))
+            Assert.StartsWith("Can't continue until previous versions are removed", AnswerMessageBox(DialogResult.OK))
+            Assert.False(CBool(DVXApp.UI(Function() Application.OpenForms.OfType(Of DownloadForm).Any)))
+            Assert.DoesNotContain(Lines(log), Function(l) l IsNot Nothing AndAlso l.Contains("RV10"))
+            Close(pf)
+        Finally
+            server.Kill()
+        End Try
+    End Sub
+
+    <Fact()> Public Sub SettingsFolderChangedWithCopyIsTheOneDVXStartsFrom()
+        DVXApp.Run(GetType(PathsTests), NameOf(SettingsFolderBody))
+        DVXApp.Run(GetType(PathsTests), NameOf(AfterRestartBody))
+    End Sub
+
+    Public Shared Sub SettingsFolderBody()
+        DVXApp.Start()
+        Dim opener = RecordOpener()
+        Dim newDir = TempDir()
+        ' The settings of an earlier run are in the old folder.
+        DVXApp.UI(Sub()
+                      OOP.s.ProxyPort = "3128"
+                      FieldSerialization.Serialize(OOP.s, Paths.SettingsDir.Path & "Settings.dat")
+                  End Sub)
+        Dim pf = OpenPaths()
+        Dim lv = Find(Of ListView)(pf, "lvDirectories")
+        DVXApp.UI(Sub()
+                      Find(Of TabControl)(pf, "PathsTabControl").SelectedIndex = 1
+                      lv.Items(0).Selected = True
+                  End Sub)
+        pf.BeginInvoke(New MethodInvoker(AddressOf Find(Of Button)(pf, "bChange").PerformClick))
+        PickFolder(newDir)
+        AnswerMessageBox(DialogResult.Yes)
+        DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() lv.Items(0).SubItems(1).Text)) = newDir, 10)
+        Assert.True(IO.File.Exists(newDir & "Settings.dat"))
+        DVXApp.UI(Sub() Find(Of Button)(pf, "bOpen").PerformClick())
+        DVXApp.WaitFor(Function() IO.File.ReadAllText(opener).Contains(newDir), 10)
+        Leave(pf)
+        Environment.SetEnvironmentVariable("DVX_TEST_BESWEET", Nothing)
+        Environment.SetEnvironmentVariable("DVX_TEST_SETTINGS", newDir)
+    End Sub
+
+    <Fact()> Public Sub PackageCheckBeforeAnEncodeOpensThePathsDialogOnTheMissingPackage()
+        DVXApp.Run(GetType(PathsTests), NameOf(VerifyBody))
+    End Sub
+
+    Public Shared Sub VerifyBody()
+        DVXApp.Start()
+        Dim dir = TempDir()
+        Dim missing = CType(DVXApp.UI(Function()
+                                          For Each i As Package In Paths.GetPackages
+                                              If i.IsRequired AndAlso i.Name <> "AviSynth" Then Locate(i.Name, dir)
+                                          Next
+                                          Find(Of Label)(OOP.g.Main, "lblTip").Text = OOP.Res("ResOK")
+                                          Return Paths.GetPackage("AviSynth")
+                                      End Function), Package)
+        Dim click = DVXApp.Dialog(Of PathsForm)(Sub() Find(Of Button)(OOP.g.Main, "bNext").PerformClick(),
+                                                Sub(f)
+                                                    Assert.Same(missing, Find(Of ListBox)(f, "lbPaths").SelectedItem)
+                                                    f.Close()
+                                                End Sub)
+        ' The click ends there: no encode settings preview opens.
+        DVXApp.WaitFor(Function() click.IsCompleted, 5)
+        Assert.Equal(2, CInt(DVXApp.UI(Function() Application.OpenForms.Count)))
+    End Sub
+
+    ' Helpers
+
+    Private Shared Function TempDir() As String
+        Dim ret = IO.Path.Combine(IO.Path.GetTempPath, "dvx-paths-" & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(ret)
+        Return ret
+    End Function
+
+    ''' <summary>
+    ''' A file named like the package's file in dir, whose size or date marks the given version.
+    ''' </summary>
+    Private Shared Function MakeFile(ByVal pkg As Package, ByVal dir As String, Optional ByVal version As String = Nothing) As String
+        If version Is Nothing Then version = pkg.Version
+        IO.Directory.CreateDirectory(dir)
+        Dim path = dir & pkg.Filename
+        Using f = IO.File.Create(path)
+            f.SetLength(If(pkg.VersionsSize.Contains(version), CLng(pkg.VersionsSize(version)), 10L))
+        End Using
+        If pkg.VersionsDate.Contains(version) Then IO.File.SetLastWriteTime(path, CDate(pkg.VersionsDate(version)))
+        Return path
+    End Function
+
+    ''' <summary>
+    ''' Stores the path of a file made for the package, as the paths dialog's search would.
+    ''' </summary>
+    Private Shared Sub Locate(ByVal name As String, ByVal dir As String, Optional ByVal version As String = Nothing)
+        Paths.GetPackage(name).SetPath(MakeFile(Paths.GetPackage(name), dir, version))
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        For Each c As Control In parent.Controls
+            If c.Name = name Then Return CType(c, T)
+            Dim ret = Find(Of T)(c, name)
+            If ret IsNot Nothing Then Return ret
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Opens Extras > Paths through the main menu.
+    ''' </summary>
+    Private Shared Function OpenPaths() As PathsForm
+        Dim ret As PathsForm = Nothing
+        OpenClick = DVXApp.Dialog(Of PathsForm)(Sub() FindMenuItem(OOP.g.Main.Menu.MenuItems, "Paths...").PerformClick(), Sub(f) ret = f)
+        Return ret
+    End Function
+
+    Private Shared OpenClick As IAsyncResult
+
+    ''' <summary>
+    ''' Closes the paths dialog and, once it is gone, leaves DVX through its main window, which
+    ''' saves the settings.
+    ''' </summary>
+    Private Shared Sub Leave(ByVal pf As PathsForm)
+        Close(pf)
+        DVXApp.UI(Sub() OOP.g.Main.Close())
+    End Sub
+
+    ''' <summary>
+    ''' Closes the paths dialog and waits until its loop has ended.
+    ''' </summary>
+    Private Shared Sub Close(ByVal pf As PathsForm)
+        DVXApp.UI(Sub() pf.Close())
+        DVXApp.WaitFor(Function() OpenClick.IsCompleted, 5)
+    End Sub
+
+    Private Shared Function FindMenuItem(ByVal items As Menu.MenuItemCollection, ByVal text As String) As MenuItem
+        For Each i As MenuItem In items
+            If i.Text.Split(ControlChars.Tab)(0) = text Then Return i
+            Dim ret = FindMenuItem(i.MenuItems, text)
+            If ret IsNot Nothing Then Return ret
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Selects the package in the paths dialog and returns the texts of its status panel: headers
+    ''' each followed by their value.
+    ''' </summary>
+    Private Shared Function Status(ByVal pf As PathsForm, ByVal name As String) As String()
+        Return CType(DVXApp.UI(Function()
+                                   Find(Of ListBox)(pf, "lbPaths").SelectedIndex = -1
+                                   Find(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage(name)
+                                   Return Find(Of StatusControl)(pf, "StatusControl").Items.OfType(Of StatusControl.TextItem).Select(Function(i) i.Text).ToArray
+                               End Function), String())
+    End Function
+
+    Private Shared Function Entry(ByVal texts As String(), ByVal header As String) As String
+        Return texts(Array.IndexOf(texts, header) + 1)
+    End Function
+
+    ''' <summary>
+    ''' Mono's FolderBrowserDialog is a form holding the dialog in its "owner" field.
+    ''' </summary>
+    Private Shared Sub PickFolder(ByVal path As String)
+        Dim box = WaitForForm("DialogForm")
+        box.Invoke(Sub()
+                       Dim fbd = CType(box.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box), FolderBrowserDialog)
+                       fbd.SelectedPath = path
+                       CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fbd), Button).PerformClick()
+                   End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Answers the open message box; returns its text.
+    ''' </summary>
+    Private Shared Function AnswerMessageBox(ByVal answer As DialogResult) As String
+        Dim box = WaitForForm("MessageBoxForm")
+        Return CStr(box.Invoke(Function()
+                                   box.DialogResult = answer
+                                   Return box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
+                               End Function))
+    End Function
+
+    Private Shared Function WaitForForm(ByVal typeName As String) As Form
+        Dim ret As Form = Nothing
+        DVXApp.WaitFor(Function()
+                           ret = CType(DVXApp.UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = typeName AndAlso f.Visible)), Form)
+                           Return ret IsNot Nothing
+                       End Function, 10)
+        Return ret
+    End Function
+
+    ''' <summary>
+    ''' Starts the download server stand-in as DVX's proxy; the requests it logs go to log.
+    ''' </summary>
+    Private Shared Function StartServer(ByVal log As List(Of String)) As Process
+        Dim psi As New ProcessStartInfo("python3", """" & IO.Path.GetFullPath(DVXApp.BinDir & "../../../../stubs/download-server/server.py") & """")
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.RedirectStandardError = True
+        Dim server = Process.Start(psi)
+        AddHandler server.ErrorDataReceived, Sub(o, e)
+                                                 SyncLock log
+                                                     log.Add(e.Data)
+                                                 End SyncLock
+                                             End Sub
+        server.BeginErrorReadLine()
+        Dim port = server.StandardOutput.ReadLine()
+        DVXApp.UI(Sub()
+                      OOP.s.ProxyDomain = "127.0.0.1"
+                      OOP.s.ProxyPort = port
+                  End Sub)
+        Return server
+    End Function
+
+    Private Shared Function Lines(ByVal log As List(Of String)) As String()
+        SyncLock log
+            Return log.ToArray
+        End SyncLock
+    End Function
+
+    ''' <summary>
+    ''' Puts a recording xdg-open first on PATH; returns the file it writes its arguments to.
+    ''' </summary>
+    Private Shared Function RecordOpener() As String
+        Dim dir = TempDir()
+        Dim log = dir & "xdg-open.log"
+        IO.File.WriteAllText(log, "")
+        IO.File.WriteAllText(dir & "xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & log & "'" & vbLf)
+        Process.Start("chmod", "+x """ & dir & "xdg-open""").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", dir & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return log
+    End Function
+
+End Class
