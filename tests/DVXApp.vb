@@ -103,26 +103,32 @@ Public Class DVXApp
     ''' </summary>
     Public Shared Sub Quit()
         If _Thread Is Nothing OrElse Not _Thread.IsAlive Then Exit Sub
-        Try
-            ' Leaves without the save prompt, as the program's own shutdown does (OldProfile = p).
-            DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(Sub() DVX.OOP.OldProfile = DVX.OOP.p))
-            DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
-        Catch
-        End Try
-        ' A project the test changed makes the close ask "Save Changes?": message boxes get No.
-        For i = 1 To 50
-            If _Thread.Join(200) Then Exit Sub
+        For i = 1 To 20
             Try
-                UI(Sub()
-                       For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList
-                           f.DialogResult = DialogResult.No
-                       Next
-                   End Sub)
+                DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf CloseAll))
             Catch
+                ' The main window is gone (closed inside a dialog's loop): unloading the AppDomain
+                ' ends the thread.
+                Exit Sub
             End Try
+            If _Thread.Join(500) Then Exit Sub
         Next
         ' A window still open would keep the domain from unloading.
         _Thread.Abort()
+    End Sub
+
+    ''' <summary>
+    ''' Dialogs left open (by a failed test, or a save prompt on leaving) would keep the program
+    ''' running: each is answered No; once none is left the program is left, without the save
+    ''' prompt, as the program's own shutdown does (OldProfile = p).
+    ''' </summary>
+    Private Shared Sub CloseAll()
+        Dim dialogs = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible).ToArray
+        For Each f In dialogs.Reverse
+            f.DialogResult = DialogResult.No
+        Next
+        DVX.OOP.OldProfile = DVX.OOP.p
+        If dialogs.Length = 0 Then Application.Exit()
     End Sub
 
     Public Shared Function UI(ByVal f As Func(Of Object)) As Object

@@ -1,5 +1,3 @@
-' The tests reach the forms' Friend controls (designer fields) directly.
-
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
