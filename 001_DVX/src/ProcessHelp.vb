@@ -90,8 +90,6 @@ Public Class ProcessHelp
 			Else
 				p.StartInfo.WorkingDirectory = directory
 			End If
-			' "xdg-open" or "cmd" has no folder of its own; a missing folder stops the start under Mono.
-			If Not IO.Directory.Exists(p.StartInfo.WorkingDirectory) Then p.StartInfo.WorkingDirectory = ""
 
 			p.Start()
 			' PriorityClass can only be set once the process has started. Normal is left
