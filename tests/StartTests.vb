@@ -63,4 +63,32 @@ Public Class StartTests
         End Try
     End Sub
 
+    <Fact()> Public Sub FileArgumentOpensTheProject()
+        DVXApp.Run(GetType(StartTests), NameOf(SaveProjectBody))
+        Dim dvx As Process = DVXApp.StartProcess("""" & Environment.GetEnvironmentVariable("DVX_TEST_PROJECT") & """")
+        Try
+            DVXApp.WaitForWindow("DVX - arg.dvx")
+        Finally
+            dvx.Kill()
+        End Try
+    End Sub
+
+    Public Shared Sub SaveProjectBody()
+        DVXApp.Start()
+        Dim path As String = Paths.SettingsDir.Path & "arg.dvx"
+        Environment.SetEnvironmentVariable("DVX_TEST_PROJECT", path)
+        DVXApp.UI(Sub()
+                      ' Loading a project checks the required packages first: blank files stand in.
+                      For Each package As DVX.Package In Paths.GetPackages()
+                          If package.IsRequired AndAlso package.GetPath(False) = "" Then
+                              IO.File.WriteAllText(Paths.SettingsDir.Path & package.Filename, "")
+                              package.SetPath(Paths.SettingsDir.Path & package.Filename)
+                          End If
+                      Next
+                      s.WarningWrongPrograms = False
+                      g.Main.SaveProfile(path)
+                  End Sub)
+        DVXApp.ExitProgram()
+    End Sub
+
 End Class
