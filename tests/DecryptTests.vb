@@ -1,0 +1,105 @@
+Imports System.Reflection
+Imports DVX
+Imports DVX.OOP
+
+''' <summary>
+''' Action > Decrypt: DVD Decrypter's stand-in copies a DVD and DVX opens the copy. The DVD is a
+''' folder that dvdauthor makes from an ffmpeg-encoded 16:9 MPEG-2 with an English and a German
+''' AC3 track and chapter marks at 0, 1 and 2 s (dvdauthor puts them on the GOP starts at 0.96 and
+''' 1.92 s); DVD_DRIVE makes it the disc in the drive.
+''' </summary>
+Public Class DecryptTests
+
+    <Fact()> Public Sub DecryptCopiesTheDVDAndOpensIt()
+        DVXApp.Run(GetType(DecryptTests), NameOf(DecryptBody))
+    End Sub
+
+    Public Shared Sub DecryptBody()
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath, "dvx-decrypt-" & Guid.NewGuid.ToString("N")) & "/"
+        MakeDVD(dir)
+        IO.Directory.CreateDirectory(dir & "full")
+        IO.File.WriteAllText(dir & "full/old.txt", "")
+        IO.Directory.CreateDirectory(dir & "copy")
+        Environment.SetEnvironmentVariable("DVD_DRIVE", dir & "DVD")
+
+        DVXApp.Start()
+        Dim repo = IO.Path.GetFullPath(DVXApp.BinDir & "../../../../")
+        DVXApp.UI(Sub() Paths.GetPackage("DVD Decrypter").SetPath(repo & "stubs/programs/DVDDecrypter.exe"))
+        DVXApp.ClickMenu("Action", "Decrypt...")
+        Dim form = DVXApp.WaitForForm(Of DecryptForm)()
+
+        ' A folder that is not empty is refused with the warning; an empty one is taken.
+        form.BeginInvoke(New MethodInvoker(AddressOf form.bTargetDir.PerformClick))
+        PickFolder(dir & "full")
+        Assert.Equal("The directory is not empty", AviSynthTests.AnswerMessageBox("Warning", DialogResult.OK))
+        Assert.Equal("", CStr(form.Invoke(Function() form.tbTargetDir.Text)))
+        form.BeginInvoke(New MethodInvoker(AddressOf form.bTargetDir.PerformClick))
+        PickFolder(dir & "copy")
+        DVXApp.WaitFor(Function() CStr(form.Invoke(Function() form.tbTargetDir.Text)) = dir & "copy")
+        form.Invoke(Sub()
+                        form.cbDecryptDemuxAudio.Checked = True
+                        form.bOK.PerformClick()
+                    End Sub)
+
+        ' Opening the copy checks the packages a source needs first (AviSynth, the indexer, ...):
+        ' none is set here, so the open stops at the paths dialog, with the copy as source files.
+        ' FindFiles, the step of the open that reads the copy's information files, is run on it.
+        Dim pathsForm = DVXApp.WaitForForm(Of PathsForm)()
+        pathsForm.Invoke(Sub() pathsForm.Close())
+        Dim copied = IO.Directory.GetFiles(dir & "copy").Select(Function(i) IO.Path.GetFileName(i)).ToArray
+        Assert.Contains("VTS_01_1.VOB", copied)
+        Assert.Contains("VTS_01 - Stream Information.txt", copied)
+        Assert.Contains("VTS_01 - Chapter Information - OGG.txt", copied)
+        Assert.Contains("VTS_01 - 0x81 - Audio - AC3 - 2ch - 48kHz - German - DELAY -5ms.ac3", copied)
+        DVXApp.UI(Sub()
+                      Assert.Equal(dir & "copy/VTS_01_1.VOB", p.SourceFiles(0))
+                      p.Source = p.SourceFiles(0)
+                      g.Main.FindFiles()
+                      Assert.Equal({"0x80", "0x81"}, p.Audiostreams.Cast(Of Audiostream).Skip(1).Select(Function(i) i.Value))
+                      Assert.Equal("English", g.GetLanguage(CType(p.Audiostreams(1), Audiostream).Name).Name)
+                      Assert.Equal("German", g.GetLanguage(CType(p.Audiostreams(2), Audiostream).Name).Name)
+                      Assert.Contains("CHAPTER03=00:00:01.920", p.Chapters)
+                      Assert.True(g.Calculator.cb169.Checked)
+                      ' The first track takes the demuxed English track, its delay from the name.
+                      Assert.EndsWith("English - DELAY -5ms.ac3", p.Audio0.File)
+                      Assert.Equal(-5, CInt(p.Audio0.Skew))
+                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A PAL DVD folder (dir/DVD/VIDEO_TS): 3 s of 16:9 MPEG-2 with two AC3 tracks.
+    ''' </summary>
+    Shared Sub MakeDVD(ByVal dir As String)
+        IO.Directory.CreateDirectory(dir)
+        Run("ffmpeg", "-v error -y -f lavfi -i testsrc=d=3:s=720x576:r=25 -f lavfi -i sine=f=440:d=3:r=48000 " &
+            "-f lavfi -i sine=f=880:d=3:r=48000 -map 0 -map 1 -map 2 -c:v mpeg2video -b:v 1M -aspect 16:9 " &
+            "-c:a ac3 -b:a 96k -ac 2 -f dvd """ & dir & "movie.mpg""")
+        IO.File.WriteAllText(dir & "dvd.xml", "<dvdauthor dest=""" & dir & "DVD""><titleset><titles>" &
+            "<video format=""pal"" aspect=""16:9""/><audio lang=""en""/><audio lang=""de""/>" &
+            "<pgc><vob file=""" & dir & "movie.mpg"" chapters=""0,0:01,0:02""/></pgc></titles></titleset></dvdauthor>")
+        Run("dvdauthor", "-x """ & dir & "dvd.xml""")
+    End Sub
+
+    Shared Sub Run(ByVal program As String, ByVal args As String)
+        Dim pr = Process.Start(New ProcessStartInfo(program, args) With {.UseShellExecute = False, .RedirectStandardError = True})
+        pr.StandardError.ReadToEnd()
+        pr.WaitForExit()
+        Assert.Equal(0, pr.ExitCode)
+    End Sub
+
+    ''' <summary>
+    ''' Chooses path in the open folder browser (Mono's: a form holding the dialog in "owner").
+    ''' </summary>
+    Shared Sub PickFolder(ByVal path As String)
+        Dim box As Form = Nothing
+        DVXApp.WaitFor(Function()
+                           box = CType(DVXApp.UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Visible)), Form)
+                           Return box IsNot Nothing
+                       End Function)
+        box.Invoke(Sub()
+                       Dim fbd = CType(box.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box), FolderBrowserDialog)
+                       fbd.SelectedPath = path
+                       CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fbd), Button).PerformClick()
+                   End Sub)
+    End Sub
+End Class
