@@ -103,26 +103,32 @@ Public Class DVXApp
     ''' </summary>
     Public Shared Sub Quit()
         If _Thread Is Nothing OrElse Not _Thread.IsAlive Then Exit Sub
-        Try
-            ' Leaves without the save prompt, as the program's own shutdown does (OldProfile = p).
-            DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(Sub() DVX.OOP.OldProfile = DVX.OOP.p))
-            DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
-        Catch
-        End Try
-        ' A project the test changed makes the close ask "Save Changes?": message boxes get No.
-        For i = 1 To 50
-            If _Thread.Join(200) Then Exit Sub
+        For i = 1 To 20
             Try
-                UI(Sub()
-                       For Each f In Application.OpenForms.OfType(Of Form).Where(Function(x) x.GetType.Name.Contains("MessageBox")).ToList
-                           f.DialogResult = DialogResult.No
-                       Next
-                   End Sub)
+                DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf CloseAll))
             Catch
+                ' The main window is gone (closed inside a dialog's loop): unloading the AppDomain
+                ' ends the thread.
+                Exit Sub
             End Try
+            If _Thread.Join(500) Then Exit Sub
         Next
         ' A window still open would keep the domain from unloading.
         _Thread.Abort()
+    End Sub
+
+    ''' <summary>
+    ''' Dialogs left open (by a failed test, or a save prompt on leaving) would keep the program
+    ''' running: each is answered No; once none is left the program is left, without the save
+    ''' prompt, as the program's own shutdown does (OldProfile = p).
+    ''' </summary>
+    Private Shared Sub CloseAll()
+        Dim dialogs = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal AndAlso f.Visible).ToArray
+        For Each f In dialogs.Reverse
+            f.DialogResult = DialogResult.No
+        Next
+        DVX.OOP.OldProfile = DVX.OOP.p
+        If dialogs.Length = 0 Then Application.Exit()
     End Sub
 
     Public Shared Function UI(ByVal f As Func(Of Object)) As Object
@@ -153,7 +159,15 @@ Public Class DVXApp
     Public Shared Function Dialog(Of T As Form)(ByVal open As Action, ByVal act As Action(Of T)) As IAsyncResult
         Dim r As IAsyncResult = DVX.OOP.g.Main.BeginInvoke(open)
         Dim f As T = WaitForForm(Of T)()
-        f.Invoke(Sub() act(f))
+        ' A failing act closes the window, or its modal loop would keep the test from ending.
+        f.Invoke(Sub()
+                     Try
+                         act(f)
+                     Catch
+                         f.Close()
+                         Throw
+                     End Try
+                 End Sub)
         Return r
     End Function
 
@@ -200,6 +214,33 @@ Public Class DVXApp
                     Return id <> ""
                 End Function)
         Return id.Split(ControlChars.Lf)(0)
+    End Function
+
+    ''' <summary>
+    ''' Clicks a main-menu item by its texts, e.g. "Help", "Changelog...", without waiting for it
+    ''' (it may open a modal window).
+    ''' </summary>
+    Public Shared Function ClickMenu(ByVal ParamArray texts As String()) As IAsyncResult
+        Return DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(Sub()
+                                                                Try
+                                                                    Dim items As Menu = DVX.OOP.g.Main.Menu
+                                                                    For Each t As String In texts
+                                                                        items = items.MenuItems.Cast(Of MenuItem).First(Function(i) i.Text.Replace("&", "").Split(ControlChars.Tab)(0) = t)
+                                                                    Next
+                                                                    DirectCast(items, MenuItem).PerformClick()
+                                                                Catch ex As Exception
+                                                                    _Failure = ex
+                                                                End Try
+                                                            End Sub))
+    End Function
+
+    ''' <summary>
+    ''' Gives the file in which tests/stubs/xdg-open records what DVX asks the desktop to open.
+    ''' </summary>
+    Public Shared Function RecordOpened() As String
+        Dim log As String = IO.Path.GetTempFileName
+        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", log)
+        Return log
     End Function
 
 End Class

@@ -165,7 +165,7 @@ Public Class PluginTests
     End Sub
 
     Shared Function OpenEditor() As DVX.PluginEditor
-        CodecTests.Click(AddressOf CodecTests.MainMenu, Res("Plugin Editor"))
+        DVXApp.ClickMenu(Res("Extras"), Res("Plugin Editor") & "...")
         Return DVXApp.WaitForForm(Of DVX.PluginEditor)()
     End Function
 
@@ -191,12 +191,12 @@ Public Class PluginTests
     End Sub
 
     ''' <summary>
-    ''' The settings dialog, opened on its Plugins page.
+    ''' Extras > Settings, opened on its Plugins page.
     ''' </summary>
     Shared Function OpenPluginsPage() As DVX.SettingsPlugins
         Dim page As DVX.SettingsPlugins = Nothing
         DVXApp.UI(Sub() s.SetString("LastControlSettingsForm", Res("Plugins")))
-        DVXApp.Dialog(Of DVX.SettingsForm)(Sub() Call New DVX.SettingsForm().ShowDialog(), Sub(f) page = CType(f.ActiveSettingsControl, DVX.SettingsPlugins))
+        DVXApp.Dialog(Of DVX.SettingsForm)(Sub() DVXApp.ClickMenu(Res("Extras"), Res("Settings") & "..."), Sub(f) page = CType(f.ActiveSettingsControl, DVX.SettingsPlugins))
         Return page
     End Function
 
