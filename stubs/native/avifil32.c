@@ -5,8 +5,9 @@
  * Crop, *Resize, Trim (also spliced with +), SeparateFields, SelectEven/Odd, SelectRangeEvery, Decimate and
  * AssumeFPS change its size, frame list and rate, AutoCrop(...) writes AutoCrop.log beside the script from
  * ffmpeg's cropdetect, and frames are decoded by ffmpeg into packed bottom-up 24-bit DIBs. Other calls
- * (filters, audio, plugin loading) leave the picture geometry alone and are passed over. Any other file
- * opens as a plain video source. */
+ * (filters, audio, plugin loading) leave the picture geometry alone and are passed over. A script that
+ * fails opens, as with AviSynth, as a clip showing the error message. Any other file opens as a plain
+ * video source. */
 #define _GNU_SOURCE
 #include <ctype.h>
 #include <errno.h>
@@ -44,10 +45,15 @@ typedef struct {
     Vars *vars;           /* shared by all copies of the clip */
 } Clip;
 
-typedef struct { int refs; Clip c; } Avs;
+typedef struct { int refs; Clip c; char error[512]; } Avs; /* error: the message of a script that failed */
 typedef struct { Avs *a; int w, h, topdown; unsigned char *dib; } GetFrame;
 
-static void err(const char *what, const char *detail) { fprintf(stderr, "avifil32: %s%s\n", what, detail ? detail : ""); }
+static __thread char lasterr[512]; /* the last message, for the error clip */
+static void err(const char *what, const char *detail)
+{
+    snprintf(lasterr, sizeof lasterr, "%.200s%.300s", what, detail ? detail : "");
+    fprintf(stderr, "avifil32: %s\n", lasterr);
+}
 
 /* Runs argv, returns what it writes to fd (1 or 2) as a NUL-terminated malloc'd buffer; the other output
  * goes to /dev/null. */
@@ -667,6 +673,7 @@ int AVIFileOpenA(void **ppfile, const char *file, unsigned mode, void *handler)
     Avs *a = calloc(1, sizeof *a);
     if (!a) return AVIERR(MEMORY);
     fixpath(path, sizeof path, file, "");
+    lasterr[0] = 0;
     snprintf(a->c.dir, sizeof a->c.dir, "%.*s", strrchr(path, '/') ? (int)(strrchr(path, '/') - path + 1) : 0, path);
     a->refs = 1;
     if (!(a->c.vars = calloc(1, sizeof *a->c.vars))) { release(a); return AVIERR(MEMORY); }
@@ -678,6 +685,12 @@ int AVIFileOpenA(void **ppfile, const char *file, unsigned mode, void *handler)
         r = script(&a->c, text, 0);
         free(text);
         if (!r && !a->c.in[0]) err("no video source in ", path), r = -1;
+        if (r) { /* as AviSynth does, a failing script opens as a clip showing its error: one frame, 640x64 at 25 fps */
+            snprintf(a->error, sizeof a->error, "%s", lasterr[0] ? lasterr : "script error");
+            a->c.in[0] = 0, a->c.n = 0, a->c.w = 640, a->c.h = 64, a->c.num = 25, a->c.den = 1;
+            add(&a->c, 0, 1);
+            r = 0;
+        }
     } else {
         char *arg0 = malloc(l + 3);
         Arg arg = {NULL, arg0};
@@ -748,6 +761,24 @@ GetFrame *AVIStreamGetFrameOpen(Avs *a, BITMAPINFOHEADER *want)
     return g;
 }
 
+/* The error clip's picture: the message in white on black, drawn by ffmpeg. */
+static char *errorframe(const Avs *a, const char *scale, size_t *len)
+{
+    char text[] = "/tmp/avifil32-XXXXXX", vf[256], size[32], *ret = NULL;
+    int fd = mkstemp(text);
+    if (fd < 0) return NULL;
+    if (write(fd, a->error, strlen(a->error)) == (ssize_t)strlen(a->error)) {
+        snprintf(size, sizeof size, "color=black:s=%dx%d:d=1", a->c.w, a->c.h);
+        snprintf(vf, sizeof vf, "drawtext=textfile=%s:expansion=none:fontcolor=white:fontsize=14:x=8:y=8,%s", text, scale);
+        char *argv[] = {"ffmpeg", "-nostdin", "-v", "error", "-f", "lavfi", "-i", size, "-vf", vf, "-frames:v", "1",
+                        "-f", "rawvideo", "-pix_fmt", "bgr24", "-", NULL};
+        ret = run(argv, 1, len);
+    }
+    close(fd);
+    unlink(text);
+    return ret;
+}
+
 /* Frame pos of the clip as a packed DIB (header, then the rows); it stays valid until the next call. */
 void *AVIStreamGetFrame(GetFrame *g, int pos)
 {
@@ -757,7 +788,7 @@ void *AVIStreamGetFrame(GetFrame *g, int pos)
     char scale[64] = "null";
     size_t len;
     if (g->w != c->w || g->h != c->h) snprintf(scale, sizeof scale, "scale=%d:%d", g->w, g->h);
-    unsigned char *rgb = (unsigned char *)ffmpeg(c, unit_at(c, pos), scale, 1, 1, &len);
+    unsigned char *rgb = (unsigned char *)(g->a->error[0] ? errorframe(g->a, scale, &len) : ffmpeg(c, unit_at(c, pos), scale, 1, 1, &len));
     if (!rgb || len != (size_t)g->w * g->h * 3) { err("ffmpeg gave no frame from ", c->in); free(rgb); return NULL; }
     BITMAPINFOHEADER *b = (BITMAPINFOHEADER *)g->dib;
     *b = (BITMAPINFOHEADER){sizeof *b, g->w, g->topdown ? -g->h : g->h, 1, 24, 0, stride * g->h, 0, 0, 0, 0};
