@@ -1429,8 +1429,8 @@ Public Class [Global]
 			' to the line end: "3 D:\movie\vts_01_1.vob" gives "D:\movie\vts_01_1.vob". If no word
 			' character comes before ":\", an empty string is added, since Match.Value is "" on
 			' failure.
-			If StringHelp.Contains(line, ":\") Then
-				ret.Add(Regex.Match(line, "\w:\\.+$").Value)
+			If StringHelp.Contains(line, ":\") OrElse Regex.IsMatch(line, "^(\d+ )?/") Then
+				ret.Add(Regex.Match(line, "\w:\\.+$|/.+$").Value)
 			End If
 		Next
 
