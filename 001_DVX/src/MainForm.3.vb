@@ -35,7 +35,8 @@ Partial Public Class MainForm
 
         ' Runs after the demux steps because it scans the source directory for the files they
         ' write.
-        FindFiles()
+        ' The steps that fill controls run on the UI thread (this runs on a worker thread).
+        Invoke(New MethodInvoker(AddressOf FindFiles))
 
         ' Decoding works on the audio files FindFiles has just picked, so it has to follow it.
         If Not p.DemuxProcessLater Then
@@ -47,21 +48,23 @@ Partial Public Class MainForm
         If p.SourceWidth > 0 Then
             If p.AutoCropAndResize Then
                 g.AutoCrop()
-                g.FixMod()
-                g.AutoResize()
-                g.SmartCrop()
+                Invoke(New MethodInvoker(Sub()
+                                             g.FixMod()
+                                             g.AutoResize()
+                                             g.SmartCrop()
+                                         End Sub))
             Else
                 ' Without auto crop only the height is derived. For example, width 720 at ratio
                 ' 1.5 gives 480, and FixMod then applies ResizeHeightMod.
-                g.Calculator.tbTargetHeight.Text = CStr(g.FixMod(CInt(p.Width / g.GetRatio), p.ResizeHeightMod))
+                Invoke(New MethodInvoker(Sub() g.Calculator.tbTargetHeight.Text = CStr(g.FixMod(CInt(p.Width / g.GetRatio), p.ResizeHeightMod))))
             End If
 
             If p.AutoCompTest Then StartCompTest()
         End If
 
-        Assistant()
+        Invoke(New MethodInvoker(AddressOf Assistant))
         WaitForm._IsActiv = False
-        Me.Refresh()
+        Invoke(New MethodInvoker(AddressOf Refresh))
 
         _Block_tbSource_TextChanged = False
     End Sub

@@ -40,7 +40,7 @@ Public Class Prepare
 
             If File.Exists(video) Then
                 p.SourceFiles.SetRange(New String() {video})
-                g.Main.tbSource.Text = video
+                SetText(g.Main.tbSource, video)
                 Exit For
             End If
         Next
@@ -85,7 +85,7 @@ Public Class Prepare
         ProcessHelp.Start(Paths.GetPath("VirtualDubMod") & "/s""" & scriptPath & """ /x", True, s.ProcessPriority)
 
         If Not firstPass AndAlso p.Audio0.File = "" AndAlso File.Exists(target) Then
-            g.Main.tbAudioFile0.Text = target
+            SetText(g.Main.tbAudioFile0, target)
         End If
     End Sub
 
@@ -124,7 +124,7 @@ Public Class Prepare
         ProcessHelp.Start("""" & exe & """ -IF=[" & GetSourceFiles().Join(",") & "] -OF=[" & output & "] " &
                           g.SolveMacros(definition.GetArgs()), True, s.ProcessPriority)
 
-        If File.Exists(output & ".d2v") Then g.Main.tbSource.Text = output & ".d2v"
+        If File.Exists(output & ".d2v") Then SetText(g.Main.tbSource, output & ".d2v")
     End Sub
 
     ''' <summary>
@@ -205,6 +205,13 @@ Public Class Prepare
 
         Return ".raw"
     End Function
+
+    ''' <summary>
+    ''' The steps run on worker threads (CreateFiles, Encode); the text is set on the UI thread.
+    ''' </summary>
+    Private Shared Sub SetText(ByVal c As Control, ByVal text As String)
+        g.Main.Invoke(New MethodInvoker(Sub() c.Text = text))
+    End Sub
 
     ''' <summary>
     ''' Opens the project options on the Demux page (OptionsBaseForm reopens the page remembered

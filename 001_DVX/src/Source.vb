@@ -9,8 +9,11 @@ Public Class Source
         If IsSourceValid Then Exit Sub
         g.WriteAVSScripts(False, "")
         Open()
-        g.Calculator.lbTargetLength.Text = GetLength(p.SourceSeconds)
-        g.Calculator.lbSourceLength.Text = g.Calculator.lbTargetLength.Text
+        ' CreateFiles runs this on a worker thread; the controls are set on the UI thread.
+        g.Main.Invoke(New MethodInvoker(Sub()
+                                            g.Calculator.lbTargetLength.Text = GetLength(p.SourceSeconds)
+                                            g.Calculator.lbSourceLength.Text = g.Calculator.lbTargetLength.Text
+                                        End Sub))
         ' Still invalid after Open, so the source could not be read; everything below is error
         ' handling.
         If IsSourceValid Then Exit Sub
@@ -33,7 +36,7 @@ Public Class Source
 
         ' Keeps the current profile before the standard profile replaces p.
         OldProfile = p
-        g.Main.OpenProfile(Paths.SettingsDir.Path + "Standard.dvx", False)
+        g.Main.Invoke(New MethodInvoker(Sub() g.Main.OpenProfile(Paths.SettingsDir.Path + "Standard.dvx", False)))
     End Sub
     Public Shared Function IsSourceValid() As Boolean
         ' Any value at or below these thresholds counts as unreadable; the function then falls

@@ -40,6 +40,9 @@ Start:
             ' cleared.
             If _IsActiv Then GoTo Start
             Me.Close()
+            ' A message box or dialog above it (e.g. the AviSynth error) disables it, and a disabled
+            ' form ignores the close, so it is asked again until it has gone.
+            If Visible Then GoTo Start
         Catch ex As System.Exception
         End Try
     End Sub
