@@ -75,6 +75,8 @@ Public Class DVXApp
     Public Shared Sub Quit()
         If _Thread Is Nothing OrElse Not _Thread.IsAlive Then Exit Sub
         Try
+            ' Unsaved changes would ask to be saved and keep the program open.
+            DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(Sub() DVX.OOP.OldProfile = DVX.OOP.p))
             DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf Application.Exit))
         Catch
         End Try
