@@ -36,6 +36,10 @@ Public Class DVXApp
         Catch ex As Exception
             Return ex.ToString
         Finally
+            ' Dialogs that were shown and closed are finalized here, while the program still runs:
+            ' Mono's form finalizer fails during the domain's unload and ends the test process.
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
             Quit()
         End Try
     End Function
