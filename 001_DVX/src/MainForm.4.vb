@@ -35,8 +35,8 @@ Partial Public Class MainForm
         ' The AviSynth scripts must exist on disk before any VirtualDubMod job loads them.
         g.WriteAVSScripts(False, "")
 
-        Me.Hide()
-        g.Calculator.Hide()
+        OnThreadOf(Me, AddressOf Hide)
+        OnThreadOf(g.Calculator, AddressOf g.Calculator.Hide)
 
         ' Deferred demuxing and decoding must finish before the audio is encoded below.
         If p.DemuxProcessLater Then
@@ -382,14 +382,14 @@ Partial Public Class MainForm
         XCDAndBurn()
 
         ' Prozess Explorer open...
-        g.Calculator.Show()
+        OnThreadOf(g.Calculator, AddressOf g.Calculator.Show)
         If g.MinimizedWindows Then
             Me.WindowState = FormWindowState.Minimized
         Else
             ProcessHelp.Start(Filepath.GetDir(p.Source))
         End If
 
-        Me.Show()
+        OnThreadOf(Me, AddressOf Show)
 
         Temp()
 

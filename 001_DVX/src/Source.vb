@@ -75,7 +75,7 @@ Public Class CommandlineBuilderOld
         Dim ret As String = Replace(Args, switch.ToUpper, switch.ToLower)
         ' The switch and the next one are found after a space, so paths such as /home/x/a.vob
         ' can follow a switch.
-        ret = StringHelp.GetRight(" " & ret, " " & switch.ToLower)
+        ret = StringHelp.GetRight(" " & ret, " " & switch.ToLower).TrimStart()
         If StringHelp.Contains(ret, " /") Then ret = StringHelp.GetLeft(ret, " /")
         ' The value ends at the next " /" and loses surrounding quotes, spaces, ":" and "=", so
         ' "/q=5 /b" with switch "/q" gives "5".
