@@ -125,7 +125,7 @@ Public Class Paths
     ''' The folder is created on demand at each call.
     ''' </summary>
     Shared Function JobsDir() As String
-        Dim ret = SettingsDir.Path & "Jobs\"
+        Dim ret = SettingsDir.Path & "Jobs" & DirPath.Separator
         If Not Directory.Exists(ret) Then Directory.CreateDirectory(ret)
         Return ret
     End Function
