@@ -18,13 +18,11 @@ Public Class DVXApp
         Dim setup As New AppDomainSetup
         setup.ApplicationBase = BinDir
         Dim domain As AppDomain = AppDomain.CreateDomain(method, Nothing, setup)
-        Try
-            Dim runner = DirectCast(domain.CreateInstanceAndUnwrap(GetType(DVXApp).Assembly.FullName, GetType(DVXApp).FullName), DVXApp)
-            Dim failure As String = runner.RunHere(type.AssemblyQualifiedName, method)
-            If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure)
-        Finally
-            AppDomain.Unload(domain)
-        End Try
+        ' The domain is not unloaded: Mono's form finalizers fail during an unload and end the
+        ' test process.
+        Dim runner = DirectCast(domain.CreateInstanceAndUnwrap(GetType(DVXApp).Assembly.FullName, GetType(DVXApp).FullName), DVXApp)
+        Dim failure As String = runner.RunHere(type.AssemblyQualifiedName, method)
+        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure)
     End Sub
 
     Public Function RunHere(ByVal typeName As String, ByVal method As String) As String

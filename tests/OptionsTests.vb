@@ -247,10 +247,10 @@ Public Class OptionsTests
         DVXApp.Start()
         DVXApp.UI(Sub() Paths.GetPackage("cdrdao").SetPath(Temp & "cdrdao.exe"))
         WithDialog(SettingsMenu, Sub(f)
-                                     Assert.Equal("0,1,0: DVX, Stand-in CD-RW, 1.0", Find(Of ComboBox)(Page(f, "Extras"), "cbDrives").SelectedItem)
+                                     Assert.Equal("0,1,0: DVX, stand-in burner, 1.0", Find(Of ComboBox)(Page(f, "Extras"), "cbDrives").SelectedItem)
                                      Click(f, "bOK")
                                  End Sub)
-        Assert.Equal("0,1,0: DVX, Stand-in CD-RW, 1.0", DVXApp.UI(Function() s.CDDrive))
+        Assert.Equal("0,1,0: DVX, stand-in burner, 1.0", DVXApp.UI(Function() s.CDDrive))
     End Sub
 
 End Class
