@@ -177,10 +177,9 @@ Public Class AudioTests
                         form.bOK.PerformClick()
                     End Sub)
         DVXApp.WaitFor(Function() r.IsCompleted)
-        DVXApp.WaitFor(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Length = 2)
+        DVXApp.WaitFor(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Contains(Dir & "a.wav") _
+                           AndAlso IO.File.ReadAllLines(opened).Contains("http://dspguru.doom9.net"))
         Environment.SetEnvironmentVariable("XDG_OPEN_LOG", Nothing)
-        Assert.Contains(Dir & "a.wav", IO.File.ReadAllLines(opened))
-        Assert.Contains("http://dspguru.doom9.net", IO.File.ReadAllLines(opened))
         DVXApp.UI(Sub()
                       Assert.Contains("-2ch ) -ogg( -q 0.100 )", p.Audio0.BS)
                       Assert.Contains("%audio_file1%", p.Audio0.BS)
