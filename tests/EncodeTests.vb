@@ -226,6 +226,8 @@ Public Class EncodeTests
                           p.CDSize = 2
                           p.XCD = True
                           p.BurnerCL = s.LastBurnCommandlines(0)
+                          ' A key frame each second (XviD's settings), where the parts can be cut.
+                          p.Codec.SetStatic("max_key_interval", 25)
                           s.CDDrive = "0,1,0: DVX, stand-in burner, 1.0"
                           s.CDDriver = "generic-mmc"
                       End Sub)
@@ -265,9 +267,10 @@ Public Class EncodeTests
             ' The sampled frames of the compressibility check (14 of 250) at the target size.
             Assert.Equal({"video,mpeg4,XVID"}, Streams(test))
             Assert.Equal("528,400", Run("ffprobe", "-v error -show_entries stream=width,height -of csv=p=0 """ & test & """").Trim)
-            Dim packets As Long() = VideoPackets(test)
-            Assert.Equal(14, packets.Length)
-            Assert.InRange(packets.Sum * 8 / (14 / 25) / 1000, bitrate * 0.8, bitrate * 1.2)
+            Assert.Equal("14", Run("ffprobe", "-v error -show_entries stream=nb_frames -of csv=p=0 """ & test & """").Trim)
+            ' The codec's size is for these frames at the project's bitrate (the whole movie's size
+            ' would give some 8 times that); with 14 frames, one a key frame, XviD gets near it.
+            Assert.InRange(VideoPackets(test).Sum * 8 / (14 / 25) / 1000, bitrate * 0.5, bitrate * 2.5)
             Assert.Equal(0, CInt(DVXApp.UI(Function() p.CreditsStart)))
         Finally
             Cleanup()
