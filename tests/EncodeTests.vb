@@ -128,7 +128,7 @@ Public Class EncodeTests
                                   StringHelp.FixBreak(IO.File.ReadAllText(log)) = LogText(), 120)
     End Sub
 
-    <Fact()> Public Sub TwoPassAviHoldsVideoOfTheCalculatedSizeAndBothTracks()
+    <Fact()> Public Sub TwoPassAviHoldsVideoOfTheCalculatedSizeAndBothTracksAndGoesToMP4()
         DVXApp.Run(GetType(EncodeTests), NameOf(TwoPassAviBody))
     End Sub
 
@@ -136,6 +136,8 @@ Public Class EncodeTests
         StartWithSource(1)
         Try
             Dim bitrate As Integer = CInt(DVXApp.UI(Function() p.Bitrate))
+            ' The AVI also goes to an MP4 (3ivx muxer).
+            DVXApp.UI(Sub() p.Mux3ivxMP4 = True)
             ' While the second pass runs, the log window already shows the steps before it.
             Encode(Sub()
                        DVXApp.WaitFor(Function() IO.File.Exists(Dir & "movie_SecondPass.vcf"), 60)
@@ -151,6 +153,7 @@ Public Class EncodeTests
             For Each header In {"Source", "Target", "First audio file", "Second audio file", "Codec settings first pass", "Statistic first pass", "Statistic second pass"}
                 Assert.Contains("---------- " & header & " ----------", log)
             Next
+            Assert.Equal({"video,mpeg4,mp4v", "audio,aac", "audio,aac"}, Streams(Dir & "movie.mp4"))
             ' The AviSynth and job scripts are moved out of the way.
             Assert.True(IO.File.Exists(Dir & "source_Temp/movie.avs"))
             Assert.False(IO.File.Exists(Dir & "movie_SecondPass.vcf"))

@@ -17,7 +17,7 @@ Partial Public Class MainForm
     ''' Encodes a test of the current settings behind the wait form, as StartCompTest runs the
     ''' compressibility check.
     ''' </summary>
-    <VBLib.GridSpace.Name("Test Encode")> _
+    <VBLib.GridSpace.Name("Encode a test of the current settings")> _
     Public Sub TestEncode()
         Dim t As New Thread(AddressOf EncodeTest)
         t.Start()
