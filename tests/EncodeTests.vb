@@ -190,7 +190,7 @@ Public Class EncodeTests
                              "id: en, index: 0" & vbLf & "timestamp: 00:00:01:000, filepos: 000000000" & vbLf)
     End Sub
 
-    <Fact()> Public Sub MkvmergeMuxesVideoAudioAndTheTickedSubtitle()
+    <Fact()> Public Sub MkvmergeMuxesVideoAudioTheTickedSubtitleAndChapters()
         DVXApp.Run(GetType(EncodeTests), NameOf(MkvmergeBody))
     End Sub
 
@@ -198,19 +198,30 @@ Public Class EncodeTests
         StartWithSource(1, Sub()
                                WriteVobSub(Dir & "source")
                                IO.File.WriteAllText(Dir & "source - Stream Information.txt", "0x20 - Subtitle - English - [SubPicture 01: Normal]" & vbCrLf)
+                               IO.File.WriteAllText(Dir & "source - Chapter Information - OGG.txt", String.Join(vbCrLf,
+                                   "CHAPTER01=00:00:00.000", "CHAPTER01NAME=Start", "CHAPTER02=00:00:05.000", "CHAPTER02NAME=Middle", ""))
                            End Sub)
         Try
             DVXApp.UI(Sub()
                           g.Main.tbTarget.Text = Dir & "movie.mkv"
                           p.MkvmergeEnabled = True
+                          p.MkvmergeDesiredAR = True
                           ' The tick in the subtitle list (its handler belongs to the source issue).
                           DirectCast(p.Subtitles(0), Subtitle).Enabled = True
                       End Sub)
             Encode()
 
             Assert.Equal({"video,mpeg4,XVID", "audio,ac3", "audio,ac3", "subtitle,dvd_subtitle"}, Streams(Dir & "movie.mkv"))
-            Assert.Equal("eng", Run("ffprobe", "-v error -select_streams s:0 -show_entries stream_tags=language -of csv=p=0 """ & Dir & "movie.mkv""").Trim)
+            ' The tracks' languages (both tracks' is English here).
+            Assert.Equal("eng eng eng", Run("ffprobe", "-v error -show_entries stream_tags=language -of csv=p=0 -select_streams a """ & Dir & "movie.mkv""").Trim.Replace(vbLf, " ") & " " &
+                                        Run("ffprobe", "-v error -show_entries stream_tags=language -of csv=p=0 -select_streams s """ & Dir & "movie.mkv""").Trim)
             Assert.Contains("---------- mkvmerge ----------", IO.File.ReadAllText(Dir & "movie_DVX.log"))
+            ' The aspect ratio asked for (1.33, the resize gives 1.32), the chapters and the title.
+            Dim info As String = Run("ffprobe", "-v error -show_entries format_tags=title:chapter=start_time:chapter_tags=title:stream=display_aspect_ratio -of compact """ & Dir & "movie.mkv""")
+            Assert.Contains("stream|display_aspect_ratio=133:100", info)
+            Assert.Contains("chapter|start_time=0.000000|tag:title=Start", info)
+            Assert.Contains("chapter|start_time=5.000000|tag:title=Middle", info)
+            Assert.Contains("format|tag:title=movie", info)
         Finally
             Cleanup()
         End Try
