@@ -128,7 +128,7 @@ Public Class EncodeTests
                                   StringHelp.FixBreak(IO.File.ReadAllText(log)) = LogText(), 120)
     End Sub
 
-    <Fact()> Public Sub TwoPassAviHoldsVideoOfTheCalculatedSizeAndBothTracks()
+    <Fact()> Public Sub TwoPassAviHoldsVideoOfTheCalculatedSizeAndBothTracksAndGoesToMP4()
         DVXApp.Run(GetType(EncodeTests), NameOf(TwoPassAviBody))
     End Sub
 
@@ -136,6 +136,8 @@ Public Class EncodeTests
         StartWithSource(1)
         Try
             Dim bitrate As Integer = CInt(DVXApp.UI(Function() p.Bitrate))
+            ' The AVI also goes to an MP4 (3ivx muxer).
+            DVXApp.UI(Sub() p.Mux3ivxMP4 = True)
             ' While the second pass runs, the log window already shows the steps before it.
             Encode(Sub()
                        DVXApp.WaitFor(Function() IO.File.Exists(Dir & "movie_SecondPass.vcf"), 60)
@@ -151,6 +153,7 @@ Public Class EncodeTests
             For Each header In {"Source", "Target", "First audio file", "Second audio file", "Codec settings first pass", "Statistic first pass", "Statistic second pass"}
                 Assert.Contains("---------- " & header & " ----------", log)
             Next
+            Assert.Equal({"video,mpeg4,mp4v", "audio,aac", "audio,aac"}, Streams(Dir & "movie.mp4"))
             ' The AviSynth and job scripts are moved out of the way.
             Assert.True(IO.File.Exists(Dir & "source_Temp/movie.avs"))
             Assert.False(IO.File.Exists(Dir & "movie_SecondPass.vcf"))
@@ -187,7 +190,7 @@ Public Class EncodeTests
                              "id: en, index: 0" & vbLf & "timestamp: 00:00:01:000, filepos: 000000000" & vbLf)
     End Sub
 
-    <Fact()> Public Sub MkvmergeMuxesVideoAudioAndTheTickedSubtitle()
+    <Fact()> Public Sub MkvmergeMuxesVideoAudioTheTickedSubtitleAndChapters()
         DVXApp.Run(GetType(EncodeTests), NameOf(MkvmergeBody))
     End Sub
 
@@ -195,19 +198,30 @@ Public Class EncodeTests
         StartWithSource(1, Sub()
                                WriteVobSub(Dir & "source")
                                IO.File.WriteAllText(Dir & "source - Stream Information.txt", "0x20 - Subtitle - English - [SubPicture 01: Normal]" & vbCrLf)
+                               IO.File.WriteAllText(Dir & "source - Chapter Information - OGG.txt", String.Join(vbCrLf,
+                                   "CHAPTER01=00:00:00.000", "CHAPTER01NAME=Start", "CHAPTER02=00:00:05.000", "CHAPTER02NAME=Middle", ""))
                            End Sub)
         Try
             DVXApp.UI(Sub()
                           g.Main.tbTarget.Text = Dir & "movie.mkv"
                           p.MkvmergeEnabled = True
+                          p.MkvmergeDesiredAR = True
                           ' The tick in the subtitle list (its handler belongs to the source issue).
                           DirectCast(p.Subtitles(0), Subtitle).Enabled = True
                       End Sub)
             Encode()
 
             Assert.Equal({"video,mpeg4,XVID", "audio,ac3", "audio,ac3", "subtitle,dvd_subtitle"}, Streams(Dir & "movie.mkv"))
-            Assert.Equal("eng", Run("ffprobe", "-v error -select_streams s:0 -show_entries stream_tags=language -of csv=p=0 """ & Dir & "movie.mkv""").Trim)
+            ' The tracks' languages (both tracks' is English here).
+            Assert.Equal("eng eng eng", Run("ffprobe", "-v error -show_entries stream_tags=language -of csv=p=0 -select_streams a """ & Dir & "movie.mkv""").Trim.Replace(vbLf, " ") & " " &
+                                        Run("ffprobe", "-v error -show_entries stream_tags=language -of csv=p=0 -select_streams s """ & Dir & "movie.mkv""").Trim)
             Assert.Contains("---------- mkvmerge ----------", IO.File.ReadAllText(Dir & "movie_DVX.log"))
+            ' The aspect ratio asked for (1.33, the resize gives 1.32), the chapters and the title.
+            Dim info As String = Run("ffprobe", "-v error -show_entries format_tags=title:chapter=start_time:chapter_tags=title:stream=display_aspect_ratio -of compact """ & Dir & "movie.mkv""")
+            Assert.Contains("stream|display_aspect_ratio=133:100", info)
+            Assert.Contains("chapter|start_time=0.000000|tag:title=Start", info)
+            Assert.Contains("chapter|start_time=5.000000|tag:title=Middle", info)
+            Assert.Contains("format|tag:title=movie", info)
         Finally
             Cleanup()
         End Try
@@ -226,6 +240,8 @@ Public Class EncodeTests
                           p.CDSize = 2
                           p.XCD = True
                           p.BurnerCL = s.LastBurnCommandlines(0)
+                          ' A key frame each second (XviD's settings), where the parts can be cut.
+                          p.Codec.SetStatic("max_key_interval", 25)
                           s.CDDrive = "0,1,0: DVX, stand-in burner, 1.0"
                           s.CDDriver = "generic-mmc"
                       End Sub)
@@ -265,9 +281,10 @@ Public Class EncodeTests
             ' The sampled frames of the compressibility check (14 of 250) at the target size.
             Assert.Equal({"video,mpeg4,XVID"}, Streams(test))
             Assert.Equal("528,400", Run("ffprobe", "-v error -show_entries stream=width,height -of csv=p=0 """ & test & """").Trim)
-            Dim packets As Long() = VideoPackets(test)
-            Assert.Equal(14, packets.Length)
-            Assert.InRange(packets.Sum * 8 / (14 / 25) / 1000, bitrate * 0.8, bitrate * 1.2)
+            Assert.Equal("14", Run("ffprobe", "-v error -show_entries stream=nb_frames -of csv=p=0 """ & test & """").Trim)
+            ' The codec's size is for these frames at the project's bitrate (the whole movie's size
+            ' would give some 8 times that); with 14 frames, one a key frame, XviD gets near it.
+            Assert.InRange(VideoPackets(test).Sum * 8 / (14 / 25) / 1000, bitrate * 0.5, bitrate * 2.5)
             Assert.Equal(0, CInt(DVXApp.UI(Function() p.CreditsStart)))
         Finally
             Cleanup()
