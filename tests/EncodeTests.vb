@@ -10,7 +10,6 @@ Imports DVX.OOP
 Public Class EncodeTests
 
     Private Shared Dir As String
-    Private Shared ReadOnly Path As String = Environment.GetEnvironmentVariable("PATH")
 
     ''' <summary>
     ''' Makes the source (name) and the AC3 tracks in a new folder.
@@ -23,10 +22,6 @@ Public Class EncodeTests
             Run("ffmpeg", "-v error -f lavfi -i sine=duration=10 -ac 2 -c:a ac3 -b:a 64k """ & Dir & track & ".ac3""")
         Next
         Environment.SetEnvironmentVariable("DVX_STUB_LOG", Dir & "stubs.log")
-        ' The encode ends by opening the source folder: an opener that only records it.
-        IO.File.WriteAllText(Dir & "xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> """ & Dir & "opened.log""" & vbLf)
-        Run("chmod", "+x """ & Dir & "xdg-open""")
-        Environment.SetEnvironmentVariable("PATH", Dir & ":" & Path)
         Return Dir & name
     End Function
 
@@ -55,7 +50,6 @@ Public Class EncodeTests
 
     Private Shared Sub Cleanup()
         Environment.SetEnvironmentVariable("DVX_STUB_LOG", Nothing)
-        Environment.SetEnvironmentVariable("PATH", Path)
         IO.Directory.Delete(Dir, True)
     End Sub
 
@@ -227,7 +221,7 @@ Public Class EncodeTests
         End Try
     End Sub
 
-    <Fact(Skip:="Open in issue 11: the encode stand-ins don't yet give this result")> Public Sub SplitPartsAreEachImagedAndBurnt()
+    <Fact()> Public Sub SplitPartsAreEachImagedAndBurnt()
         DVXApp.Run(GetType(EncodeTests), NameOf(SplitBody))
     End Sub
 
@@ -265,7 +259,7 @@ Public Class EncodeTests
         End Try
     End Sub
 
-    <Fact(Skip:="Open in issue 11: the encode stand-ins don't yet give this result")> Public Sub TestEncodeMakesAShortTestFileOfTheSettings()
+    <Fact()> Public Sub TestEncodeMakesAShortTestFileOfTheSettings()
         DVXApp.Run(GetType(EncodeTests), NameOf(TestEncodeBody))
     End Sub
 
