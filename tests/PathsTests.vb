@@ -15,7 +15,7 @@ Public Class PathsTests
 
     Public Shared Sub ListBody()
         DVXApp.Start()
-        Dim opener = RecordOpener()
+        Dim opener = DVXApp.RecordOpened()
         Dim dir = TempDir()
         DVXApp.UI(Sub()
                       Locate("Mode 2 CDMaker", dir)
@@ -164,7 +164,7 @@ Public Class PathsTests
 
     Public Shared Sub SettingsFolderBody()
         DVXApp.Start()
-        Dim opener = RecordOpener()
+        Dim opener = DVXApp.RecordOpened()
         Dim newDir = TempDir()
         ' The settings of an earlier run are in the old folder.
         DVXApp.UI(Sub()
@@ -276,7 +276,7 @@ Public Class PathsTests
     ''' </summary>
     Private Shared Sub Close(ByVal pf As PathsForm)
         DVXApp.UI(Sub() pf.Close())
-        DVXApp.WaitFor(Function() OpenClick.IsCompleted, 5)
+        DVXApp.WaitFor(Function() OpenClick.IsCompleted)
     End Sub
 
     Private Shared Function FindMenuItem(ByVal items As Menu.MenuItemCollection, ByVal text As String) As MenuItem
@@ -363,19 +363,6 @@ Public Class PathsTests
         SyncLock log
             Return log.ToArray
         End SyncLock
-    End Function
-
-    ''' <summary>
-    ''' Puts a recording xdg-open first on PATH; returns the file it writes its arguments to.
-    ''' </summary>
-    Private Shared Function RecordOpener() As String
-        Dim dir = TempDir()
-        Dim log = dir & "xdg-open.log"
-        IO.File.WriteAllText(log, "")
-        IO.File.WriteAllText(dir & "xdg-open", "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & log & "'" & vbLf)
-        Process.Start("chmod", "+x """ & dir & "xdg-open""").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", dir & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Return log
     End Function
 
 End Class
