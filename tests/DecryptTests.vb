@@ -24,8 +24,9 @@ Public Class DecryptTests
 
         DVXApp.Start()
         Dim repo = IO.Path.GetFullPath(DVXApp.BinDir & "../../../../")
+        SourceTests.Locate("DVD2AVI")
         DVXApp.UI(Sub() Paths.GetPackage("DVD Decrypter").SetPath(repo & "stubs/programs/DVDDecrypter.exe"))
-        DVXApp.ClickMenu("Action", "Decrypt...")
+        Dim decrypt = DVXApp.ClickMenu("Action", "Decrypt...")
         Dim form = DVXApp.WaitForForm(Of DecryptForm)()
 
         ' A folder that is not empty is refused with the warning; an empty one is taken.
@@ -41,11 +42,8 @@ Public Class DecryptTests
                         form.bOK.PerformClick()
                     End Sub)
 
-        ' Opening the copy checks the packages a source needs first (AviSynth, the indexer, ...):
-        ' none is set here, so the open stops at the paths dialog, with the copy as source files.
-        ' FindFiles, the step of the open that reads the copy's information files, is run on it.
-        Dim pathsForm = DVXApp.WaitForForm(Of PathsForm)()
-        pathsForm.Invoke(Sub() pathsForm.Close())
+        ' The copy is then opened as the source: indexed, and FindFiles reads its information files.
+        DVXApp.WaitFor(Function() SourceTests.Prepared(decrypt), 60)
         Dim copied = IO.Directory.GetFiles(dir & "copy").Select(Function(i) IO.Path.GetFileName(i)).ToArray
         Assert.Contains("VTS_01_1.VOB", copied)
         Assert.Contains("VTS_01 - Stream Information.txt", copied)
@@ -53,8 +51,7 @@ Public Class DecryptTests
         Assert.Contains("VTS_01 - 0x81 - Audio - AC3 - 2ch - 48kHz - German - DELAY -5ms.ac3", copied)
         DVXApp.UI(Sub()
                       Assert.Equal(dir & "copy/VTS_01_1.VOB", p.SourceFiles(0))
-                      p.Source = p.SourceFiles(0)
-                      g.Main.FindFiles()
+                      Assert.Equal(dir & "copy/VTS_01_1.d2v", p.Source)
                       Assert.Equal({"0x80", "0x81"}, p.Audiostreams.Cast(Of Audiostream).Skip(1).Select(Function(i) i.Value))
                       Assert.Equal("English", g.GetLanguage(CType(p.Audiostreams(1), Audiostream).Name).Name)
                       Assert.Equal("German", g.GetLanguage(CType(p.Audiostreams(2), Audiostream).Name).Name)
