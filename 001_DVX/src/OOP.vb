@@ -145,6 +145,7 @@ Public Module OOP
     Public Sub ExecuteAudio()
         Dim offset As Integer
         Dim start As Date
+        Dim encoded As String
 
         ' Video bitrate before this track, so the log can show the change.
         offset = p.Bitrate
@@ -157,11 +158,13 @@ Public Module OOP
             ProcessHelp.Start(GetBSArgs(p.Audio0), True, s.ProcessPriority)
             ' A run that wrote nothing (the converter rejected the command line) leaves the track as
             ' it was.
-            If Not File.Exists(GetTargetFile(p.Audio0.File, p.Audio0.BS)) Then
-                Log.Line("Output not found: " + GetTargetFile(p.Audio0.File, p.Audio0.BS))
+            encoded = GetTargetFile(p.Audio0.File, p.Audio0.BS)
+
+            If Not File.Exists(encoded) Then
+                Log.Line("Output not found: " + encoded)
             Else
                 ' Must follow the encoder run: GetBSArgs above still needs the original input path.
-                p.Audio0.File = GetTargetFile(p.Audio0.File, p.Audio0.BS)
+                p.Audio0.File = encoded
 
                 ' When the target length differs from the source, the measured bitrate is based on the
                 ' source length.
@@ -199,10 +202,12 @@ Public Module OOP
             ProcessHelp.Start(GetBSArgs(p.Audio1), True, s.ProcessPriority)
             ' A run that wrote nothing (the converter rejected the command line) leaves the track as
             ' it was.
-            If Not File.Exists(GetTargetFile(p.Audio1.File, p.Audio1.BS)) Then
-                Log.Line("Output not found: " + GetTargetFile(p.Audio1.File, p.Audio1.BS))
+            encoded = GetTargetFile(p.Audio1.File, p.Audio1.BS)
+
+            If Not File.Exists(encoded) Then
+                Log.Line("Output not found: " + encoded)
             Else
-                p.Audio1.File = GetTargetFile(p.Audio1.File, p.Audio1.BS)
+                p.Audio1.File = encoded
 
                 If p.TargetSeconds <> p.SourceSeconds Then
                     p.Audio1.Bitrate = FileHelp.GetBitrate(p.Audio1.File, p.SourceSeconds)
