@@ -242,13 +242,7 @@ Partial Public Class MainForm
 
     Function SaveDialog() As Boolean
         Dim d As New SaveFileDialog
-
-        If p.Source = "" Then
-            d.InitialDirectory = Frequently.GetMostFrequentDir(s.MostFrequentProfilesDir)
-        Else
-            d.InitialDirectory = Filepath.GetDir(p.Source)
-        End If
-
+        d.InitialDirectory = GetProjectDir()
         d.DefaultExt = "dvx"
         d.Filter = FileDialogFilter.GetDVXProject()
         d.FileName = p.Name
@@ -263,6 +257,18 @@ Partial Public Class MainForm
 
         SaveProfile(d.FileName)
         Return True
+    End Function
+
+    ''' <summary>
+    ''' Where the project dialogs start: the source's folder, without a source the folder projects
+    ''' are most often saved in.
+    ''' </summary>
+    Function GetProjectDir() As String
+        If p.Source = "" Then
+            Return Frequently.GetMostFrequentDir(s.MostFrequentProfilesDir)
+        Else
+            Return Filepath.GetDir(p.Source)
+        End If
     End Function
 
     Function OpenProfile(ByVal path As String, _

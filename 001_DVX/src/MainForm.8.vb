@@ -5,13 +5,7 @@ Partial Public Class MainForm
     Public Sub OpenDVXProjectFile()
         Dim d As New OpenFileDialog
         d.Filter = FileDialogFilter.GetDVXProject()
-
-        ' The same start folder as SaveDialog.
-        If p.Source = "" Then
-            d.InitialDirectory = Frequently.GetMostFrequentDir(s.MostFrequentProfilesDir)
-        Else
-            d.InitialDirectory = Filepath.GetDir(p.Source)
-        End If
+        d.InitialDirectory = GetProjectDir()
 
         If d.ShowDialog() = DialogResult.OK Then OpenProfile(d.FileName)
     End Sub
