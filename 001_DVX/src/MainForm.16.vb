@@ -1,5 +1,3 @@
-Imports System.Threading
-
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
@@ -19,10 +17,7 @@ Partial Public Class MainForm
     ''' </summary>
     <VBLib.GridSpace.Name("Encode a test of the current settings")> _
     Public Sub TestEncode()
-        Dim t As New Thread(AddressOf EncodeTest)
-        t.Start()
-        _FormWait = New WaitForm()
-        _FormWait.ShowDialog()
+        RunBehindWaitForm(AddressOf EncodeTest)
     End Sub
 
     ''' <summary>

@@ -287,12 +287,7 @@ Partial Public Class MainForm
 
         ' A width of 0 triggers CreateFiles. It runs on a worker thread while the modal wait form
         ' keeps the UI responsive.
-        If p.SourceWidth = 0 Then
-            Dim t As New Thread(AddressOf CreateFiles)
-            t.Start()
-            _FormWait = New WaitForm()
-            _FormWait.ShowDialog()
-        End If
+        If p.SourceWidth = 0 Then RunBehindWaitForm(AddressOf CreateFiles)
     End Sub
 
     Sub tbSource_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbSource.DoubleClick

@@ -31,19 +31,27 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Runs CompTest on a worker thread behind the modal wait form, as tbSource_TextChanged runs
-    ''' CreateFiles; CompTest closes the wait form when it ends. Called from CreateFiles' own worker
-    ''' thread, whose wait form is already up, it runs CompTest there directly.
+    ''' Runs work on a worker thread while the modal wait form keeps the UI responsive; work closes
+    ''' the wait form (WaitForm._IsActiv = False) when it ends.
+    ''' </summary>
+    Sub RunBehindWaitForm(ByVal work As ThreadStart)
+        Dim t As New Thread(work)
+        t.Start()
+        _FormWait = New WaitForm()
+        _FormWait.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Runs CompTest behind the wait form, as tbSource_TextChanged runs CreateFiles; CompTest
+    ''' closes the wait form when it ends. Called from CreateFiles' own worker thread, whose wait
+    ''' form is already up, it runs CompTest there directly.
     ''' </summary>
     <VBLib.GridSpace.Name("Start the compressibility check")> _
     Sub StartCompTest()
         If InvokeRequired Then
             CompTest()
         Else
-            Dim t As New Thread(AddressOf CompTest)
-            t.Start()
-            _FormWait = New WaitForm()
-            _FormWait.ShowDialog()
+            RunBehindWaitForm(AddressOf CompTest)
         End If
     End Sub
 
