@@ -29,11 +29,7 @@ Partial Public Class MainForm
     Sub EncodeTest()
         Dim script As New VDScript
         Dim path As String = Filepath.GetDir(p.Source) + p.Name + "_Test"
-        Dim avs As String = StringHelp.FixBreak(g.SolveMacros(p.AVS) + vbCrLf)
-        avs = avs.Replace(vbCrLf + "Return ", vbCrLf).Replace(vbCrLf + "return ", vbCrLf)
-        Dim modulus As Integer = Math.Max(14, CInt(p.TargetSeconds * Target.GetRate / 1500))
-        avs += GetTrim() + vbCrLf + "SelectRangeEvery(" + CInt((modulus * 100) / p.CompTest).ToString + "," + modulus.ToString + ")" + vbCrLf
-        StringHelp.ToFile(path + ".avs", avs)
+        StringHelp.ToFile(path + ".avs", GetSampledScript())
 
         Dim creditsStart As Integer = p.CreditsStart
         Dim avi As New AVIFile

@@ -440,10 +440,11 @@ Partial Public Class MainForm
         Next
     End Sub
 
-    Sub CompTest()
-        Dim VD As New VDScript
-        Dim buffer As Long
-        Dim AVIASM As AVIFile
+    ''' <summary>
+    ''' The project's script cut by its trim and sampled by p.CompTest percent, the frames the
+    ''' compressibility check and the test encode encode.
+    ''' </summary>
+    Function GetSampledScript() As String
         Dim avs As String
         Dim modulus As Integer
         avs = g.SolveMacros(p.AVS) + vbCrLf
@@ -462,7 +463,14 @@ Partial Public Class MainForm
         ' With modulus 90 and CompTest 5 this is (1800, 90), i.e. 5 % of the frames. p.CompTest
         ' must be greater than zero.
         avs = avs + "SelectRangeEvery(" + CInt((modulus * 100) / p.CompTest).ToString + "," + modulus.ToString + ")" + vbCrLf
-        StringHelp.ToFile(Filepath.GetDir(p.Source) + p.Name + "_Temp.avs", avs)
+        Return avs
+    End Function
+
+    Sub CompTest()
+        Dim VD As New VDScript
+        Dim buffer As Long
+        Dim AVIASM As AVIFile
+        StringHelp.ToFile(Filepath.GetDir(p.Source) + p.Name + "_Temp.avs", GetSampledScript())
         ' Runs before the codec's compression values are read on the next two lines.
         p.Codec.SetCompTest()
         VD.Open(Filepath.GetDir(p.Source) + p.Name + "_Temp.avs")
