@@ -175,11 +175,11 @@ Public MustInherit Class Package
         Dim path = GetPath(False)
         If path = "" Then Return ""
 
-        If FixedDir <> "" AndAlso Filepath.GetDir(path).ToLower <> FixedDir.ToLower Then
+        If IsOutsideFixedDir(path) Then
             Return OOP.Res("The file must be located in the following directory:") & " " & FixedDir
         End If
 
-        If ClassID <> "" AndAlso Not OOP.g.VerifyCOMServer(ClassID.Trim("{"c, "}"c)) Then
+        If IsUnregistered() Then
             Return OOP.Res("The DirectShow filter is not registered.")
         End If
 
@@ -222,14 +222,14 @@ Public MustInherit Class Package
             path = GetPath(False)
         End If
 
-        If path <> "" AndAlso FixedDir <> "" AndAlso Filepath.GetDir(path).ToLower <> FixedDir.ToLower Then
+        If path <> "" AndAlso IsOutsideFixedDir(path) Then
             FileHelp.Copy(path, FixedDir & Filename)
             path = FixedDir & Filename
         End If
 
         If path <> "" Then SetPath(path)
 
-        If path <> "" AndAlso ClassID <> "" AndAlso Not OOP.g.VerifyCOMServer(ClassID.Trim("{"c, "}"c)) Then
+        If path <> "" AndAlso IsUnregistered() Then
             ProcessHelp.Start(CommonDirs.System & "regsvr32.exe /s """ & path & """", True)
         End If
 
@@ -237,6 +237,17 @@ Public MustInherit Class Package
             MessageBoxHelp.Show(OOP.Res("Please restart DVX."), "DVX", MessageBoxIcon.Information)
         End If
     End Sub
+
+    Private Function IsOutsideFixedDir(ByVal path As String) As Boolean
+        Return FixedDir <> "" AndAlso Filepath.GetDir(path).ToLower <> FixedDir.ToLower
+    End Function
+
+    ''' <summary>
+    ''' A DirectShow filter whose class is not registered.
+    ''' </summary>
+    Private Function IsUnregistered() As Boolean
+        Return ClassID <> "" AndAlso Not OOP.g.VerifyCOMServer(ClassID.Trim("{"c, "}"c))
+    End Function
 
     ''' <summary>
     ''' Where DownloadForm saves the download.
