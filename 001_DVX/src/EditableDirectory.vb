@@ -18,14 +18,7 @@ Public Class EditableDirectory
     ''' </summary>
     Public Overridable Property Path() As String
         Get
-            Dim ret As String = ""
-            Dim key = RegistryRootKey.OpenSubKey(RegistryKeyName)
-
-            If key IsNot Nothing Then
-                ret = CStr(key.GetValue(RegistryValueName, ""))
-                key.Close()
-            End If
-
+            Dim ret = New RegistryHelp(RegistryRootKey).GetString(RegistryKeyName, RegistryValueName)
             If ret = "" Then ret = GetDefaultPath()
 
             Return DirPath.AppendSeparator(ret)
