@@ -14,12 +14,8 @@ Public Class SettingsGeneral
         InitializeComponent()
 
         ' Items are filled before the base Init binds settings, so the stored priority is found in
-        ' the list. Languages are the files SetupForm offers.
-        For Each i In DirectoryHelp.GetFilePaths(CommonDirs.Startup + "Languages")
-            If Filepath.GetExt(i) = ".txt" AndAlso Not StringHelp.Contains(i, "Last modified") Then
-                cbLanguage.Items.Add(Filepath.GetName(i))
-            End If
-        Next
+        ' the list. Languages are the ones SetupForm offers.
+        cbLanguage.Items.AddRange(SetupForm.GetLanguages.ToArray)
         cbLanguage.Text = OOP.g.Language
 
         For Each i As ProcessPriorityClass In [Enum].GetValues(GetType(ProcessPriorityClass))

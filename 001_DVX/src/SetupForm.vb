@@ -12,15 +12,26 @@ Public Class SetupForm
 
     End Sub
 
-    Private Sub SetupForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    ''' <summary>
+    ''' The languages DVX offers: the names of the text files in its Languages folder.
+    ''' </summary>
+    Shared Function GetLanguages() As StringList
+        Dim ret As New StringList
+
         For Each i In DirectoryHelp.GetFilePaths(CommonDirs.Startup + "Languages")
             If Filepath.GetExt(i) = ".txt" Then
                 ' Files whose path contains "Last modified" are never offered as a language.
                 If Not StringHelp.Contains(i, "Last modified") Then
-                    cbLanguage.Items.Add(Filepath.GetName(i))
+                    ret.Add(Filepath.GetName(i))
                 End If
             End If
         Next
+
+        Return ret
+    End Function
+
+    Private Sub SetupForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        cbLanguage.Items.AddRange(GetLanguages.ToArray)
         ' English is preselected on every load, whatever language was set before.
         g.Language = "English"
         cbLanguage.Text = g.Language
