@@ -40,14 +40,7 @@ Partial Public Class PreviewForm
 
         ControlTranslationProvider.Translate()
         MenuItemTranslationProvider.Translate()
-        ' Each generated item's own KeyDown handler is detached, and Preview_KeyDown dispatches
-        ' shortcuts instead. That handler scans the shared GenericMenuItemsList, so one key press
-        ' runs the matching items of every open preview.
-        GenericMenuItems = GenericMenuItem.BuildMenu(cmMain, CType(ObjectHelp.GetClone(OOP.s.ContextMenuPreview), GenericMenuItem), Me)
-        For Each item As GenericMenuItem In GenericMenuItems.Values
-            RemoveHandler Me.KeyDown, AddressOf item.HandlesFormKeyDown
-        Next
-        GenericMenuItemsList.Add(GenericMenuItems)
+        BuildMenu()
 
         mPath = path
         ' SharedSetPos is Shared, so every open preview receives each position, this one included.
@@ -67,6 +60,20 @@ Partial Public Class PreviewForm
             ShowButtons(False)
             pTrack.Visible = False
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Builds the context menu from the settings.
+    ''' </summary>
+    Private Sub BuildMenu()
+        ' Each generated item's own KeyDown handler is detached, and Preview_KeyDown dispatches
+        ' shortcuts instead. That handler scans the shared GenericMenuItemsList, so one key press
+        ' runs the matching items of every open preview.
+        GenericMenuItems = GenericMenuItem.BuildMenu(cmMain, CType(ObjectHelp.GetClone(OOP.s.ContextMenuPreview), GenericMenuItem), Me)
+        For Each item As GenericMenuItem In GenericMenuItems.Values
+            RemoveHandler Me.KeyDown, AddressOf item.HandlesFormKeyDown
+        Next
+        GenericMenuItemsList.Add(GenericMenuItems)
     End Sub
 
     Private Sub pVideo_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles pVideo.Paint
@@ -562,8 +569,7 @@ Partial Public Class PreviewForm
     End Sub
 
     ''' <summary>
-    ''' Edits the preview menu; OK keeps it in the settings and builds this window's menu anew,
-    ''' the way New builds it.
+    ''' Edits the preview menu; OK keeps it in the settings and builds this window's menu anew.
     ''' </summary>
     <Name("Open the menu editor")> _
     Sub OpenMenuEditor()
@@ -572,11 +578,7 @@ Partial Public Class PreviewForm
         If f.ShowDialog() = DialogResult.OK Then
             OOP.s.ContextMenuPreview = f.TheGenericMenuItem
             GenericMenuItemsList.Remove(GenericMenuItems)
-            GenericMenuItems = GenericMenuItem.BuildMenu(cmMain, CType(ObjectHelp.GetClone(OOP.s.ContextMenuPreview), GenericMenuItem), Me)
-            For Each item As GenericMenuItem In GenericMenuItems.Values
-                RemoveHandler Me.KeyDown, AddressOf item.HandlesFormKeyDown
-            Next
-            GenericMenuItemsList.Add(GenericMenuItems)
+            BuildMenu()
         End If
 
         f.Dispose()
