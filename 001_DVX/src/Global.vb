@@ -1428,7 +1428,8 @@ Public Class [Global]
 			' Lines holding ":\" are taken as paths, and the regex keeps the drive letter through
 			' to the line end: "3 D:\movie\vts_01_1.vob" gives "D:\movie\vts_01_1.vob". If no word
 			' character comes before ":\", an empty string is added, since Match.Value is "" on
-			' failure.
+			' failure. Lines whose path starts with "/", after the file number if any, are taken
+			' from the "/" on: "0 /movie/vts_01_1.vob" gives "/movie/vts_01_1.vob".
 			If StringHelp.Contains(line, ":\") OrElse Regex.IsMatch(line, "^(\d+ )?/") Then
 				ret.Add(Regex.Match(line, "\w:\\.+$|/.+$").Value)
 			End If
