@@ -17,15 +17,13 @@ Public Class AudioTests
     ''' DVX started with BeSweet's stand-in found, a 4 s source and the two tracks chosen.
     ''' </summary>
     Shared Sub StartWithTracks(ByVal wav As String, ByVal ac3 As String)
-        Dir = IO.Path.Combine(IO.Path.GetTempPath, "dvx-audio-" & Guid.NewGuid.ToString("N")) & "/"
-        IO.Directory.CreateDirectory(Dir)
-        FFmpeg("-f lavfi -i anoisesrc=d=4:c=pink:r=44100:a=0.3 -ac 2 """ & Dir & "a.wav""")
-        FFmpeg("-f lavfi -i anoisesrc=d=4:c=pink:r=48000:a=0.3 -ac 2 -c:a ac3 -b:a 192k """ & Dir & "b.ac3""")
-        FFmpeg("-f lavfi -i testsrc=d=4:s=64x48:r=25 -c:v mpeg4 """ & Dir & "v.avi""")
+        Dir = DVXApp.NewDir("dvx-audio-")
+        DVXApp.FFmpeg("-f lavfi -i anoisesrc=d=4:c=pink:r=44100:a=0.3 -ac 2 """ & Dir & "a.wav""")
+        DVXApp.FFmpeg("-f lavfi -i anoisesrc=d=4:c=pink:r=48000:a=0.3 -ac 2 -c:a ac3 -b:a 192k """ & Dir & "b.ac3""")
+        DVXApp.FFmpeg("-f lavfi -i testsrc=d=4:s=64x48:r=25 -c:v mpeg4 """ & Dir & "v.avi""")
         DVXApp.Start()
-        Dim repo = IO.Path.GetFullPath(DVXApp.BinDir & "../../../../")
         DVXApp.UI(Sub()
-                      Paths.GetPackage("BeSweet").SetPath(repo & "stubs/programs/BeSweet.exe")
+                      Paths.GetPackage("BeSweet").SetPath(DVXApp.Root & "stubs/programs/BeSweet.exe")
                       p.Source = Dir & "v.avi"
                       p.Name = "v"
                       p.AVS = "#Source" & vbCrLf & "AVISource(""" & Dir & "v.avi"")" & vbCrLf & "#End Source"
@@ -33,12 +31,6 @@ Public Class AudioTests
                       g.Main.tbAudioFile0.Text = If(wav = "", "", Dir & wav)
                       g.Main.tbAudioFile1.Text = If(ac3 = "", "", Dir & ac3)
                   End Sub)
-    End Sub
-
-    Shared Sub FFmpeg(ByVal args As String)
-        Dim pr = Process.Start(New ProcessStartInfo("ffmpeg", "-v error -y " & args) With {.UseShellExecute = False})
-        pr.WaitForExit()
-        Assert.Equal(0, pr.ExitCode)
     End Sub
 
     ''' <summary>
@@ -50,15 +42,8 @@ Public Class AudioTests
         DVXApp.WaitFor(Function() r.IsCompleted)
     End Sub
 
-    ''' <summary>
-    ''' A control of a form that DVX declares Friend.
-    ''' </summary>
-    Shared Function C(Of T)(ByVal form As Form, ByVal name As String) As T
-        Return CType(form.GetType.GetProperty(name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(form), T)
-    End Function
-
     Shared Sub LoadProfile(ByVal f As AudioForm, ByVal name As String)
-        Dim lb = C(Of ListBox)(f, "lbProfiles")
+        Dim lb = f.lbProfiles
         lb.SelectedIndex = lb.FindStringExact(name)
         f.bLoad.PerformClick()
     End Sub
@@ -134,8 +119,7 @@ Public Class AudioTests
 
     Public Shared Sub OptionsBody()
         StartWithTracks("a.wav", "")
-        Dim opened = Dir & "xdg-open.log"
-        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", opened)
+        Dim opened = DVXApp.RecordOpened()
         Dim form As AudioForm = Nothing
         Dim r = DVXApp.Dialog(Of AudioForm)(Sub() g.Main.bConfigAudio0.PerformClick(),
                                             Sub(f)
@@ -151,35 +135,36 @@ Public Class AudioTests
                                                 f.tbBS.Text = f.tbBS.Text.Replace("-q 0.300", "-q 0.100").Replace(""" )", """ -2ch )")
                                                 Assert.Equal("0.100", f.cbOGG.Text)
                                                 Assert.True(f.cbx2ch.Checked)
-                                                C(Of TextBox)(f, "tbBatch").Text = "echo "
+                                                f.tbBatch.Text = "echo "
                                             End Sub)
         ' Each macro button inserts the chosen macro at the caret of its box.
         ' (Batch first: a batch edit rebuilds the command line and the script from the options.)
         For Each name In {"bBatchMacro", "bMacroBS", "bMacroVD"}
-            Dim button = C(Of Button)(form, name)
-            Dim box = C(Of TextBox)(form, If(name = "bBatchMacro", "tbBatch", "tb" & name.Substring(6)))
+            Dim button = DVXApp.Ctl(Of Button)(form, name)
+            Dim box = DVXApp.Ctl(Of TextBox)(form, If(name = "bBatchMacro", "tbBatch", "tb" & name.Substring(6)))
             DVXApp.Dialog(Of MacrosForm)(Sub()
                                              box.SelectionStart = box.TextLength
                                              button.PerformClick()
                                          End Sub,
                                          Sub(m)
-                                             C(Of ListBox)(m, "lbMacros").SelectedItem = "%audio_file1%"
-                                             C(Of Button)(m, "bInsert").PerformClick()
+                                             m.lbMacros.SelectedItem = "%audio_file1%"
+                                             m.bInsert.PerformClick()
                                          End Sub)
             DVXApp.WaitFor(Function() CBool(DVXApp.UI(Function() Not Application.OpenForms.OfType(Of MacrosForm).Any)))
         Next
         form.Invoke(Sub()
                         Assert.Contains("%audio_file1%", form.tbBS.Text)
                         Assert.Contains("%audio_file1%", form.tbVD.Text)
-                        Assert.Equal("echo %audio_file1%", C(Of TextBox)(form, "tbBatch").Text)
+                        Assert.Equal("echo %audio_file1%", form.tbBatch.Text)
                         form.bOpen.PerformClick()
                         GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form.ll_BeSweet, {New LinkLabelLinkClickedEventArgs(Nothing)})
                         form.bOK.PerformClick()
                     End Sub)
         DVXApp.WaitFor(Function() r.IsCompleted)
-        DVXApp.WaitFor(Function() IO.File.Exists(opened) AndAlso IO.File.ReadAllLines(opened).Contains(Dir & "a.wav") _
-                           AndAlso IO.File.ReadAllLines(opened).Contains("http://dspguru.doom9.net"))
-        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", Nothing)
+        DVXApp.WaitFor(Function()
+                           Dim lines = IO.File.ReadAllLines(opened)
+                           Return lines.Contains(Dir & "a.wav") AndAlso lines.Contains("http://dspguru.doom9.net")
+                       End Function)
         DVXApp.UI(Sub()
                       Assert.Contains("-2ch ) -ogg( -q 0.100 )", p.Audio0.BS)
                       Assert.Contains("%audio_file1%", p.Audio0.BS)
@@ -199,9 +184,9 @@ Public Class AudioTests
                         LoadProfile(f, "MP3 VBR 128 KBit/s")
                         f.tbProfile.Text = "My MP3"
                         f.bSave.PerformClick()
-                        Dim lb = C(Of ListBox)(f, "lbProfiles")
+                        Dim lb = f.lbProfiles
                         lb.SelectedIndex = lb.FindStringExact("My MP3")
-                        C(Of Button)(f, "bUp").PerformClick()
+                        f.bUp.PerformClick()
                         lb.SelectedIndex = lb.FindStringExact("Mux OGG")
                         f.bDelete.PerformClick()
                         f.bCancel.PerformClick()
@@ -232,9 +217,9 @@ Public Class AudioTests
     ''' </summary>
     Public Shared Sub DecodeBody()
         StartWithTracks("", "")
-        FFmpeg("-f lavfi -i sine=d=2:r=48000 -ac 2 -c:a mp2 """ & Dir & "c.mp2""")
+        DVXApp.FFmpeg("-f lavfi -i sine=d=2:r=48000 -ac 2 -c:a mp2 """ & Dir & "c.mp2""")
         Advanced(0, Sub(f)
-                        C(Of TextBox)(f, "tbBatch").Text = "echo %audio_file1%> """ & Dir & "batch.txt"""
+                        f.tbBatch.Text = "echo %audio_file1%> """ & Dir & "batch.txt"""
                         f.bOK.PerformClick()
                     End Sub)
         DVXApp.UI(Sub()

@@ -38,22 +38,6 @@ Public Class AviSynthTests
         table(Keys.ControlKey) = If(down, CByte(&H80), CByte(0))
     End Sub
 
-    ''' <summary>
-    ''' Waits for a message box with that caption and answers it; returns its text.
-    ''' </summary>
-    Public Shared Function AnswerMessageBox(ByVal caption As String, ByVal answer As DialogResult) As String
-        Dim box As Form = Nothing
-        DVXApp.WaitFor(Function()
-                           box = CType(DVXApp.UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f.Text = caption AndAlso f.Visible)), Form)
-                           Return box IsNot Nothing
-                       End Function)
-        Return CStr(DVXApp.UI(Function()
-                                  Dim text = CStr(box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-                                  box.GetType.GetMethod(StrConv(answer.ToString, VbStrConv.ProperCase) & "Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {box, EventArgs.Empty})
-                                  Return text
-                              End Function))
-    End Function
-
     Shared Function Region(ByVal script As String, ByVal name As String) As String
         Return Regex.Match(script, "#" & name & "\r?\n([\s\S]*?)\r?\n?#End " & name).Groups(1).Value
     End Function
@@ -64,8 +48,7 @@ Public Class AviSynthTests
 
     Public Shared Sub QuickChoiceButtonsBody()
         Start()
-        Dim dir = Path.Combine(Path.GetTempPath, "dvx-" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(dir)
+        Dim dir = DVXApp.NewDir("dvx-")
         DVXApp.UI(Sub()
                       p.Source = dir & "movie.avi"
                       p.Name = "movie"
@@ -103,11 +86,10 @@ Public Class AviSynthTests
         ' A script without the Noise region: a warning, and the other regions still switch.
         DVXApp.UI(Sub() p.AVS = Regex.Replace(p.AVS, "#Noise[\s\S]+#End Noise", ""))
         g.Main.BeginInvoke(New MethodInvoker(AddressOf g.Main.rbAviSynthMenu9.PerformClick))
-        Assert.Contains("""Noise"" couldn't be found", AnswerMessageBox("DVX Warning", DialogResult.OK))
+        Assert.Contains("""Noise"" couldn't be found", DVXApp.AnswerMessageBox(DialogResult.OK, "DVX Warning"))
         DVXApp.WaitFor(Function() Region(CStr(DVXApp.UI(Function() p.AVS)), "Resize").StartsWith("LanczosResize"))
         Assert.DoesNotContain("FluxSmooth", CStr(DVXApp.UI(Function() p.AVS)))
         Directory.Delete(dir, True)
-        DVXApp.UI(Sub() OldProfile = p) ' leaves without the save prompt
     End Sub
 
     <Fact()> Public Sub EditorEditsTheProjectScripts()
@@ -155,7 +137,6 @@ Public Class AviSynthTests
                       Assert.StartsWith("#credits", p.AVSCredits)
                       Assert.Equal(movie, p.AVS)
                   End Sub)
-        DVXApp.UI(Sub() OldProfile = p) ' leaves without the save prompt
     End Sub
 
     <Fact()> Public Sub ProfileIsOfferedAfterRestart()
@@ -188,7 +169,6 @@ Public Class AviSynthTests
                       ed.bLoadProfile.PerformClick()
                       Assert.Equal("LanczosResize(%target_width%,%target_height%)", ed.te.Document.TextContent)
                   End Sub)
-        DVXApp.UI(Sub() OldProfile = p) ' leaves without the save prompt
     End Sub
 
     <Fact()> Public Sub FilterDescriptionIsSavedAndReloaded()
@@ -208,7 +188,7 @@ Public Class AviSynthTests
                                                f.tbFilterDescription.Text = "Smooths over time."
                                                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
                                            End Sub)
-            AnswerMessageBox("Save", DialogResult.Yes)
+            DVXApp.AnswerMessageBox(DialogResult.Yes, "Save")
             DVXApp.WaitFor(Function() CBool(DVXApp.UI(Function() Not Application.OpenForms.OfType(Of FilterEditor).Any)))
             Assert.Contains("<description>Smooths over time.</description>", File.ReadAllText(defs & "/FluxSmooth.xml"))
             DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() g.Filters.GetFilter("FluxSmoothT").Description)) = "Smooths over time.")

@@ -7,8 +7,6 @@ Imports DVX.OOP
 ''' </summary>
 Public Class CalculatorTests
 
-    Friend Shared ReadOnly Root As String = IO.Path.GetFullPath(IO.Path.Combine(DVXApp.BinDir, "..", "..", "..", "..")) & "/"
-
     ''' <summary>
     ''' A 10 s 320x240 AVI made by ffmpeg in a new folder.
     ''' </summary>
@@ -28,7 +26,7 @@ Public Class CalculatorTests
         Dim source As String = MakeSource()
         DVXApp.Start()
         DVXApp.UI(Sub()
-                      Paths.GetPackage("VirtualDubMod").SetPath(Root & "stubs/programs/VirtualDubMod.exe")
+                      Paths.GetPackage("VirtualDubMod").SetPath(DVXApp.Root & "stubs/programs/VirtualDubMod.exe")
                       ' The avifil32 stand-in does not yet open the scripts with a 0x0 resize written
                       ' while the source is new, so the target size the loading replaces is set first.
                       p.Width = 320
@@ -95,13 +93,16 @@ Public Class CalculatorTests
                       Next
                   End Sub)
         Dim tips As New List(Of String)
-        Dim tip As Func(Of String) = Function() CStr(DVXApp.UI(Function() CType(Member(g.Main, "lblTip"), Label).Text))
+        Dim tip As String = CStr(DVXApp.UI(Function() g.Main.lblTip.Text))
 
-        Do While tip() <> Res("ResOK")
-            Assert.DoesNotContain(tip(), tips)
-            tips.Add(tip())
+        Do While tip <> Res("ResOK")
+            Assert.DoesNotContain(tip, tips)
+            tips.Add(tip)
             Assert.True(tips.Count < 20, String.Join(" | ", tips))
-            DVXApp.UI(Sub() g.Main.bNext.PerformClick())
+            tip = CStr(DVXApp.UI(Function()
+                                     g.Main.bNext.PerformClick()
+                                     Return g.Main.lblTip.Text
+                                 End Function))
         Loop
 
         Assert.Contains(Res("Please crop the video in order to remove black borders"), tips)

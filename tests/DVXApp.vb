@@ -10,6 +10,10 @@ Public Class DVXApp
     Inherits MarshalByRefObject
 
     Public Shared ReadOnly BinDir As String = IO.Path.GetDirectoryName(GetType(DVXApp).Assembly.Location) & IO.Path.DirectorySeparatorChar
+    ''' <summary>
+    ''' The repository's folder, ending with "/".
+    ''' </summary>
+    Public Shared ReadOnly Root As String = IO.Path.GetFullPath(IO.Path.Combine(BinDir, "..", "..", "..", "..")) & "/"
 
     ''' <summary>
     ''' Runs the Shared Sub `method` of `type` in a new AppDomain; a failure there fails the test here.
@@ -58,8 +62,7 @@ Public Class DVXApp
     ''' A fresh settings folder and the registry values a start reads.
     ''' </summary>
     Public Shared Sub Seed(Optional ByVal language As String = "English")
-        Dim settings As String = IO.Path.Combine(IO.Path.GetTempPath, "dvx-" & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
-        IO.Directory.CreateDirectory(settings)
+        Dim settings As String = NewDir()
         Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\DVX")
         key.SetValue("SettingsDir", settings)
         key.SetValue("Language", language)
@@ -202,6 +205,28 @@ Public Class DVXApp
     End Function
 
     ''' <summary>
+    ''' Runs ffmpeg quietly with these arguments, overwriting its output; it must succeed.
+    ''' </summary>
+    Public Shared Sub FFmpeg(ByVal args As String)
+        Dim pr = Process.Start(New ProcessStartInfo("ffmpeg", "-nostdin -v error -y " & args) With {.UseShellExecute = False})
+        pr.WaitForExit()
+        Assert.Equal(0, pr.ExitCode)
+    End Sub
+
+    ''' <summary>
+    ''' Starts DVX.exe with /?, confirms the command-line help it shows and waits until it has ended.
+    ''' </summary>
+    Public Shared Sub ConfirmCommandLineHelp()
+        Dim dvx As Process = StartProcess("/?")
+        Try
+            Process.Start("xdotool", "key --window " & WaitForWindow("Command line") & " Return").WaitForExit()
+            Assert.True(dvx.WaitForExit(20000))
+        Finally
+            If Not dvx.HasExited Then dvx.Kill()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Waits for a top-level window with this exact title on the display; gives its X window id.
     ''' </summary>
     Public Shared Function WaitForWindow(ByVal title As String) As String
@@ -235,6 +260,52 @@ Public Class DVXApp
                                                                 End Try
                                                             End Sub))
     End Function
+
+    ''' <summary>
+    ''' A new empty folder in the temp folder, ending with a separator.
+    ''' </summary>
+    Public Shared Function NewDir(Optional ByVal prefix As String = "dvx-") As String
+        Dim ret As String = IO.Path.Combine(IO.Path.GetTempPath, prefix & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(ret)
+        Return ret
+    End Function
+
+    ''' <summary>
+    ''' Waits for a visible form of the program whose class has this name (Mono's own dialogs, e.g.
+    ''' "MessageBoxForm"), with this caption when one is given.
+    ''' </summary>
+    Public Shared Function WaitForForm(ByVal typeName As String, Optional ByVal caption As String = Nothing, Optional ByVal seconds As Integer = 30) As Form
+        Dim ret As Form = Nothing
+        WaitFor(Function()
+                    ret = CType(UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = typeName AndAlso f.Visible AndAlso (caption Is Nothing OrElse f.Text = caption))), Form)
+                    Return ret IsNot Nothing
+                End Function, seconds)
+        Return ret
+    End Function
+
+    ''' <summary>
+    ''' Waits for a message box (with this caption when one is given), answers it and gives its
+    ''' text.
+    ''' </summary>
+    Public Shared Function AnswerMessageBox(ByVal answer As DialogResult, Optional ByVal caption As String = Nothing, Optional ByVal seconds As Integer = 30) As String
+        Dim box As Form = WaitForForm("MessageBoxForm", caption, seconds)
+        Return CStr(box.Invoke(Function()
+                                   box.DialogResult = answer
+                                   Return box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
+                               End Function))
+    End Function
+
+    ''' <summary>
+    ''' Chooses path in the open folder browser (Mono's: a form holding the dialog in "owner").
+    ''' </summary>
+    Public Shared Sub PickFolder(ByVal path As String, Optional ByVal seconds As Integer = 30)
+        Dim box As Form = WaitForForm("DialogForm", seconds:=seconds)
+        box.Invoke(Sub()
+                       Dim fbd = CType(box.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box), FolderBrowserDialog)
+                       fbd.SelectedPath = path
+                       CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fbd), Button).PerformClick()
+                   End Sub)
+    End Sub
 
     ''' <summary>
     ''' Gives the file in which tests/stubs/xdg-open records what DVX asks the desktop to open.

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports DVX
 Imports DVX.OOP
 
@@ -15,7 +14,7 @@ Public Class DecryptTests
     End Sub
 
     Public Shared Sub DecryptBody()
-        Dim dir = IO.Path.Combine(IO.Path.GetTempPath, "dvx-decrypt-" & Guid.NewGuid.ToString("N")) & "/"
+        Dim dir = DVXApp.NewDir("dvx-decrypt-")
         MakeDVD(dir)
         IO.Directory.CreateDirectory(dir & "full")
         IO.File.WriteAllText(dir & "full/old.txt", "")
@@ -23,19 +22,17 @@ Public Class DecryptTests
         Environment.SetEnvironmentVariable("DVD_DRIVE", dir & "DVD")
 
         DVXApp.Start()
-        Dim repo = IO.Path.GetFullPath(DVXApp.BinDir & "../../../../")
-        SourceTests.Locate("DVD2AVI")
-        DVXApp.UI(Sub() Paths.GetPackage("DVD Decrypter").SetPath(repo & "stubs/programs/DVDDecrypter.exe"))
+        SourceTests.Locate("DVD2AVI", "DVD Decrypter")
         Dim decrypt = DVXApp.ClickMenu("Action", "Decrypt...")
         Dim form = DVXApp.WaitForForm(Of DecryptForm)()
 
         ' A folder that is not empty is refused with the warning; an empty one is taken.
         form.BeginInvoke(New MethodInvoker(AddressOf form.bTargetDir.PerformClick))
-        PickFolder(dir & "full")
-        Assert.Equal("The directory is not empty", AviSynthTests.AnswerMessageBox("Warning", DialogResult.OK))
+        DVXApp.PickFolder(dir & "full")
+        Assert.Equal("The directory is not empty", DVXApp.AnswerMessageBox(DialogResult.OK, "Warning"))
         Assert.Equal("", CStr(form.Invoke(Function() form.tbTargetDir.Text)))
         form.BeginInvoke(New MethodInvoker(AddressOf form.bTargetDir.PerformClick))
-        PickFolder(dir & "copy")
+        DVXApp.PickFolder(dir & "copy")
         DVXApp.WaitFor(Function() CStr(form.Invoke(Function() form.tbTargetDir.Text)) = dir & "copy")
         form.Invoke(Sub()
                         form.cbDecryptDemuxAudio.Checked = True
@@ -82,21 +79,5 @@ Public Class DecryptTests
         pr.StandardError.ReadToEnd()
         pr.WaitForExit()
         Assert.Equal(0, pr.ExitCode)
-    End Sub
-
-    ''' <summary>
-    ''' Chooses path in the open folder browser (Mono's: a form holding the dialog in "owner").
-    ''' </summary>
-    Shared Sub PickFolder(ByVal path As String)
-        Dim box As Form = Nothing
-        DVXApp.WaitFor(Function()
-                           box = CType(DVXApp.UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Visible)), Form)
-                           Return box IsNot Nothing
-                       End Function)
-        box.Invoke(Sub()
-                       Dim fbd = CType(box.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box), FolderBrowserDialog)
-                       fbd.SelectedPath = path
-                       CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fbd), Button).PerformClick()
-                   End Sub)
     End Sub
 End Class

@@ -15,8 +15,7 @@ Public Class EncodeTests
     ''' Makes the source (name) and the AC3 tracks in a new folder.
     ''' </summary>
     Private Shared Function MakeSource(ByVal name As String) As String
-        Dir = IO.Path.Combine(IO.Path.GetTempPath, "dvx11-" & Guid.NewGuid.ToString("N")) & "/"
-        IO.Directory.CreateDirectory(Dir)
+        Dir = DVXApp.NewDir("dvx11-")
         Run("ffmpeg", "-v error -f lavfi -i mandelbrot=size=320x240:rate=25,trim=duration=10 -c:v mpeg4 -q:v 4 """ & Dir & name & """")
         For Each track In {"track1", "track2"}
             Run("ffmpeg", "-v error -f lavfi -i sine=duration=10 -ac 2 -c:a ac3 -b:a 64k """ & Dir & track & ".ac3""")
@@ -60,7 +59,7 @@ Public Class EncodeTests
     ''' </summary>
     Private Shared Sub SetPaths()
         s.WarningWrongPrograms = False
-        Dim programs As String = CalculatorTests.Root & "stubs/programs/"
+        Dim programs As String = DVXApp.Root & "stubs/programs/"
         For Each package As Package In Paths.GetPackages()
             If IO.File.Exists(programs & package.Filename) Then
                 package.SetPath(programs & package.Filename)

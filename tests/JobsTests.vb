@@ -11,7 +11,7 @@ Public Class JobsTests
 
     Shared Function MakeSource(ByVal name As String) As String
         Dim source As String = Dir & name & ".avi"
-        AudioTests.FFmpeg("-f lavfi -i testsrc=size=160x120:rate=25:duration=2 -c:v mpeg4 """ & source & """")
+        DVXApp.FFmpeg("-f lavfi -i testsrc=size=160x120:rate=25:duration=2 -c:v mpeg4 """ & source & """")
         Return source
     End Function
 
@@ -40,8 +40,7 @@ Public Class JobsTests
     End Sub
 
     <Fact()> Public Sub JobsKeptOverARestartRunInOrderWithOneShutdown()
-        Dir = IO.Path.Combine(IO.Path.GetTempPath, "dvx18-" & Guid.NewGuid.ToString("N")) & "/"
-        IO.Directory.CreateDirectory(Dir)
+        Dir = DVXApp.NewDir("dvx18-")
         Environment.SetEnvironmentVariable("DVX_TEST_JOBS", Dir)
         DVXApp.Run(GetType(JobsTests), NameOf(AddJobsBody))
         DVXApp.Run(GetType(JobsTests), NameOf(RunJobsBody))
@@ -52,7 +51,7 @@ Public Class JobsTests
         Dim a As String = MakeSource("a"), b As String = MakeSource("b")
         DVXApp.Start()
         DVXApp.UI(Sub()
-                      Paths.GetPackage("VirtualDubMod").SetPath(CalculatorTests.Root & "stubs/programs/VirtualDubMod.exe")
+                      Paths.GetPackage("VirtualDubMod").SetPath(DVXApp.Root & "stubs/programs/VirtualDubMod.exe")
                       p.Width = 160
                       p.Height = 120
                   End Sub)
@@ -75,12 +74,7 @@ Public Class JobsTests
 
         ' File > Exit, the save question answered No.
         g.Main.BeginInvoke(New MethodInvoker(AddressOf g.Main.ExitDVX))
-        Dim box As Form = Nothing
-        DVXApp.WaitFor(Function()
-                           box = CType(DVXApp.UI(Function() Application.OpenForms.OfType(Of Form).FirstOrDefault(Function(f) f.Text = Res("Save Project"))), Form)
-                           Return box IsNot Nothing
-                       End Function)
-        box.Invoke(Sub() box.DialogResult = DialogResult.No)
+        DVXApp.AnswerMessageBox(DialogResult.No, Res("Save Project"))
         DVXApp.WaitFor(Function() g.Main.IsDisposed)
     End Sub
 

@@ -151,7 +151,6 @@ Public Class MenuEditorTests
                       GetType(Form).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ed, {New KeyEventArgs(Keys.Control Or Keys.T)})
                       Assert.Equal(onTop, s.AviSynthStayOnTop)
                   End Sub)
-        DVXApp.UI(Sub() OldProfile = p) ' leaves without the save prompt
     End Sub
 
     <Fact()> Public Sub PreviewMenuEdited()
@@ -159,8 +158,7 @@ Public Class MenuEditorTests
     End Sub
 
     Public Shared Sub PreviewMenuBody()
-        Dim dir = Path.Combine(Path.GetTempPath, "dvx-" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(dir)
+        Dim dir = DVXApp.NewDir("dvx-")
         Process.Start(New ProcessStartInfo("ffmpeg", "-v error -f lavfi -i testsrc=size=160x120:rate=25:duration=1 -c:v mjpeg " & dir & "movie.avi") With {.UseShellExecute = False}).WaitForExit()
         AviSynthTests.Start()
         DVXApp.UI(Sub()
@@ -191,7 +189,6 @@ Public Class MenuEditorTests
                       Assert.DoesNotContain("Info", menu)
                       Assert.Equal(New Object() {0.0F}, Item(s.ContextMenuPreview, "%translate:Zoom In%").Parameters.ToArray)
                   End Sub)
-        DVXApp.UI(Sub() OldProfile = p) ' leaves without the save prompt
         DVXApp.Quit()
         Directory.Delete(dir, True)
     End Sub

@@ -30,12 +30,9 @@ Public Class OptionsTests
         Return f.ActiveSettingsControl
     End Function
 
-    Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        Return DirectCast(parent.Controls.Find(name, True).First, T)
-    End Function
 
     Shared Sub Click(ByVal parent As Control, ByVal name As String)
-        Find(Of Button)(parent, name).PerformClick()
+        DVXApp.Ctl(Of Button)(parent, name).PerformClick()
     End Sub
 
     ''' <summary>
@@ -52,7 +49,7 @@ Public Class OptionsTests
     Shared Sub ForceFilmInTheDVD2AVIEditor()
         DVXApp.Dialog(Of CommandlineEditor)(Sub() Click(DVXApp.UI(Function() Application.OpenForms.OfType(Of OptionsForm).First.ActiveSettingsControl), "bDVD2AVI"),
             Sub(e)
-                Dim grid = Find(Of PropertyGrid)(e, "ThePropertyGrid")
+                Dim grid = DVXApp.Ctl(Of PropertyGrid)(e, "ThePropertyGrid")
                 ' As the grid's drop-down does: the chosen option object becomes the value.
                 Dim fieldOperation = DirectCast(TypeDescriptor.GetProperties(grid.SelectedObject)("Field Operation"), GridSpace.GridPropertyDescriptor)
                 fieldOperation.SetValue(Nothing, fieldOperation.GridProperty.DefaultValues.Cast(Of GridSpace.GridOption).First(Function(o) o.Name = "Forced FILM"))
@@ -74,30 +71,30 @@ Public Class OptionsTests
 
         Dim r = DVXApp.Dialog(Of OptionsForm)(Sub() ClickMenu(OptionsMenu),
             Sub(f)
-                Find(Of ComboBox)(Page(f, "Assistant"), "cbBitrateMax").SelectedItem = 3000
-                Dim quick = Find(Of PropertyGrid)(Page(f, "Advanced"), "pg_Grid").SelectedObject
+                DVXApp.Ctl(Of ComboBox)(Page(f, "Assistant"), "cbBitrateMax").SelectedItem = 3000
+                Dim quick = DVXApp.Ctl(Of PropertyGrid)(Page(f, "Advanced"), "pg_Grid").SelectedObject
                 TypeDescriptor.GetProperties(quick)("CD Size").SetValue(quick, 650)
 
                 Dim muxing = Page(f, "Muxing")
-                Find(Of CheckBox)(muxing, "cbMkvmergeEnabled").Checked = True
-                Find(Of RadioButton)(muxing, "rbARCustom").Checked = True
-                Find(Of TextBox)(muxing, "tbARCustomValue").Text = "16/9"
+                DVXApp.Ctl(Of CheckBox)(muxing, "cbMkvmergeEnabled").Checked = True
+                DVXApp.Ctl(Of RadioButton)(muxing, "rbARCustom").Checked = True
+                DVXApp.Ctl(Of TextBox)(muxing, "tbARCustomValue").Text = "16/9"
 
-                Find(Of ComboBox)(Page(f, "General"), "cbContainer").SelectedItem = "ogm"
-                Find(Of TextBox)(Page(f, "Decrypt"), "tbDefaultTargetDir").Text = Temp & "dvd"
-                Find(Of TrackBar)(Page(f, "Codec"), "tbCompTest").Value = 7
+                DVXApp.Ctl(Of ComboBox)(Page(f, "General"), "cbContainer").SelectedItem = "ogm"
+                DVXApp.Ctl(Of TextBox)(Page(f, "Decrypt"), "tbDefaultTargetDir").Text = Temp & "dvd"
+                DVXApp.Ctl(Of TrackBar)(Page(f, "Codec"), "tbCompTest").Value = 7
 
-                Dim chapters As Object = Find(Of DataGrid)(Page(f, "Chapters"), "dgChapters").DataSource
+                Dim chapters As Object = DVXApp.Ctl(Of DataGrid)(Page(f, "Chapters"), "dgChapters").DataSource
                 chapters.Rows.Add("00:01:00.000", "Intro")
 
                 ' The combo boxes of the crop mods are named crosswise: the one beside the label
                 ' "Width Mod:" must edit the width mod.
-                Dim crop = Find(Of GroupBox)(Page(f, "Calculations"), "GroupBox1")
+                Dim crop = DVXApp.Ctl(Of GroupBox)(Page(f, "Calculations"), "GroupBox1")
                 Dim widthLabel = crop.Controls.OfType(Of Label).First(Function(l) l.Text = "Width Mod:")
                 DirectCast(crop.GetChildAtPoint(New Drawing.Point(widthLabel.Right + 8, widthLabel.Top + 4)), ComboBox).SelectedItem = 8
 
                 ' Prepare decodes MPEG audio to WAV for DemuxX2.
-                Find(Of GroupBox)(Page(f, "Demux"), "gbMPEG2").Controls.OfType(Of RadioButton).First(Function(c) c.Text = "X MP2-WAV").Checked = True
+                DVXApp.Ctl(Of GroupBox)(Page(f, "Demux"), "gbMPEG2").Controls.OfType(Of RadioButton).First(Function(c) c.Text = "X MP2-WAV").Checked = True
             End Sub)
 
         ForceFilmInTheDVD2AVIEditor()
@@ -142,7 +139,7 @@ Public Class OptionsTests
 
         Dim r = DVXApp.Dialog(Of OptionsForm)(Sub() ClickMenu(OptionsMenu),
             Sub(f)
-                Find(Of CheckBox)(Page(f, "Muxing"), "cbMkvmergeEnabled").Checked = True
+                DVXApp.Ctl(Of CheckBox)(Page(f, "Muxing"), "cbMkvmergeEnabled").Checked = True
                 Page(f, "Demux")
             End Sub)
         ForceFilmInTheDVD2AVIEditor()
@@ -154,8 +151,8 @@ Public Class OptionsTests
                                      For Each n As TreeNode In f.tvSettings.Nodes
                                          Assert.NotNull(Page(f, n.Text))
                                      Next
-                                     Find(Of CheckBox)(Page(f, "Files"), "cbDeleteImmediately").Checked = True
-                                     Find(Of TextBox)(Page(f, "General"), "tbWindowsToHide").Text = "mplayer"
+                                     DVXApp.Ctl(Of CheckBox)(Page(f, "Files"), "cbDeleteImmediately").Checked = True
+                                     DVXApp.Ctl(Of TextBox)(Page(f, "General"), "tbWindowsToHide").Text = "mplayer"
                                      Click(f, "bCancel")
                                  End Sub)
 
@@ -186,9 +183,9 @@ Public Class OptionsTests
         DVXApp.Start()
         WithDialog(SettingsMenu, Sub(f)
                                      Dim files = Page(f, "Files")
-                                     Find(Of CheckBox)(files, "cbDeleteImmediately").Checked = True
-                                     Find(Of TextBox)(files, "tbDelete").Text = "*.d2v" & vbCrLf & vbCrLf & " *.log "
-                                     Find(Of ComboBox)(Page(f, "General"), "cbProcessPriority").SelectedItem = ProcessPriorityClass.High
+                                     DVXApp.Ctl(Of CheckBox)(files, "cbDeleteImmediately").Checked = True
+                                     DVXApp.Ctl(Of TextBox)(files, "tbDelete").Text = "*.d2v" & vbCrLf & vbCrLf & " *.log "
+                                     DVXApp.Ctl(Of ComboBox)(Page(f, "General"), "cbProcessPriority").SelectedItem = ProcessPriorityClass.High
                                      Click(f, "bOK")
                                  End Sub)
 
@@ -212,11 +209,11 @@ Public Class OptionsTests
 
     Public Shared Sub AviSynthResetBody()
         DVXApp.Start()
-        Dim groupBox = Find(Of GroupBox)(g.Main, "gbAviSynthMenu0")
+        Dim groupBox = DVXApp.Ctl(Of GroupBox)(g.Main, "gbAviSynthMenu0")
         Dim original = CStr(DVXApp.UI(Function() groupBox.Text))
 
         WithDialog(SettingsMenu, Sub(f)
-                                     Dim menu = DirectCast(Find(Of PropertyGrid)(Page(f, "AviSynth"), "ThePropertyGrid").SelectedObject, AviSynthMenu)
+                                     Dim menu = DirectCast(DVXApp.Ctl(Of PropertyGrid)(Page(f, "AviSynth"), "ThePropertyGrid").SelectedObject, AviSynthMenu)
                                      menu.Categories(0).CategoryName = "Mine"
                                      Click(f, "bOK")
                                  End Sub)
@@ -238,7 +235,7 @@ Public Class OptionsTests
     ''' Needs the command interpreter stand-in (stubs/bin/cmd) for cdrdao's scanbus.bat.
     ''' </summary>
     Public Shared Sub DriveScanBody()
-        Dim stubs = IO.Path.GetFullPath(DVXApp.BinDir & "../../../../stubs/")
+        Dim stubs = DVXApp.Root & "stubs/"
         Assert.True(IO.File.Exists(stubs & "bin/cmd"), "stubs/bin/cmd is missing")
         Environment.SetEnvironmentVariable("PATH", stubs & "bin:" & Environment.GetEnvironmentVariable("PATH"))
         IO.Directory.CreateDirectory(Temp)
@@ -247,7 +244,7 @@ Public Class OptionsTests
         DVXApp.Start()
         DVXApp.UI(Sub() Paths.GetPackage("cdrdao").SetPath(Temp & "cdrdao.exe"))
         WithDialog(SettingsMenu, Sub(f)
-                                     Assert.Equal("0,1,0: DVX, stand-in burner, 1.0", Find(Of ComboBox)(Page(f, "Extras"), "cbDrives").SelectedItem)
+                                     Assert.Equal("0,1,0: DVX, stand-in burner, 1.0", DVXApp.Ctl(Of ComboBox)(Page(f, "Extras"), "cbDrives").SelectedItem)
                                      Click(f, "bOK")
                                  End Sub)
         Assert.Equal("0,1,0: DVX, stand-in burner, 1.0", DVXApp.UI(Function() s.CDDrive))

@@ -16,14 +16,14 @@ Public Class PathsTests
     Public Shared Sub ListBody()
         DVXApp.Start()
         Dim opener = DVXApp.RecordOpened()
-        Dim dir = TempDir()
+        Dim dir = DVXApp.NewDir("dvx-paths-")
         DVXApp.UI(Sub()
                       Locate("Mode 2 CDMaker", dir)
                       Locate("ProjectX", dir, "0.81.5")
                       Locate("RV10 Plugin", dir)
                   End Sub)
         Dim pf = OpenPaths()
-        Assert.Equal(30, CInt(DVXApp.UI(Function() Find(Of ListBox)(pf, "lbPaths").Items.Count)))
+        Assert.Equal(30, CInt(DVXApp.UI(Function() DVXApp.Ctl(Of ListBox)(pf, "lbPaths").Items.Count)))
 
         Dim located = Status(pf, "Mode 2 CDMaker")
         Assert.Equal("Everything OK", Entry(located, "Status"))
@@ -42,7 +42,7 @@ Public Class PathsTests
         Assert.Equal("The file couldn't be located.", Entry(unlocated, "Status"))
         Assert.Equal("Yes", Entry(unlocated, "Required by the current project"))
 
-        DVXApp.UI(Sub() Find(Of Button)(pf, "bWeb").PerformClick())
+        DVXApp.UI(Sub() DVXApp.Ctl(Of Button)(pf, "bWeb").PerformClick())
         DVXApp.WaitFor(Function() IO.File.ReadAllText(opener).Contains("http://www.avisynth.org"), 10)
         Close(pf)
     End Sub
@@ -54,23 +54,23 @@ Public Class PathsTests
 
     Public Shared Sub SearchBody()
         DVXApp.Start()
-        Dim dir = TempDir()
+        Dim dir = DVXApp.NewDir("dvx-paths-")
         Dim standIn = MakeFile(Paths.GetPackage("BeSweet"), dir & "audio" & IO.Path.DirectorySeparatorChar)
         Dim pf = OpenPaths()
-        DVXApp.UI(Sub() Find(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("BeSweet"))
+        DVXApp.UI(Sub() DVXApp.Ctl(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("BeSweet"))
         Dim sf As PackageSearchForm = Nothing
-        DVXApp.Dialog(Of PackageSearchForm)(Sub() Find(Of Button)(pf, "bFastSearch").PerformClick(), Sub(f) sf = f)
-        Dim list = Find(Of ListView)(sf, "TheListView")
+        DVXApp.Dialog(Of PackageSearchForm)(Sub() DVXApp.Ctl(Of Button)(pf, "bFastSearch").PerformClick(), Sub(f) sf = f)
+        Dim list = DVXApp.Ctl(Of ListView)(sf, "TheListView")
         ' The quick lookups (system and DVX folder) find nothing.
         Assert.Equal("", CStr(DVXApp.UI(Function() String.Join("", list.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text)))))
 
-        sf.BeginInvoke(New MethodInvoker(AddressOf Find(Of Button)(sf, "bSearch").PerformClick))
-        PickFolder(dir)
+        sf.BeginInvoke(New MethodInvoker(AddressOf DVXApp.Ctl(Of Button)(sf, "bSearch").PerformClick))
+        DVXApp.PickFolder(dir, 10)
         DVXApp.WaitFor(Function() CInt(DVXApp.UI(Function() list.Items.Count)) = 1, 10)
         DVXApp.UI(Sub()
                       Assert.Equal(standIn, list.Items(0).SubItems(1).Text)
                       list.Items(0).Selected = True
-                      Find(Of Button)(sf, "bOK").PerformClick()
+                      DVXApp.Ctl(Of Button)(sf, "bOK").PerformClick()
                   End Sub)
         Assert.Equal(standIn, Entry(Status(pf, "BeSweet"), "Path"))
         Leave(pf)
@@ -104,8 +104,8 @@ Public Class PathsTests
         Dim server = StartServer(New List(Of String))
         Try
             Dim pf = OpenPaths()
-            DVXApp.UI(Sub() Find(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("DVX Help"))
-            DVXApp.Dialog(Of DownloadForm)(Sub() Find(Of Button)(pf, "bDownload").PerformClick(), Sub(d) Assert.Equal("DVX Help English.zip", d.Text))
+            DVXApp.UI(Sub() DVXApp.Ctl(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("DVX Help"))
+            DVXApp.Dialog(Of DownloadForm)(Sub() DVXApp.Ctl(Of Button)(pf, "bDownload").PerformClick(), Sub(d) Assert.Equal("DVX Help English.zip", d.Text))
             DVXApp.WaitFor(Function() CBool(DVXApp.UI(Function() Not Application.OpenForms.OfType(Of DownloadForm).Any)), 10)
 
             ' The zip's folder is kept inside the package's folder.
@@ -131,14 +131,14 @@ Public Class PathsTests
         Try
             ' The server has no BeSweet download.
             Dim pf = OpenPaths()
-            DVXApp.UI(Sub() Find(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("BeSweet"))
+            DVXApp.UI(Sub() DVXApp.Ctl(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("BeSweet"))
             Dim df As DownloadForm = Nothing
-            DVXApp.Dialog(Of DownloadForm)(Sub() Find(Of Button)(pf, "bDownload").PerformClick(), Sub(d) df = d)
+            DVXApp.Dialog(Of DownloadForm)(Sub() DVXApp.Ctl(Of Button)(pf, "bDownload").PerformClick(), Sub(d) df = d)
             DVXApp.WaitFor(Function() Lines(log).Any(Function(l) l IsNot Nothing AndAlso l.Contains("BeSweet.zip") AndAlso l.Contains(" 404 ")), 10)
             Threading.Thread.Sleep(500)
             DVXApp.UI(Sub()
                           Assert.True(df.Visible)
-                          Find(Of Button)(df, "bCancel").PerformClick()
+                          DVXApp.Ctl(Of Button)(df, "bCancel").PerformClick()
                       End Sub)
             Assert.Equal("The file couldn't be located.", Entry(Status(pf, "BeSweet"), "Status"))
             Assert.Empty(IO.Directory.GetFileSystemEntries(CStr(DVXApp.UI(Function() Paths.ApplicationDir))))
@@ -146,9 +146,9 @@ Public Class PathsTests
             ' DVX itself refuses to download a plug-in over one in its plug-in folder: that is loaded.
             Dim existing = CStr(DVXApp.UI(Function() Paths.PluginsDir)) & "RV10.dll"
             IO.File.WriteAllText(existing, "")
-            DVXApp.UI(Sub() Find(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("RV10 Plugin"))
-            pf.BeginInvoke(New MethodInvoker(AddressOf Find(Of Button)(pf, "bDownload").PerformClick))
-            Assert.StartsWith("Can't continue until previous versions are removed", AnswerMessageBox(DialogResult.OK))
+            DVXApp.UI(Sub() DVXApp.Ctl(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("RV10 Plugin"))
+            pf.BeginInvoke(New MethodInvoker(AddressOf DVXApp.Ctl(Of Button)(pf, "bDownload").PerformClick))
+            Assert.StartsWith("Can't continue until previous versions are removed", DVXApp.AnswerMessageBox(DialogResult.OK, seconds:=10))
             Assert.False(CBool(DVXApp.UI(Function() Application.OpenForms.OfType(Of DownloadForm).Any)))
             Assert.DoesNotContain(Lines(log), Function(l) l IsNot Nothing AndAlso l.Contains("RV10"))
             Close(pf)
@@ -165,24 +165,24 @@ Public Class PathsTests
     Public Shared Sub SettingsFolderBody()
         DVXApp.Start()
         Dim opener = DVXApp.RecordOpened()
-        Dim newDir = TempDir()
+        Dim newDir = DVXApp.NewDir("dvx-paths-")
         ' The settings of an earlier run are in the old folder.
         DVXApp.UI(Sub()
                       OOP.s.ProxyPort = "3128"
                       FieldSerialization.Serialize(OOP.s, Paths.SettingsDir.Path & "Settings.dat")
                   End Sub)
         Dim pf = OpenPaths()
-        Dim lv = Find(Of ListView)(pf, "lvDirectories")
+        Dim lv = DVXApp.Ctl(Of ListView)(pf, "lvDirectories")
         DVXApp.UI(Sub()
-                      Find(Of TabControl)(pf, "PathsTabControl").SelectedIndex = 1
+                      DVXApp.Ctl(Of TabControl)(pf, "PathsTabControl").SelectedIndex = 1
                       lv.Items(0).Selected = True
                   End Sub)
-        pf.BeginInvoke(New MethodInvoker(AddressOf Find(Of Button)(pf, "bChange").PerformClick))
-        PickFolder(newDir)
-        AnswerMessageBox(DialogResult.Yes)
+        pf.BeginInvoke(New MethodInvoker(AddressOf DVXApp.Ctl(Of Button)(pf, "bChange").PerformClick))
+        DVXApp.PickFolder(newDir, 10)
+        DVXApp.AnswerMessageBox(DialogResult.Yes, seconds:=10)
         DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() lv.Items(0).SubItems(1).Text)) = newDir, 10)
         Assert.True(IO.File.Exists(newDir & "Settings.dat"))
-        DVXApp.UI(Sub() Find(Of Button)(pf, "bOpen").PerformClick())
+        DVXApp.UI(Sub() DVXApp.Ctl(Of Button)(pf, "bOpen").PerformClick())
         DVXApp.WaitFor(Function() IO.File.ReadAllText(opener).Contains(newDir), 10)
         Leave(pf)
         Environment.SetEnvironmentVariable("DVX_TEST_BESWEET", Nothing)
@@ -195,17 +195,17 @@ Public Class PathsTests
 
     Public Shared Sub VerifyBody()
         DVXApp.Start()
-        Dim dir = TempDir()
+        Dim dir = DVXApp.NewDir("dvx-paths-")
         Dim missing = CType(DVXApp.UI(Function()
                                           For Each i As Package In Paths.GetPackages
                                               If i.IsRequired AndAlso i.Name <> "AviSynth" Then Locate(i.Name, dir)
                                           Next
-                                          Find(Of Label)(OOP.g.Main, "lblTip").Text = OOP.Res("ResOK")
+                                          DVXApp.Ctl(Of Label)(OOP.g.Main, "lblTip").Text = OOP.Res("ResOK")
                                           Return Paths.GetPackage("AviSynth")
                                       End Function), Package)
-        Dim click = DVXApp.Dialog(Of PathsForm)(Sub() Find(Of Button)(OOP.g.Main, "bNext").PerformClick(),
+        Dim click = DVXApp.Dialog(Of PathsForm)(Sub() DVXApp.Ctl(Of Button)(OOP.g.Main, "bNext").PerformClick(),
                                                 Sub(f)
-                                                    Assert.Same(missing, Find(Of ListBox)(f, "lbPaths").SelectedItem)
+                                                    Assert.Same(missing, DVXApp.Ctl(Of ListBox)(f, "lbPaths").SelectedItem)
                                                     f.Close()
                                                 End Sub)
         ' The click ends there: no encode settings preview opens.
@@ -214,12 +214,6 @@ Public Class PathsTests
     End Sub
 
     ' Helpers
-
-    Private Shared Function TempDir() As String
-        Dim ret = IO.Path.Combine(IO.Path.GetTempPath, "dvx-paths-" & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
-        IO.Directory.CreateDirectory(ret)
-        Return ret
-    End Function
 
     ''' <summary>
     ''' A file named like the package's file in dir, whose size or date marks the given version.
@@ -242,21 +236,13 @@ Public Class PathsTests
         Paths.GetPackage(name).SetPath(MakeFile(Paths.GetPackage(name), dir, version))
     End Sub
 
-    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        For Each c As Control In parent.Controls
-            If c.Name = name Then Return CType(c, T)
-            Dim ret = Find(Of T)(c, name)
-            If ret IsNot Nothing Then Return ret
-        Next
-        Return Nothing
-    End Function
 
     ''' <summary>
     ''' Opens Extras > Paths through the main menu.
     ''' </summary>
     Private Shared Function OpenPaths() As PathsForm
         Dim ret As PathsForm = Nothing
-        OpenClick = DVXApp.Dialog(Of PathsForm)(Sub() FindMenuItem(OOP.g.Main.Menu.MenuItems, "Paths...").PerformClick(), Sub(f) ret = f)
+        OpenClick = DVXApp.Dialog(Of PathsForm)(Sub() CodecTests.FindItem(OOP.g.Main.Menu.MenuItems, "Paths...").PerformClick(), Sub(f) ret = f)
         Return ret
     End Function
 
@@ -279,24 +265,15 @@ Public Class PathsTests
         DVXApp.WaitFor(Function() OpenClick.IsCompleted)
     End Sub
 
-    Private Shared Function FindMenuItem(ByVal items As Menu.MenuItemCollection, ByVal text As String) As MenuItem
-        For Each i As MenuItem In items
-            If i.Text.Split(ControlChars.Tab)(0) = text Then Return i
-            Dim ret = FindMenuItem(i.MenuItems, text)
-            If ret IsNot Nothing Then Return ret
-        Next
-        Return Nothing
-    End Function
-
     ''' <summary>
     ''' Selects the package in the paths dialog and returns the texts of its status panel: headers
     ''' each followed by their value.
     ''' </summary>
     Private Shared Function Status(ByVal pf As PathsForm, ByVal name As String) As String()
         Return CType(DVXApp.UI(Function()
-                                   Find(Of ListBox)(pf, "lbPaths").SelectedIndex = -1
-                                   Find(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage(name)
-                                   Return Find(Of StatusControl)(pf, "StatusControl").Items.OfType(Of StatusControl.TextItem).Select(Function(i) i.Text).ToArray
+                                   DVXApp.Ctl(Of ListBox)(pf, "lbPaths").SelectedIndex = -1
+                                   DVXApp.Ctl(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage(name)
+                                   Return DVXApp.Ctl(Of StatusControl)(pf, "StatusControl").Items.OfType(Of StatusControl.TextItem).Select(Function(i) i.Text).ToArray
                                End Function), String())
     End Function
 
@@ -305,42 +282,10 @@ Public Class PathsTests
     End Function
 
     ''' <summary>
-    ''' Mono's FolderBrowserDialog is a form holding the dialog in its "owner" field.
-    ''' </summary>
-    Private Shared Sub PickFolder(ByVal path As String)
-        Dim box = WaitForForm("DialogForm")
-        box.Invoke(Sub()
-                       Dim fbd = CType(box.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box), FolderBrowserDialog)
-                       fbd.SelectedPath = path
-                       CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fbd), Button).PerformClick()
-                   End Sub)
-    End Sub
-
-    ''' <summary>
-    ''' Answers the open message box; returns its text.
-    ''' </summary>
-    Private Shared Function AnswerMessageBox(ByVal answer As DialogResult) As String
-        Dim box = WaitForForm("MessageBoxForm")
-        Return CStr(box.Invoke(Function()
-                                   box.DialogResult = answer
-                                   Return box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
-                               End Function))
-    End Function
-
-    Private Shared Function WaitForForm(ByVal typeName As String) As Form
-        Dim ret As Form = Nothing
-        DVXApp.WaitFor(Function()
-                           ret = CType(DVXApp.UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = typeName AndAlso f.Visible)), Form)
-                           Return ret IsNot Nothing
-                       End Function, 10)
-        Return ret
-    End Function
-
-    ''' <summary>
     ''' Starts the download server stand-in as DVX's proxy; the requests it logs go to log.
     ''' </summary>
     Private Shared Function StartServer(ByVal log As List(Of String)) As Process
-        Dim psi As New ProcessStartInfo("python3", """" & IO.Path.GetFullPath(DVXApp.BinDir & "../../../../stubs/download-server/server.py") & """")
+        Dim psi As New ProcessStartInfo("python3", """" & DVXApp.Root & "stubs/download-server/server.py" & """")
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
         psi.RedirectStandardError = True

@@ -124,13 +124,7 @@ Public Class PluginTests
         DVXApp.Run(GetType(PluginTests), NameOf(KilledRunBody))
         ' A start that ends on the command-line help closes properly too (and, started after a
         ' closed run, shows no warning before its help).
-        Dim dvx As Process = DVXApp.StartProcess("/?")
-        Try
-            Process.Start("xdotool", "key --window " & DVXApp.WaitForWindow("Command line") & " Return").WaitForExit()
-            Assert.True(dvx.WaitForExit(20000))
-        Finally
-            If Not dvx.HasExited Then dvx.Kill()
-        End Try
+        DVXApp.ConfirmCommandLineHelp()
         DVXApp.Run(GetType(PluginTests), NameOf(NoWarningBody))
     End Sub
 
@@ -207,7 +201,7 @@ Public Class PluginTests
     Shared Function LoadSource() As String
         Dim source As String = CalculatorTests.MakeSource()
         DVXApp.UI(Sub()
-                      DVX.Paths.GetPackage("VirtualDubMod").SetPath(CalculatorTests.Root & "stubs/programs/VirtualDubMod.exe")
+                      DVX.Paths.GetPackage("VirtualDubMod").SetPath(DVXApp.Root & "stubs/programs/VirtualDubMod.exe")
                       p.Width = 320
                       p.Height = 240
                       s.WarningWrongPrograms = False

@@ -32,7 +32,6 @@ Public Class PreviewTests
             DVXApp.WaitFor(Function() OOP.p.SourceFrames = 200 AndAlso Not CBool(DVXApp.UI(Function() Application.OpenForms.OfType(Of WaitForm).Any)))
             body()
         Finally
-            DVXApp.UI(Sub() OOP.OldProfile = OOP.p)
             Directory.Delete(dir, True)
         End Try
     End Sub
@@ -218,7 +217,7 @@ Public Class PreviewTests
     Private Shared Sub ExternalPreviewSteps()
         Dim log As String = Path.ChangeExtension(Source, ".played")
         Environment.SetEnvironmentVariable("MPLAYER2_LOG", log)
-        OOP.s.ExternalPreview = Path.GetFullPath(DVXApp.BinDir & "../../../../stubs/programs/mplayer2.exe")
+        OOP.s.ExternalPreview = DVXApp.Root & "stubs/programs/mplayer2.exe"
         DVXApp.UI(Sub() OOP.g.Main.OpenExternalPreview())
         DVXApp.WaitFor(Function() File.Exists(log), 10)
         Dim script As String = Path.ChangeExtension(Source, ".avs")

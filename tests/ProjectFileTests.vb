@@ -9,7 +9,7 @@ Public Class ProjectFileTests
 
     Public Shared Sub SaveAndOpenBody()
         DVXApp.Start()
-        Dim dir = NewDir()
+        Dim dir = DVXApp.NewDir("dvxp-")
         Dim file = dir & "movie.dvx"
         SetProject(dir & "movie.avi", 1400, "DivX")
 
@@ -41,7 +41,7 @@ Public Class ProjectFileTests
 
     Public Shared Sub StandardProjectBody()
         DVXApp.Start()
-        Dim dir = NewDir()
+        Dim dir = DVXApp.NewDir("dvxp-")
         SetProject(dir & "movie.avi", 1234, "DivX")
         Menu("SaveStandardDVXProjectFile")
         DVXApp.WaitFor(Function() IO.File.Exists(DVX.Paths.SettingsDir.Path & "Standard.dvx"))
@@ -49,7 +49,7 @@ Public Class ProjectFileTests
         ' Another source: the standard project is loaded first (after the question about the
         ' unsaved project), the file dialog then is left with Cancel.
         g.Main.BeginInvoke(New MethodInvoker(AddressOf g.Main.bOpenSourceFile.PerformClick))
-        Answer(DialogResult.No)
+        DVXApp.AnswerMessageBox(DialogResult.No)
         FileDialog(Nothing)
         WaitForProject("", 1234, "DivX")
         Assert.Equal(0, DVXApp.UI(Function() p.SourceWidth + p.SourceFiles.Count))
@@ -70,7 +70,7 @@ Public Class ProjectFileTests
         DVXApp.UI(Sub() size.Text = "1400")
 
         g.Main.BeginInvoke(New MethodInvoker(AddressOf g.Main.Close))
-        Answer(DialogResult.Cancel)
+        DVXApp.AnswerMessageBox(DialogResult.Cancel)
         Assert.True(DVXApp.UI(Function() g.Main.Visible))
 
         ' Back to the loaded value: nothing to save, so the window closes without a question.
@@ -115,7 +115,7 @@ Public Class ProjectFileTests
 
     Public Shared Sub ToolbarBody()
         DVXApp.Start()
-        Dim dir = NewDir()
+        Dim dir = DVXApp.NewDir("dvxp-")
         Dim file = dir & "clip.dvx"
         SetProject(dir & "clip.avi", 1400, "DivX")
 
@@ -152,19 +152,9 @@ Public Class ProjectFileTests
                           g.InstalledCodecs.Add(s.Codecs.Cast(Of DVX.Encoder).First(Function(c) c.Name = codec))
                           g.Main.CodecMenu()
                       End If
-                      CType(Member(g.Main, "tbbEncoder"), ToolBarButton).DropDownMenu.MenuItems.Cast(Of MenuItem).First(Function(i) i.Text = codec).PerformClick()
+                      g.Main.tbbEncoder.DropDownMenu.MenuItems.Cast(Of MenuItem).First(Function(i) i.Text = codec).PerformClick()
                   End Sub)
     End Sub
-
-    Shared Function Member(ByVal o As Object, ByVal name As String) As Object
-        Return o.GetType.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(o)
-    End Function
-
-    Shared Function NewDir() As String
-        Dim dir = IO.Path.Combine(IO.Path.GetTempPath, "dvxp-" & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
-        IO.Directory.CreateDirectory(dir)
-        Return dir
-    End Function
 
     ''' <summary>
     ''' Clicks the main menu item whose target is `method`, without waiting (it may open a dialog).
@@ -215,16 +205,4 @@ Public Class ProjectFileTests
                   End Sub)
     End Sub
 
-    ''' <summary>
-    ''' Waits for a message box and answers it (by the button's text: Mono's buttons carry other
-    ''' DialogResult values).
-    ''' </summary>
-    Shared Sub Answer(ByVal result As DialogResult)
-        Dim box As Form = Nothing
-        DVXApp.WaitFor(Function()
-                           box = CType(DVXApp.UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.GetType.Name = "MessageBoxForm")), Form)
-                           Return box IsNot Nothing
-                       End Function)
-        DVXApp.UI(Sub() box.Controls.OfType(Of Button).First(Function(b) b.Text = result.ToString).PerformClick())
-    End Sub
 End Class

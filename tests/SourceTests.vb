@@ -6,16 +6,16 @@ Imports DVX
 ''' stubs/programs, the AviSynth scripts read by the avifil32 stand-in, audio tracks, subtitles.
 ''' </summary>
 Public Class SourceTests
-    Shared ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(DVXApp.BinDir, "../../../../stubs")) & "/"
+    Shared ReadOnly Stubs As String = DVXApp.Root & "stubs/"
 
     <Fact()> Public Sub MPEG2SourceIsIndexedDemuxedMeasuredAndCropped()
         DVXApp.Run(GetType(SourceTests), NameOf(MPEG2Body))
     End Sub
 
     Public Shared Sub MPEG2Body()
-        Dim dir = NewDir()
+        Dim dir = DVXApp.NewDir("dvx-source-")
         ' Letterboxed 320x240 (picture 320x176), an MP2 track and an AC3 track 0.2 s late.
-        FFmpeg("-f lavfi -i testsrc2=size=320x176:rate=25:duration=2,pad=320:240:0:32 -f lavfi -i sine=d=2 " &
+        DVXApp.FFmpeg("-f lavfi -i testsrc2=size=320x176:rate=25:duration=2,pad=320:240:0:32 -f lavfi -i sine=d=2 " &
                "-itsoffset 0.2 -f lavfi -i sine=f=880:d=2 -map 0 -map 1 -map 2 -c:v mpeg2video -c:a:0 mp2 -c:a:1 ac3 " &
                "-f vob """ & dir & "movie.mpg""")
         DVXApp.Start()
@@ -25,22 +25,22 @@ Public Class SourceTests
                       For Each i As CommandlineSwitch In p.DVD2AVICommandlineDefinition.Switches
                           If i.Name = "Output Method" Then i.Value = "-OM=2"
                       Next
-                      Dim profiles = Find(Of ComboBox)(g.Main, "cbAudioProfiles1")
+                      Dim profiles = DVXApp.Ctl(Of ComboBox)(g.Main, "cbAudioProfiles1")
                       profiles.SelectedIndex = profiles.FindStringExact("MP3 CBR 160 KBit/s")
                   End Sub)
         Drop(dir & "movie.mpg")
 
         DVXApp.UI(Sub()
-                      Assert.Equal(dir & "movie.d2v", Find(Of TextBox)(g.Main, "tbSource").Text)
+                      Assert.Equal(dir & "movie.d2v", DVXApp.Ctl(Of TextBox)(g.Main, "tbSource").Text)
                       Assert.Equal({dir & "movie.mpg"}, p.SourceFiles.ToArray)
-                      Assert.Equal(dir & "movie.avi", Find(Of TextBox)(g.Main, "tbTarget").Text)
+                      Assert.Equal(dir & "movie.avi", DVXApp.Ctl(Of TextBox)(g.Main, "tbTarget").Text)
                       Dim audio = {p.Audio0, p.Audio1}.OrderBy(Function(a) Path.GetExtension(a.File)).ToArray
                       Assert.Matches("movie T02 DELAY 19\dms\.ac3$", audio(0).File)
                       Assert.Matches("movie T01 DELAY -?\d+ms\.mp2$", audio(1).File)
                       Assert.InRange(audio(0).Skew, 190, 199)
-                      Assert.Equal("320", Find(Of Label)(g.Calculator, "lblSourceWidth").Text)
-                      Assert.Equal("240", Find(Of Label)(g.Calculator, "lblSourceHeigth").Text)
-                      Assert.Equal("0:02", Find(Of Label)(g.Calculator, "lbSourceLength").Text)
+                      Assert.Equal("320", DVXApp.Ctl(Of Label)(g.Calculator, "lblSourceWidth").Text)
+                      Assert.Equal("240", DVXApp.Ctl(Of Label)(g.Calculator, "lblSourceHeigth").Text)
+                      Assert.Equal("0:02", DVXApp.Ctl(Of Label)(g.Calculator, "lbSourceLength").Text)
                       Assert.Equal(50, p.SourceFrames)
                       Assert.Equal({32, 32}, {p.CropTop, p.CropBottom})
                   End Sub)
@@ -51,21 +51,21 @@ Public Class SourceTests
     End Sub
 
     Public Shared Sub ProjectXBody()
-        Dim dir = NewDir()
-        FFmpeg("-f lavfi -i testsrc2=size=192x144:rate=25:duration=2 -f lavfi -i sine=d=2 -f lavfi -i sine=f=880:d=2 " &
+        Dim dir = DVXApp.NewDir("dvx-source-")
+        DVXApp.FFmpeg("-f lavfi -i testsrc2=size=192x144:rate=25:duration=2 -f lavfi -i sine=d=2 -f lavfi -i sine=f=880:d=2 " &
                "-map 0 -map 1 -map 2 -c:v mpeg2video -c:a:0 mp2 -c:a:1 ac3 -f vob """ & dir & "capture.mpg""")
         DVXApp.Start()
         Locate("Java", "ProjectX", "DVD2AVI")
         DVXApp.UI(Sub()
                       p.DemuxX1 = True
-                      Dim profiles = Find(Of ComboBox)(g.Main, "cbAudioProfiles1")
+                      Dim profiles = DVXApp.Ctl(Of ComboBox)(g.Main, "cbAudioProfiles1")
                       profiles.SelectedIndex = profiles.FindStringExact("Mux AC3")
                   End Sub)
         Drop(dir & "capture.mpg")
 
         DVXApp.UI(Sub()
                       Assert.Equal({dir & "capture.m2v"}, p.SourceFiles.ToArray)
-                      Assert.Equal(dir & "capture.d2v", Find(Of TextBox)(g.Main, "tbSource").Text)
+                      Assert.Equal(dir & "capture.d2v", DVXApp.Ctl(Of TextBox)(g.Main, "tbSource").Text)
                       Assert.Equal({dir & "capture-02.ac3", dir & "capture.mp2"}, {p.Audio0.File, p.Audio1.File}.OrderBy(Function(i) i, StringComparer.Ordinal))
                       Assert.Equal(50, p.SourceFrames)
                   End Sub)
@@ -76,9 +76,9 @@ Public Class SourceTests
     End Sub
 
     Public Shared Sub D2VBody()
-        Dim dir = NewDir()
+        Dim dir = DVXApp.NewDir("dvx-source-")
         For Each i In {1, 2}
-            FFmpeg("-f lavfi -i testsrc2=size=192x144:rate=25:duration=1 -c:v mpeg2video -f vob """ & dir & "VTS_01_" & i & ".VOB""")
+            DVXApp.FFmpeg("-f lavfi -i testsrc2=size=192x144:rate=25:duration=1 -c:v mpeg2video -f vob """ & dir & "VTS_01_" & i & ".VOB""")
         Next
         ' As DVD2AVI writes it: a count, then the files one a line.
         IO.File.WriteAllText(dir & "movie.d2v", "DVD2AVIProjectFile" & vbCrLf & "2" & vbCrLf & dir & "VTS_01_1.VOB" & vbCrLf &
@@ -89,9 +89,9 @@ Public Class SourceTests
 
         DVXApp.UI(Sub()
                       Assert.Equal({dir & "VTS_01_1.VOB", dir & "VTS_01_2.VOB"}, p.SourceFiles.ToArray)
-                      Assert.Equal(dir & "movie.d2v", Find(Of TextBox)(g.Main, "tbSource").Text)
+                      Assert.Equal(dir & "movie.d2v", DVXApp.Ctl(Of TextBox)(g.Main, "tbSource").Text)
                       Assert.Equal(50, p.SourceFrames)
-                      Assert.Equal("192", Find(Of Label)(g.Calculator, "lblSourceWidth").Text)
+                      Assert.Equal("192", DVXApp.Ctl(Of Label)(g.Calculator, "lblSourceWidth").Text)
                   End Sub)
     End Sub
 
@@ -100,8 +100,8 @@ Public Class SourceTests
     End Sub
 
     Public Shared Sub AVIBody()
-        Dim dir = NewDir()
-        FFmpeg("-f lavfi -i testsrc2=size=192x144:rate=25:duration=2 -f lavfi -i sine=d=2 -c:v mpeg4 -c:a libmp3lame """ & dir & "clip.avi""")
+        Dim dir = DVXApp.NewDir("dvx-source-")
+        DVXApp.FFmpeg("-f lavfi -i testsrc2=size=192x144:rate=25:duration=2 -f lavfi -i sine=d=2 -c:v mpeg4 -c:a libmp3lame """ & dir & "clip.avi""")
         DVXApp.Start()
         Locate()
         DVXApp.UI(Sub()
@@ -111,11 +111,11 @@ Public Class SourceTests
         Drop(dir & "clip.avi")
 
         DVXApp.UI(Sub()
-                      Assert.Equal(dir & "clip.avi", Find(Of TextBox)(g.Main, "tbSource").Text)
+                      Assert.Equal(dir & "clip.avi", DVXApp.Ctl(Of TextBox)(g.Main, "tbSource").Text)
                       Assert.Equal(dir & "clip.mp3", p.Audio0.File)
                       Assert.True(New FileInfo(dir & "clip.mp3").Length > 1000)
-                      Assert.Equal("192", Find(Of Label)(g.Calculator, "lblSourceWidth").Text)
-                      Assert.Equal("0:02", Find(Of Label)(g.Calculator, "lbSourceLength").Text)
+                      Assert.Equal("192", DVXApp.Ctl(Of Label)(g.Calculator, "lblSourceWidth").Text)
+                      Assert.Equal("0:02", DVXApp.Ctl(Of Label)(g.Calculator, "lbSourceLength").Text)
                       Assert.Equal({0, 0}, {p.CropTop, p.CropBottom})
                   End Sub)
     End Sub
@@ -125,7 +125,7 @@ Public Class SourceTests
     End Sub
 
     Public Shared Sub UnreadableBody()
-        Dim dir = NewDir()
+        Dim dir = DVXApp.NewDir("dvx-source-")
         IO.File.WriteAllBytes(dir & "broken.avi", New Byte(9999) {})
         DVXApp.Start()
         Locate()
@@ -151,7 +151,7 @@ Public Class SourceTests
 
         DVXApp.UI(Sub()
                       Assert.Equal("", p.Source)
-                      Assert.Equal("", Find(Of TextBox)(g.Main, "tbSource").Text)
+                      Assert.Equal("", DVXApp.Ctl(Of TextBox)(g.Main, "tbSource").Text)
                       Assert.Equal(0, p.SourceWidth)
                   End Sub)
     End Sub
@@ -161,8 +161,8 @@ Public Class SourceTests
     End Sub
 
     Public Shared Sub LanguageAndSubtitlesBody()
-        Dim dir = NewDir()
-        FFmpeg("-f lavfi -i testsrc2=size=192x144:rate=25:duration=2 -c:v mpeg4 """ & dir & "clip.avi""")
+        Dim dir = DVXApp.NewDir("dvx-source-")
+        DVXApp.FFmpeg("-f lavfi -i testsrc2=size=192x144:rate=25:duration=2 -c:v mpeg4 """ & dir & "clip.avi""")
         ' What DVD Decrypter writes beside the files it copies.
         IO.File.WriteAllText(dir & "VTS_01 - Stream Information.txt",
             "0xE0 - Video - MPEG-2 - 720x576 (PAL) - 16:9 " & vbCrLf &
@@ -173,9 +173,9 @@ Public Class SourceTests
         Drop(dir & "clip.avi")
 
         DVXApp.UI(Sub()
-                      Dim language = Find(Of ComboBox)(g.Main, "cbLanguage1")
+                      Dim language = DVXApp.Ctl(Of ComboBox)(g.Main, "cbLanguage1")
                       language.SelectedIndex = language.FindStringExact("German")
-                      Dim list = Find(Of CheckedListBox)(g.Main, "clbSubtitles")
+                      Dim list = DVXApp.Ctl(Of CheckedListBox)(g.Main, "clbSubtitles")
                       Assert.Equal({"English - Normal", "German - Normal"}, list.Items.Cast(Of Object).Select(Function(i) i.ToString))
                       list.SetItemChecked(1, True)
                       list.SelectedIndex = 1
@@ -196,21 +196,6 @@ Public Class SourceTests
     End Sub
 
 #Region "Helpers"
-    Shared Function NewDir() As String
-        Dim ret = Path.Combine(Path.GetTempPath, "dvx-source-" & Guid.NewGuid.ToString("N")) & "/"
-        Directory.CreateDirectory(ret)
-        Return ret
-    End Function
-
-    Shared Sub FFmpeg(ByVal args As String)
-        Dim pr = Process.Start(New ProcessStartInfo("ffmpeg", "-nostdin -v error -y " & args) With {.UseShellExecute = False})
-        pr.WaitForExit()
-        Assert.Equal(0, pr.ExitCode)
-    End Sub
-
-    Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
-        Return DirectCast(parent.Controls.Find(name, True)(0), T)
-    End Function
 
     ''' <summary>
     ''' Gives the packages the stand-ins' paths, as the Paths dialog's search stores them, besides
@@ -218,7 +203,7 @@ Public Class SourceTests
     ''' empty files the help and the XviD codec.
     ''' </summary>
     Shared Sub Locate(ByVal ParamArray packages As String())
-        Dim dir = NewDir()
+        Dim dir = DVXApp.NewDir("dvx-source-")
         IO.File.WriteAllText(dir & "DVX Help English.chm", "")
         IO.File.WriteAllText(dir & "xvidvfw.dll", "")
 

@@ -53,14 +53,7 @@ Public Class StartTests
 
     <Fact()> Public Sub CommandLineHelp()
         DVXApp.Seed()
-        Dim dvx As Process = DVXApp.StartProcess("/?")
-        Try
-            Dim window As String = DVXApp.WaitForWindow("Command line")
-            Process.Start("xdotool", "key --window " & window & " Return").WaitForExit()
-            Assert.True(dvx.WaitForExit(20000))
-        Finally
-            If Not dvx.HasExited Then dvx.Kill()
-        End Try
+        DVXApp.ConfirmCommandLineHelp()
     End Sub
 
     <Fact()> Public Sub FileArgumentOpensTheProject()
