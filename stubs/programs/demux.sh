@@ -1,5 +1,5 @@
 # Shared part of the demux and index stand-ins in this folder (DVD2AVI.exe/DGIndex.exe, ProjectX.jar,
-# cPVAS.exe), written for the DVX project. Sourced by them, not run itself. The work goes to ffmpeg/ffprobe.
+# cPVAS.exe, VSRip.exe), written for the DVX project. Sourced by them, not run itself. The work goes to ffmpeg/ffprobe.
 
 # The ffmpeg input for the files given: one file, or the files joined as one MPEG stream (a VOB set).
 demux_input() {
@@ -42,4 +42,20 @@ demux_audio() {
         fi
         [[ $mode == *all* ]] || break
     done
+}
+
+# demux_folder EXT -o "output folder" "file" "file" ...: the command line Prepare.Demux builds for ProjectX
+# and PVAStrumento. Demuxes the files (one MPEG stream) into the output folder, named after the first
+# file: the video as name.EXT, the audio tracks as name.mp2/name.ac3, name-02.ac3, ...
+demux_folder() {
+    local ext=$1 dir in base out
+    shift
+    [ "$1" = -o ] && [ $# -ge 3 ] || { echo "usage: $(basename "$0") -o folder files" >&2; return 1; }
+    dir=${2%/}
+    shift 2
+    in=$(demux_input "$@")
+    base=$(basename "$1")
+    out=$dir/${base%.*}
+    ffmpeg -nostdin -v error -y -i "$in" -map 0:v:0 -c copy -f mpeg2video "$out.$ext" || return 1
+    demux_audio "$in" "$out" all
 }
