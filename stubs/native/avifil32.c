@@ -704,17 +704,6 @@ int AVIFileOpenA(void **ppfile, const char *file, unsigned mode, void *handler)
     return 0;
 }
 int AVIFileOpen(void **ppfile, const char *file, unsigned mode, void *handler) { return AVIFileOpenA(ppfile, file, mode, handler); }
-int AVIFileOpenW(void **ppfile, const uint16_t *file, unsigned mode, void *handler)
-{
-    char s[4096];
-    size_t n = 0;
-    for (; file && *file && n < sizeof s - 4; file++) /* UTF-16 (BMP) -> UTF-8 */
-        if (*file < 0x80) s[n++] = (char)*file;
-        else if (*file < 0x800) s[n++] = (char)(0xC0 | *file >> 6), s[n++] = (char)(0x80 | (*file & 0x3F));
-        else s[n++] = (char)(0xE0 | *file >> 12), s[n++] = (char)(0x80 | (*file >> 6 & 0x3F)), s[n++] = (char)(0x80 | (*file & 0x3F));
-    s[n] = 0;
-    return AVIFileOpenA(ppfile, file ? s : NULL, mode, handler);
-}
 
 /* The one stream is the video stream; it shares the file's object and reference count. */
 int AVIFileGetStream(Avs *a, Avs **ppavi, unsigned fccType, int lParam)
