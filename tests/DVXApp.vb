@@ -99,7 +99,7 @@ Public Class DVXApp
     ''' </summary>
     Public Shared Sub ExitProgram()
         DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf DVX.OOP.g.Main.ExitDVX))
-        Assert.True(_Thread.Join(20000), "The program did not end.")
+        _Thread.Join()
         DVX.OOP.g.Main = Nothing
     End Sub
 

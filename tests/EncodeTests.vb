@@ -53,22 +53,14 @@ Public Class EncodeTests
     End Sub
 
     ''' <summary>
-    ''' The stand-ins' paths, as the paths dialog sets them; packages the project requires with no
-    ''' stand-in get blank files of their names (filters also their registered class), and so does
-    ''' BeSweet (the confirmation shows its command lines).
+    ''' The stand-ins' paths, as the paths dialog's full search of stubs/ stores them. The filters
+    ''' are registered by DVX's own install (regsvr32's stand-in) when the encode checks them.
     ''' </summary>
     Private Shared Sub SetPaths()
         s.WarningWrongPrograms = False
-        Dim programs As String = DVXApp.Root & "stubs/programs/"
         For Each package As Package In Paths.GetPackages()
-            If IO.File.Exists(programs & package.Filename) Then
-                package.SetPath(programs & package.Filename)
-            ElseIf (package.IsRequired OrElse package.Name = "BeSweet") AndAlso package.GetPath(False) = "" Then
-                IO.File.WriteAllText(Dir & package.Filename, "")
-                package.SetPath(Dir & package.Filename)
-                ' A DirectShow filter counts as installed once its class is registered.
-                If package.ClassID <> "" Then Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("CLSID\" & package.ClassID.ToUpper).Close()
-            End If
+            Dim file As String = SourceTests.StandIn(package)
+            If file IsNot Nothing Then package.SetPath(file)
         Next
     End Sub
 

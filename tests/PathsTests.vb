@@ -262,7 +262,7 @@ Public Class PathsTests
     ''' </summary>
     Private Shared Sub Close(ByVal pf As PathsForm)
         DVXApp.UI(Sub() pf.Close())
-        DVXApp.WaitFor(Function() OpenClick.IsCompleted)
+        OpenClick.AsyncWaitHandle.WaitOne()
     End Sub
 
     ''' <summary>

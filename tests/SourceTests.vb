@@ -198,24 +198,27 @@ Public Class SourceTests
 #Region "Helpers"
 
     ''' <summary>
-    ''' Gives the packages the stand-ins' paths, as the Paths dialog's search stores them, besides
-    ''' those every project needs: AviSynth with MPEG2Dec3 and AutoCrop, VirtualDubMod, and as
-    ''' empty files the help and the XviD codec.
+    ''' Gives the packages the stand-ins' paths, as the Paths dialog's full search of stubs/ stores
+    ''' them, besides those every project needs: AviSynth with MPEG2Dec3 and AutoCrop, VirtualDubMod,
+    ''' the help and the XviD codec.
     ''' </summary>
     Shared Sub Locate(ByVal ParamArray packages As String())
-        Dim dir = DVXApp.NewDir("dvx-source-")
-        IO.File.WriteAllText(dir & "DVX Help English.chm", "")
-        IO.File.WriteAllText(dir & "xvidvfw.dll", "")
-
         DVXApp.UI(Sub()
                       s.WarningWrongPrograms = False
 
                       For Each name In {"AviSynth", "MPEG2Dec3", "AutoCrop", "VirtualDubMod", "DVX Help", "XviD"}.Concat(packages)
                           Dim package = Paths.GetPackage(name)
-                          package.SetPath({Stubs & "programs/", Stubs & "avisynth/", dir}.Select(Function(i) i & package.Filename).First(Function(i) IO.File.Exists(i)))
+                          package.SetPath(StandIn(package))
                       Next
                   End Sub)
     End Sub
+
+    ''' <summary>
+    ''' The package's file in stubs/ (Nothing when there is none), as a full search there finds it.
+    ''' </summary>
+    Shared Function StandIn(ByVal package As Package) As String
+        Return IO.Directory.GetFiles(Stubs, package.Filename, IO.SearchOption.AllDirectories).FirstOrDefault
+    End Function
 
     ''' <summary>
     ''' Drops the file on the main window and waits until the source is prepared.

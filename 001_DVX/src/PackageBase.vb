@@ -230,7 +230,10 @@ Public MustInherit Class Package
         If path <> "" Then SetPath(path)
 
         If path <> "" AndAlso IsUnregistered() Then
-            ProcessHelp.Start(CommonDirs.System & "regsvr32.exe /s """ & path & """", True)
+            ' It runs in the filter's folder: under Mono the system folder is unknown and regsvr32 is
+            ' found on PATH by its bare name, which is no working directory.
+            ProcessHelp.Start(CommonDirs.System & "regsvr32.exe /s """ & path & """", True,
+                              ProcessPriorityClass.Normal, ProcessWindowStyle.Normal, Filepath.GetDir(path))
         End If
 
         If RestartAfterInstall Then
