@@ -191,12 +191,15 @@ Public Class EncodeTests
                           g.Main.tbTarget.Text = Dir & "movie.mkv"
                           p.MkvmergeEnabled = True
                           p.MkvmergeDesiredAR = True
+                          ' The second track as HE-AAC, which mkvmerge is told is SBR.
+                          g.Main.cbAudioProfiles1.SelectedItem = g.Main.cbAudioProfiles1.Items.Cast(Of AudioSettings).First(Function(a) a.Name = "AAC HE 80 KBit/s")
+                          p.MkvmergeHeAAC = True
                           ' The tick in the subtitle list (its handler belongs to the source issue).
                           DirectCast(p.Subtitles(0), Subtitle).Enabled = True
                       End Sub)
             Encode()
 
-            Assert.Equal({"video,mpeg4,XVID", "audio,ac3", "audio,ac3", "subtitle,dvd_subtitle"}, Streams(Dir & "movie.mkv"))
+            Assert.Equal({"video,mpeg4,XVID", "audio,ac3", "audio,aac", "subtitle,dvd_subtitle"}, Streams(Dir & "movie.mkv"))
             ' The tracks' languages (both tracks' is English here).
             Assert.Equal("eng eng eng", Run("ffprobe", "-v error -show_entries stream_tags=language -of csv=p=0 -select_streams a """ & Dir & "movie.mkv""").Trim.Replace(vbLf, " ") & " " &
                                         Run("ffprobe", "-v error -show_entries stream_tags=language -of csv=p=0 -select_streams s """ & Dir & "movie.mkv""").Trim)
