@@ -212,8 +212,9 @@ Public Class AudioTests
     End Sub
 
     ''' <summary>
-    ''' MPEG audio found while preparing a source becomes WAV (Decode); the track's batch text runs
-    ''' before its encode (ProcessBatch, as Encode calls it) with the macros solved.
+    ''' MPEG audio found while preparing a source becomes WAV at the maximised level (Decode); the
+    ''' track's batch text runs before its encode (ProcessBatch, as Encode calls it) with the macros
+    ''' solved.
     ''' </summary>
     Public Shared Sub DecodeBody()
         StartWithTracks("", "")
@@ -229,7 +230,11 @@ Public Class AudioTests
                       Assert.Equal(Dir & "c.wav", p.Audio0.File)
                       GetType(MainForm).GetMethod("ProcessBatch", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(g.Main, {p.Audio0.Batch, p.Audio0.File})
                   End Sub)
-        Assert.Equal("RIFF", IO.File.ReadAllText(Dir & "c.wav").Substring(0, 4))
+        ' The decoded level is maximised: the sine's peak (about -21 dB) comes up to full scale.
+        Dim wav = IO.File.ReadAllBytes(Dir & "c.wav")
+        Dim data = Text.Encoding.ASCII.GetString(wav).IndexOf("data") + 8
+        Assert.Equal("RIFF", Text.Encoding.ASCII.GetString(wav, 0, 4))
+        Assert.InRange(Enumerable.Range(0, (wav.Length - data) \ 2).Max(Function(i) Math.Abs(CInt(BitConverter.ToInt16(wav, data + 2 * i)))), 30000, 32768)
         Assert.Equal(Dir & "c.wav", IO.File.ReadAllText(Dir & "batch.txt").Trim)
     End Sub
 

@@ -400,7 +400,7 @@ Partial Public Class MainForm
             If Filepath.GetExt(p.Audio0.File) = ".mp2" OrElse Filepath.GetExt(p.Audio0.File) = ".mpa" Then
                 ProcessHelp.Start(Paths.GetPath("BeSweet") & _
                     "-core( -input """ & p.Audio0.File & """ -output """ & Filepath.GetDirAndName(p.Audio0.File) & _
-                    ".wav"" -2ch ) -ota( g max )", True)
+                    ".wav"" -2ch ) -ota( -g max )", True)
 
                 tbAudioFile0.Text = Filepath.GetDirAndName(p.Audio0.File) & ".wav"
             End If
@@ -408,7 +408,7 @@ Partial Public Class MainForm
             If Filepath.GetExt(p.Audio1.File) = ".mp2" OrElse Filepath.GetExt(p.Audio1.File) = ".mpa" Then
                 ProcessHelp.Start(Paths.GetPath("BeSweet") & _
                     "-core( -input """ & p.Audio1.File & """ -output """ & Filepath.GetDirAndName(p.Audio1.File) & _
-                    ".wav"" -2ch ) -ota( g max )", True)
+                    ".wav"" -2ch ) -ota( -g max )", True)
 
                 tbAudioFile1.Text = Filepath.GetDirAndName(p.Audio1.File) & ".wav"
             End If

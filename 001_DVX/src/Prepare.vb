@@ -174,7 +174,7 @@ Public Class Prepare
     Private Shared Sub DecodeToWav(ByVal dir As String, ByVal pattern As String)
         For Each i In DirectoryHelp.GetFilePaths(dir, pattern)
             ProcessHelp.Start(Paths.GetPath("BeSweet") & " -core( -input """ & i & """ -output """ &
-                              Filepath.GetDirAndName(i) & ".wav"" -2ch ) -ota( g max )", True, s.ProcessPriority)
+                              Filepath.GetDirAndName(i) & ".wav"" -2ch ) -ota( -g max )", True, s.ProcessPriority)
         Next
     End Sub
 
