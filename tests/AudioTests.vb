@@ -120,6 +120,8 @@ Public Class AudioTests
     Public Shared Sub OptionsBody()
         StartWithTracks("a.wav", "")
         Dim opened = DVXApp.RecordOpened()
+        ' No stream information beside the source: the stream list ends with the fallback 0x80.
+        DVXApp.UI(Sub() p.Audiostreams = g.GetAudiostreams())
         Dim form As AudioForm = Nothing
         Dim r = DVXApp.Dialog(Of AudioForm)(Sub() g.Main.bConfigAudio0.PerformClick(),
                                             Sub(f)
@@ -135,6 +137,11 @@ Public Class AudioTests
                                                 f.tbBS.Text = f.tbBS.Text.Replace("-q 0.300", "-q 0.100").Replace(""" )", """ -2ch )")
                                                 Assert.Equal("0.100", f.cbOGG.Text)
                                                 Assert.True(f.cbx2ch.Checked)
+                                                ' The stream 0x80 adds -substream and names no language, so the track's stays.
+                                                f.cbAudiostream.SelectedIndex = 1
+                                                Assert.Contains("-substream 0x80 )", f.tbBS.Text)
+                                                Assert.Equal("English", f.cbLanguage.Text)
+                                                f.cbAudiostream.SelectedIndex = 0
                                                 f.tbBatch.Text = "echo "
                                             End Sub)
         ' Each macro button inserts the chosen macro at the caret of its box.

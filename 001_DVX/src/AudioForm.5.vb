@@ -205,7 +205,7 @@ Partial Public Class AudioForm
 
                 ' Picks the track language from the chosen audio stream when that stream names
                 ' one.
-                If g.GetLanguage(cbAudiostream.Text).Name <> "" Then
+                If g.GetLanguage(cbAudiostream.Text) IsNot Nothing Then
                     cbLanguage.SelectedIndex = cbLanguage.FindStringExact(g.GetLanguage(cbAudiostream.Text).Name)
                 End If
             End If

@@ -129,11 +129,12 @@ Public Class StringHelp
 
   Public Shared Function Contains(ByVal value As String, ByVal search As String) As Boolean
     ' Empty or Nothing on either side returns False, so an empty search never matches.
-    ' IndexOf(String) compares case-sensitively using the current culture.
+    ' IndexOf compares ordinally and case-sensitively, so a name whose characters the culture's
+    ' comparison ignores (Mono's Tibetan name) is not found in every text.
     If value = "" OrElse search = "" OrElse value Is Nothing OrElse search Is Nothing Then
       Return False
     End If
-    Return (value.IndexOf(search) <> -1)
+    Return (value.IndexOf(search, StringComparison.Ordinal) <> -1)
   End Function
 
 #End Region
