@@ -93,14 +93,16 @@ Public Class PluginTests
     End Sub
 
     ''' <summary>
-    ''' A Visual Basic plug-in opened in the editor: with an error in it, then as written.
+    ''' A Visual Basic plug-in opened in the editor: with an error in it, then as written (using
+    ''' DateTime and vbLf with no Imports of its own).
     ''' </summary>
     Public Shared Sub CompileErrorBody()
         DVXApp.Start()
         Dim vb As String = IO.Path.GetTempFileName & "TipPlugin.vb"
         Dim dll As String = DVX.Paths.PluginsDir.Replace("\", "/") & "TipPlugin.dll"
         IO.File.WriteAllText(vb, "Public Class TipInformation" & vbLf & "    Inherits DVX.DVXPluginInformation" & vbLf & "End Class" & vbLf &
-                                 "Public Class TipPlugin" & vbLf & "    Inherits DVX.DVXPlugin ' the hooks" & vbLf & "End Class" & vbLf)
+                                 "Public Class TipPlugin" & vbLf & "    Inherits DVX.DVXPlugin ' the hooks" & vbLf &
+                                 "    Public Loaded As String = DateTime.Now.ToString & vbLf" & vbLf & "End Class" & vbLf)
         Dim editor As DVX.PluginEditor = OpenEditor()
         Try
             editor.BeginInvoke(New MethodInvoker(AddressOf editor.miOpen.PerformClick))
@@ -108,7 +110,7 @@ Public Class PluginTests
             DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() editor._Path)) = vb)
             DVXApp.UI(Sub() editor.tec.Document.TextContent = editor.tec.Document.TextContent.Replace("DVXPlugin '", "DVXPlugins '"))
             Compile(editor, dll)
-            Assert.Matches("5,\d+: error .*BC30002: Type 'DVX.DVXPlugins' is not defined", Answer())
+            Assert.Matches("5,\d+: error BC30002: Type 'DVX.DVXPlugins' is not defined", Answer())
             Assert.False(IO.File.Exists(dll))
 
             DVXApp.UI(Sub() editor.tec.Document.TextContent = IO.File.ReadAllText(vb))
