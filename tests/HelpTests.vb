@@ -4,17 +4,18 @@ Public Class HelpTests
 
     <Fact()> Public Sub TranslationEditorSavesEnglishAndASecondLanguage()
         Dim english As String = DVXApp.BinDir & "Languages/English.txt"
-        Dim testish As String = DVXApp.BinDir & "Languages/Testish.txt"
+        Dim german As String = DVXApp.BinDir & "Languages/German.txt"
         Dim kept As String = IO.File.ReadAllText(english)
+        Dim keptGerman As String = IO.File.ReadAllText(german)
         Try
             DVXApp.Run(GetType(HelpTests), NameOf(EditEnglishBody))
             Assert.Contains("ResOK = Changed in English", IO.File.ReadAllText(english))
-            DVXApp.Run(GetType(HelpTests), NameOf(EditTestishBody))
-            Assert.Contains("Source File = Quelle", IO.File.ReadAllText(testish))
-            DVXApp.Run(GetType(HelpTests), NameOf(StartInTestishBody))
+            DVXApp.Run(GetType(HelpTests), NameOf(EditGermanBody))
+            Assert.Contains("Source File = Quelle", IO.File.ReadAllText(german))
+            DVXApp.Run(GetType(HelpTests), NameOf(StartInGermanBody))
         Finally
             IO.File.WriteAllText(english, kept)
-            IO.File.Delete(testish)
+            IO.File.WriteAllText(german, keptGerman)
         End Try
     End Sub
 
@@ -24,6 +25,7 @@ Public Class HelpTests
         f.Invoke(Sub()
                      f.tbKey.Text = key
                      f.tbEnglish.Text = english
+                     Assert.Equal(translation <> "", f.tbTranslation.Enabled)
                      f.tbTranslation.Text = translation
                      f.bSet.PerformClick()
                      f.bOK.PerformClick()
@@ -35,14 +37,26 @@ Public Class HelpTests
         Edit("ResOK", "Changed in English", "")
     End Sub
 
-    Public Shared Sub EditTestishBody()
-        DVXApp.Start("Testish")
+    ''' <summary>
+    ''' German, chosen on the first start, then translated; the restart shows the translation, and
+    ''' keys not translated show their English text.
+    ''' </summary>
+    Public Shared Sub EditGermanBody()
+        DVXApp.Start("")
+        Dim setup As DVX.SetupForm = DVXApp.WaitForForm(Of DVX.SetupForm)()
+        setup.Invoke(Sub()
+                         DVXApp.Ctl(Of ComboBox)(setup, "cbLanguage").SelectedItem = "German"
+                         DVXApp.Ctl(Of Button)(setup, "bnOK").PerformClick()
+                     End Sub)
+        DVXApp.WaitForMain()
         Edit("Source File", "", "Quelle")
+        DVXApp.ExitProgram()
     End Sub
 
-    Public Shared Sub StartInTestishBody()
+    Public Shared Sub StartInGermanBody()
         DVXApp.StartAgain()
         Assert.Equal("Quelle:", DVXApp.UI(Function() DVXApp.Ctl(Of Label)(g.Main, "lSource").Text))
+        Assert.Equal("Changed in English", DVXApp.UI(Function() Res("ResOK")))
     End Sub
 
     <Fact()> Public Sub ChangelogAndInfoShowTheirTexts()
