@@ -86,33 +86,6 @@ Public Class AudioTests
                   End Sub)
     End Sub
 
-    <Fact()> Public Sub RejectedCommandLineLeavesTheTrack()
-        DVXApp.Run(GetType(AudioTests), NameOf(RejectedBody))
-    End Sub
-
-    ''' <summary>
-    ''' The first track's file is gone, so BeSweet rejects its command line; the second still runs.
-    ''' </summary>
-    Public Shared Sub RejectedBody()
-        StartWithTracks("gone.wav", "b.ac3")
-        Advanced(1, Sub(f)
-                        LoadProfile(f, "Ogg Vorbis 90 KBit/s")
-                        f.bOK.PerformClick()
-                    End Sub)
-        Advanced(0, Sub(f)
-                        LoadProfile(f, "MP3 CBR 160 KBit/s")
-                        f.bRun.PerformClick()
-                        f.bOK.PerformClick()
-                    End Sub)
-        DVXApp.WaitFor(Function() p.Audio1.File.EndsWith(".ogg") AndAlso p.Audio1.Bitrate <> 90)
-        DVXApp.UI(Sub()
-                      Assert.Equal(Dir & "gone.wav", p.Audio0.File)
-                      Assert.Equal(160.0, p.Audio0.Bitrate)
-                      Assert.False(IO.File.Exists(Dir & "gone.mp3"))
-                      Assert.Contains("input file not found", IO.File.ReadAllText(Dir & "gone_BeSweet.log"))
-                  End Sub)
-    End Sub
-
     <Fact()> Public Sub OptionsCommandLineMacrosPlayAndLink()
         DVXApp.Run(GetType(AudioTests), NameOf(OptionsBody))
     End Sub

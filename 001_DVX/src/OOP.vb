@@ -145,7 +145,6 @@ Public Module OOP
     Public Sub ExecuteAudio()
         Dim offset As Integer
         Dim start As Date
-        Dim encoded As String
 
         ' Video bitrate before this track, so the log can show the change.
         offset = p.Bitrate
@@ -156,36 +155,28 @@ Public Module OOP
             start = Now
             g.Main.HideWindows()
             ProcessHelp.Start(GetBSArgs(p.Audio0), True, s.ProcessPriority)
-            ' A run that wrote nothing (the converter rejected the command line) leaves the track as
-            ' it was.
-            encoded = GetTargetFile(p.Audio0.File, p.Audio0.BS)
+            ' Must follow the encoder run: GetBSArgs above still needs the original input path.
+            p.Audio0.File = GetTargetFile(p.Audio0.File, p.Audio0.BS)
 
-            If Not File.Exists(encoded) Then
-                Log.Line("Output not found: " + encoded)
+            ' When the target length differs from the source, the measured bitrate is based on the
+            ' source length.
+            If p.TargetSeconds <> p.SourceSeconds Then
+                p.Audio0.Bitrate = FileHelp.GetBitrate(p.Audio0.File, p.SourceSeconds)
             Else
-                ' Must follow the encoder run: GetBSArgs above still needs the original input path.
-                p.Audio0.File = encoded
-
-                ' When the target length differs from the source, the measured bitrate is based on the
-                ' source length.
-                If p.TargetSeconds <> p.SourceSeconds Then
-                    p.Audio0.Bitrate = FileHelp.GetBitrate(p.Audio0.File, p.SourceSeconds)
-                Else
-                    p.Audio0.Bitrate = FileHelp.GetBitrate(p.Audio0.File, p.TargetSeconds)
-                End If
-
-                If p.CalcBitrate Then
-                    ' Runs after the track's bitrate is updated, so the video bitrate accounts for the
-                    ' new audio size.
-                    p.Bitrate = CInt(Calc.GetBitrate() - Calc.GetAudioBitrate())
-                End If
-
-                Log.Header("Statistic first track")
-                Log.Time(start, CInt(p.TargetSeconds * Target.GetRate()))
-                Log.Line("Size: " + Math.Round(FileHelp.GetKBytes(p.Audio0.File) / 1024, 1).ToString() + " MB")
-                Log.Line("Bitrate: " + p.Audio0.Bitrate.ToString() + " KBit/s")
-                Log.Line("Video Bitrate: " + offset.ToString() + " -> " + p.Bitrate.ToString())
+                p.Audio0.Bitrate = FileHelp.GetBitrate(p.Audio0.File, p.TargetSeconds)
             End If
+
+            If p.CalcBitrate Then
+                ' Runs after the track's bitrate is updated, so the video bitrate accounts for the
+                ' new audio size.
+                p.Bitrate = CInt(Calc.GetBitrate() - Calc.GetAudioBitrate())
+            End If
+
+            Log.Header("Statistic first track")
+            Log.Time(start, CInt(p.TargetSeconds * Target.GetRate()))
+            Log.Line("Size: " + Math.Round(FileHelp.GetKBytes(p.Audio0.File) / 1024, 1).ToString() + " MB")
+            Log.Line("Bitrate: " + p.Audio0.Bitrate.ToString() + " KBit/s")
+            Log.Line("Video Bitrate: " + offset.ToString() + " -> " + p.Bitrate.ToString())
         ElseIf p.Audio0.File <> "" Then
             Log.Header("First audio file")
             Log.Line("Size: " + Math.Round(FileHelp.GetBytes(p.Audio0.File) / 1024 / 1024, 1).ToString() + " MB")
@@ -200,31 +191,23 @@ Public Module OOP
             start = Now
             g.Main.HideWindows()
             ProcessHelp.Start(GetBSArgs(p.Audio1), True, s.ProcessPriority)
-            ' A run that wrote nothing (the converter rejected the command line) leaves the track as
-            ' it was.
-            encoded = GetTargetFile(p.Audio1.File, p.Audio1.BS)
+            p.Audio1.File = GetTargetFile(p.Audio1.File, p.Audio1.BS)
 
-            If Not File.Exists(encoded) Then
-                Log.Line("Output not found: " + encoded)
+            If p.TargetSeconds <> p.SourceSeconds Then
+                p.Audio1.Bitrate = FileHelp.GetBitrate(p.Audio1.File, p.SourceSeconds)
             Else
-                p.Audio1.File = encoded
-
-                If p.TargetSeconds <> p.SourceSeconds Then
-                    p.Audio1.Bitrate = FileHelp.GetBitrate(p.Audio1.File, p.SourceSeconds)
-                Else
-                    p.Audio1.Bitrate = FileHelp.GetBitrate(p.Audio1.File, p.TargetSeconds)
-                End If
-
-                If p.CalcBitrate Then
-                    p.Bitrate = CInt(Calc.GetBitrate() - Calc.GetAudioBitrate())
-                End If
-
-                Log.Header("Statistic second track")
-                Log.Time(start, CInt(p.TargetSeconds * Target.GetRate()))
-                Log.Line("Size: " + Math.Round(FileHelp.GetKBytes(p.Audio1.File) / 1024, 1).ToString() + " MB")
-                Log.Line("Bitrate: " + p.Audio1.Bitrate.ToString() + " KBit/s")
-                Log.Line("Video Bitrate: " + offset.ToString() + " -> " + p.Bitrate.ToString())
+                p.Audio1.Bitrate = FileHelp.GetBitrate(p.Audio1.File, p.TargetSeconds)
             End If
+
+            If p.CalcBitrate Then
+                p.Bitrate = CInt(Calc.GetBitrate() - Calc.GetAudioBitrate())
+            End If
+
+            Log.Header("Statistic second track")
+            Log.Time(start, CInt(p.TargetSeconds * Target.GetRate()))
+            Log.Line("Size: " + Math.Round(FileHelp.GetKBytes(p.Audio1.File) / 1024, 1).ToString() + " MB")
+            Log.Line("Bitrate: " + p.Audio1.Bitrate.ToString() + " KBit/s")
+            Log.Line("Video Bitrate: " + offset.ToString() + " -> " + p.Bitrate.ToString())
         ElseIf p.Audio1.File <> "" Then
             Log.Header("Second audio file")
             Log.Line("Size: " + Math.Round(FileHelp.GetBytes(p.Audio1.File) / 1024 / 1024, 1).ToString() + " MB")
