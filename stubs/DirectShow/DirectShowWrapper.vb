@@ -1,5 +1,6 @@
-' Stands in for a DirectShow filter graph (no COM/DirectShow here): it records the filters and
-' their connections, and Run makes the MP4 from the AVI and audio source files with ffmpeg.
+' Stands in for a DirectShow filter graph (no COM/DirectShow here), compiled into DVX.exe (DVX.vbproj):
+' it records the filters and their connections, and Run makes the MP4 from the AVI and audio source
+' files with ffmpeg.
 
 Namespace DirectShow
     ''' <summary>
