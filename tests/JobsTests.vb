@@ -79,25 +79,26 @@ Public Class JobsTests
     End Sub
 
     ''' <summary>
-    ''' DVX started again on the same settings; the jobs run with standby chosen (as /s chooses it).
+    ''' DVX started again on the same settings; the jobs run with power-off chosen (standby, as /s
+    ''' chooses it, is EncodeTests.CommandLineBody's).
     ''' </summary>
     Public Shared Sub RunJobsBody()
         Dir = Environment.GetEnvironmentVariable("DVX_TEST_JOBS")
-        ' The stand-ins write what they do to DVX_STUB_LOG; powrprof's line is the standby.
+        ' The stand-ins write what they do to DVX_STUB_LOG; user32's line is the power-off.
         Dim stubLog As String = Dir & "stub.log"
         Environment.SetEnvironmentVariable("DVX_STUB_LOG", stubLog)
         DVXApp.RecordOpened()
         DVXApp.StartAgain()
-        DVXApp.UI(Sub() g.ShutdownState = ShutdownState.Standby)
+        DVXApp.UI(Sub() g.ShutdownState = ShutdownState.Shutdown)
         Jobs(Sub(f)
                  Assert.Equal({"out-b", "out-a"}, f.lbJobs.Items.Cast(Of String).ToArray)
                  f.bRun.PerformClick()
              End Sub)
 
         ' No click from here: the shutdown state is applied after the last job only.
-        Dim standby As Func(Of Integer) = Function() If(IO.File.Exists(stubLog), IO.File.ReadAllLines(stubLog).Count(Function(l) l.StartsWith("powrprof:")), 0)
-        DVXApp.WaitFor(Function() standby() > 0, 90)
-        Assert.Equal(1, standby())
+        Dim powerOff As Func(Of Integer) = Function() If(IO.File.Exists(stubLog), IO.File.ReadAllLines(stubLog).Count(Function(l) l.StartsWith("user32: ExitWindowsEx would power the computer off")), 0)
+        DVXApp.WaitFor(Function() powerOff() > 0, 90)
+        Assert.Equal(1, powerOff())
         Assert.True(IO.File.Exists(Dir & "out-a.avi") AndAlso IO.File.Exists(Dir & "out-b.avi"))
         Assert.True(IO.File.GetLastWriteTime(Dir & "out-b.avi") < IO.File.GetLastWriteTime(Dir & "out-a.avi"))
         Assert.False(IO.File.Exists(Dir & "removed.avi"))

@@ -1,7 +1,11 @@
 /* Stand-in for the Windows DLL user32.dll, written for the DVX project (built as libuser32.so, which Mono
  * loads beside DVX.exe/VBLib.dll). Covers what 002_VBLib/src/Win32.vb and 001_DVX/src/OOP.vb declare:
  * key names for the menu shortcut texts (GenericMenuItem.GetKeyDataDisplay) and the window calls, which
- * find no Windows windows here. Strings are UTF-8 char*, as Mono marshals them for Ansi/Auto. */
+ * find no Windows windows here. Strings are UTF-8 char*, as Mono marshals them for Ansi/Auto.
+ * ExitWindowsEx (001_DVX/src/WindowsController.vb, the power-off after an encode) never ends this
+ * session: as powrprof's stand-in does, it only says what it would do, on stderr and in DVX_STUB_LOG. */
+#include <stdio.h>
+#include <stdlib.h>
 #include <string.h>
 #include <stdint.h>
 
@@ -85,3 +89,16 @@ int SetWindowText(intptr_t hwnd, const char *text) { (void)hwnd; (void)text; ret
 int SetWindowTextA(intptr_t hwnd, const char *text) { return SetWindowText(hwnd, text); }
 int RegisterHotKey(intptr_t hwnd, int id, int modifiers, int vk) { (void)hwnd; (void)id; (void)modifiers; (void)vk; return 0; }
 int UnregisterHotKey(intptr_t hwnd, int id) { (void)hwnd; (void)id; return 0; }
+
+/* uFlags: EWX_LOGOFF 0, EWX_SHUTDOWN 1, EWX_REBOOT 2, EWX_POWEROFF 8, plus EWX_FORCE 4. */
+int ExitWindowsEx(unsigned flags, unsigned reason)
+{
+    const char *what = flags & 8 ? "power the computer off" : flags & 2 ? "restart the computer"
+                     : flags & 1 ? "shut the computer down" : "log the user off";
+    const char *path = getenv("DVX_STUB_LOG");
+    FILE *f = path && *path ? fopen(path, "a") : NULL;
+    for (FILE *out = stderr; out; out = out == stderr ? f : NULL)
+        fprintf(out, "user32: ExitWindowsEx would %s (force=%d, reason=%u); not done\n", what, (flags & 4) != 0, reason);
+    if (f) fclose(f);
+    return 1;
+}
