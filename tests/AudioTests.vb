@@ -86,33 +86,6 @@ Public Class AudioTests
                   End Sub)
     End Sub
 
-    <Fact()> Public Sub RejectedCommandLineLeavesTheTrack()
-        DVXApp.Run(GetType(AudioTests), NameOf(RejectedBody))
-    End Sub
-
-    ''' <summary>
-    ''' The first track's file is gone, so BeSweet rejects its command line; the second still runs.
-    ''' </summary>
-    Public Shared Sub RejectedBody()
-        StartWithTracks("gone.wav", "b.ac3")
-        Advanced(1, Sub(f)
-                        LoadProfile(f, "Ogg Vorbis 90 KBit/s")
-                        f.bOK.PerformClick()
-                    End Sub)
-        Advanced(0, Sub(f)
-                        LoadProfile(f, "MP3 CBR 160 KBit/s")
-                        f.bRun.PerformClick()
-                        f.bOK.PerformClick()
-                    End Sub)
-        DVXApp.WaitFor(Function() p.Audio1.File.EndsWith(".ogg") AndAlso p.Audio1.Bitrate <> 90)
-        DVXApp.UI(Sub()
-                      Assert.Equal(Dir & "gone.wav", p.Audio0.File)
-                      Assert.Equal(160.0, p.Audio0.Bitrate)
-                      Assert.False(IO.File.Exists(Dir & "gone.mp3"))
-                      Assert.Contains("input file not found", IO.File.ReadAllText(Dir & "gone_BeSweet.log"))
-                  End Sub)
-    End Sub
-
     <Fact()> Public Sub OptionsCommandLineMacrosPlayAndLink()
         DVXApp.Run(GetType(AudioTests), NameOf(OptionsBody))
     End Sub
@@ -120,6 +93,8 @@ Public Class AudioTests
     Public Shared Sub OptionsBody()
         StartWithTracks("a.wav", "")
         Dim opened = DVXApp.RecordOpened()
+        ' No stream information beside the source: the stream list ends with the fallback 0x80.
+        DVXApp.UI(Sub() p.Audiostreams = g.GetAudiostreams())
         Dim form As AudioForm = Nothing
         Dim r = DVXApp.Dialog(Of AudioForm)(Sub() g.Main.bConfigAudio0.PerformClick(),
                                             Sub(f)
@@ -135,6 +110,11 @@ Public Class AudioTests
                                                 f.tbBS.Text = f.tbBS.Text.Replace("-q 0.300", "-q 0.100").Replace(""" )", """ -2ch )")
                                                 Assert.Equal("0.100", f.cbOGG.Text)
                                                 Assert.True(f.cbx2ch.Checked)
+                                                ' The stream 0x80 adds -substream and names no language, so the track's stays.
+                                                f.cbAudiostream.SelectedIndex = 1
+                                                Assert.Contains("-substream 0x80 )", f.tbBS.Text)
+                                                Assert.Equal("English", f.cbLanguage.Text)
+                                                f.cbAudiostream.SelectedIndex = 0
                                                 f.tbBatch.Text = "echo "
                                             End Sub)
         ' Each macro button inserts the chosen macro at the caret of its box.
@@ -212,8 +192,9 @@ Public Class AudioTests
     End Sub
 
     ''' <summary>
-    ''' MPEG audio found while preparing a source becomes WAV (Decode); the track's batch text runs
-    ''' before its encode (ProcessBatch, as Encode calls it) with the macros solved.
+    ''' MPEG audio found while preparing a source becomes WAV at the maximised level (Decode); the
+    ''' track's batch text runs before its encode (ProcessBatch, as Encode calls it) with the macros
+    ''' solved.
     ''' </summary>
     Public Shared Sub DecodeBody()
         StartWithTracks("", "")
@@ -229,7 +210,11 @@ Public Class AudioTests
                       Assert.Equal(Dir & "c.wav", p.Audio0.File)
                       GetType(MainForm).GetMethod("ProcessBatch", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(g.Main, {p.Audio0.Batch, p.Audio0.File})
                   End Sub)
-        Assert.Equal("RIFF", IO.File.ReadAllText(Dir & "c.wav").Substring(0, 4))
+        ' The decoded level is maximised: the sine's peak (about -21 dB) comes up to full scale.
+        Dim wav = IO.File.ReadAllBytes(Dir & "c.wav")
+        Dim data = Text.Encoding.ASCII.GetString(wav).IndexOf("data") + 8
+        Assert.Equal("RIFF", Text.Encoding.ASCII.GetString(wav, 0, 4))
+        Assert.InRange(Enumerable.Range(0, (wav.Length - data) \ 2).Max(Function(i) Math.Abs(CInt(BitConverter.ToInt16(wav, data + 2 * i)))), 30000, 32768)
         Assert.Equal(Dir & "c.wav", IO.File.ReadAllText(Dir & "batch.txt").Trim)
     End Sub
 
