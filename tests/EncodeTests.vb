@@ -97,9 +97,10 @@ Public Class EncodeTests
     ''' <summary>
     ''' Next through the assistant's tips, then Start on the confirmation, as the user starts an
     ''' encode; runs during while it encodes and waits until it has ended: it reopens the saved
-    ''' project (a new p) and saves the log as shown.
+    ''' project (a new p) and saves the log as shown. Gives the saved log (read then: the program
+    ''' writes it once more after reopening the project).
     ''' </summary>
-    Private Shared Sub Encode(Optional ByVal during As Action = Nothing)
+    Private Shared Function Encode(Optional ByVal during As Action = Nothing) As String
         DVXApp.UI(AddressOf SetPaths)
         For i = 1 To 20
             If CStr(DVXApp.UI(Function() g.Main.lblTip.Text)) = Res("ResOK") Then Exit For
@@ -108,10 +109,14 @@ Public Class EncodeTests
         Dim project As DVXProject = p
         DVXApp.Dialog(Of EncodeConfirmForm)(Sub() g.Main.bNext.PerformClick(), Sub(f) f.bConfirm.PerformClick())
         If during IsNot Nothing Then during()
-        Dim log As String = Dir & "movie_DVX.log"
-        DVXApp.WaitFor(Function() p IsNot project AndAlso IO.File.Exists(log) AndAlso
-                                  StringHelp.FixBreak(IO.File.ReadAllText(log)) = LogText(), 120)
-    End Sub
+        Dim log As String = Dir & "movie_DVX.log", saved As String = Nothing
+        DVXApp.WaitFor(Function()
+                           If p Is project OrElse Not IO.File.Exists(log) Then Return False
+                           saved = StringHelp.FixBreak(IO.File.ReadAllText(log))
+                           Return saved = LogText()
+                       End Function, 120)
+        Return saved
+    End Function
 
     <Fact()> Public Sub TwoPassAviHoldsVideoOfTheCalculatedSizeAndBothTracksAndGoesToMP4()
         DVXApp.Run(GetType(EncodeTests), NameOf(TwoPassAviBody))
@@ -124,17 +129,16 @@ Public Class EncodeTests
             ' The AVI also goes to an MP4 (3ivx muxer).
             DVXApp.UI(Sub() p.Mux3ivxMP4 = True)
             ' While the second pass runs, the log window already shows the steps before it.
-            Encode(Sub()
-                       DVXApp.WaitFor(Function() IO.File.Exists(Dir & "movie_SecondPass.vcf"), 60)
-                       Assert.Contains("---------- Statistic first pass ----------", LogText())
-                       Assert.Contains("---------- VirtualDub script second pass ----------", LogText())
-                   End Sub)
+            Dim log As String = Encode(Sub()
+                                           DVXApp.WaitFor(Function() IO.File.Exists(Dir & "movie_SecondPass.vcf"), 60)
+                                           Assert.Contains("---------- Statistic first pass ----------", LogText())
+                                           Assert.Contains("---------- VirtualDub script second pass ----------", LogText())
+                                       End Sub)
 
             Dim target As String = Dir & "movie.avi"
             Assert.Equal({"video,mpeg4,XVID", "audio,ac3", "audio,ac3"}, Streams(target))
             Dim expected As Double = bitrate * 1000 / 8 * 10
             Assert.InRange(VideoPackets(target).Sum, expected * 0.95, expected * 1.05)
-            Dim log As String = IO.File.ReadAllText(Dir & "movie_DVX.log")
             For Each header In {"Source", "Target", "First audio file", "Second audio file", "Codec settings first pass", "Statistic first pass", "Statistic second pass"}
                 Assert.Contains("---------- " & header & " ----------", log)
             Next
@@ -197,13 +201,13 @@ Public Class EncodeTests
                           ' The tick in the subtitle list (its handler belongs to the source issue).
                           DirectCast(p.Subtitles(0), Subtitle).Enabled = True
                       End Sub)
-            Encode()
+            Dim log As String = Encode()
 
             Assert.Equal({"video,mpeg4,XVID", "audio,ac3", "audio,aac", "subtitle,dvd_subtitle"}, Streams(Dir & "movie.mkv"))
             ' The tracks' languages (both tracks' is English here).
             Assert.Equal("eng eng eng", Run("ffprobe", "-v error -show_entries stream_tags=language -of csv=p=0 -select_streams a """ & Dir & "movie.mkv""").Trim.Replace(vbLf, " ") & " " &
                                         Run("ffprobe", "-v error -show_entries stream_tags=language -of csv=p=0 -select_streams s """ & Dir & "movie.mkv""").Trim)
-            Assert.Contains("---------- mkvmerge ----------", IO.File.ReadAllText(Dir & "movie_DVX.log"))
+            Assert.Contains("---------- mkvmerge ----------", log)
             ' The aspect ratio asked for (1.33, the resize gives 1.32), the chapters and the title.
             Dim info As String = Run("ffprobe", "-v error -show_entries format_tags=title:chapter=start_time:chapter_tags=title:stream=display_aspect_ratio -of compact """ & Dir & "movie.mkv""")
             Assert.Contains("stream|display_aspect_ratio=133:100", info)
@@ -288,10 +292,9 @@ Public Class EncodeTests
         Try
             ' The source is gone when the encoder opens it, so no pass writes its file.
             IO.File.Delete(Dir & "source.avi")
-            Encode()
+            Dim log As String = Encode()
 
             Assert.False(IO.File.Exists(Dir & "movie.avi"))
-            Dim log As String = IO.File.ReadAllText(Dir & "movie_DVX.log")
             Assert.Matches("---------- Statistic second pass ----------\s+(.+\s+)*?Size: 0 MB", log)
             Assert.True(CBool(DVXApp.UI(Function() g.Main.Visible AndAlso g.Calculator.Visible)))
         Finally
