@@ -10,11 +10,13 @@ Imports Microsoft.Win32
 Public Class AviSynthTests
 
     ''' <summary>
-    ''' DVX's start with an AviSynth plug-ins folder (the editor reads user functions there).
+    ''' DVX's start with an AviSynth plug-ins folder holding a user function (the editor reads
+    ''' user functions there).
     ''' </summary>
     Public Shared Sub Start()
         Dim plugins = Path.Combine(Path.GetTempPath, "dvx-plugins-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(plugins)
+        File.WriteAllText(Path.Combine(plugins, "MySharpen.avsi"), "function MySharpen(clip c, float ""amount"") { return c.Sharpen(amount) }")
         Dim key = Registry.LocalMachine.CreateSubKey("SOFTWARE\AviSynth")
         key.SetValue("plugindir2_5", plugins)
         key.Close()
@@ -106,12 +108,14 @@ Public Class AviSynthTests
                       ' Filter names from FilterDefs are the highlighting's keywords.
                       Dim rules = CType(CType(ed.te.Document.HighlightingStrategy, ICSharpCode.TextEditor.Document.DefaultHighlightingStrategy).Rules(0), ICSharpCode.TextEditor.Document.HighlightRuleSet)
                       Assert.True(rules.KeyWords.ContainsKey("FluxSmoothT"))
+                      Assert.True(rules.KeyWords.ContainsKey("MySharpen"))
 
                       ' A new line after "#Noise", then FluxSmoothT inserted from the tree (by plug-in).
                       Dim text = ed.te.Document.TextContent
                       ed.SelectText(text.IndexOf("#Noise") + "#Noise".Length, 0)
                       ed.te.ActiveTextAreaControl.TextArea.ExecuteDialogKey(Keys.Enter)
                       ed.miViewByPlugin.PerformClick()
+                      Assert.Equal("MySharpen", ed.tvFilters.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "User").Nodes(0).Text)
                       Dim node = ed.tvFilters.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "FluxSmooth").Nodes(0)
                       ed.tvFilters.SelectedNode = node
                       GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ed.tvFilters, {EventArgs.Empty})

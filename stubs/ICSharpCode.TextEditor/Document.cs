@@ -35,7 +35,8 @@ namespace ICSharpCode.TextEditor.Document
         internal DefaultDocument(TextArea textArea) { this.textArea = textArea; }
 
         public event DocumentEventHandler DocumentChanged;
-        public IHighlightingStrategy HighlightingStrategy { get; set; }
+        /// <summary>Starts as the "Default" strategy, as the real control's document does.</summary>
+        public IHighlightingStrategy HighlightingStrategy { get; set; } = new DefaultHighlightingStrategy("Default");
 
         public string TextContent
         {
