@@ -527,8 +527,9 @@ Public Class AviSynthEditor : Inherits Form
     End Function
 
     ''' <summary>
-    ''' Activate returns focus to this form so typing continues in the editor while the list is
-    ''' shown.
+    ''' Activate and te.Focus return the focus to the editor's text (Mono's Show focuses the new
+    ''' form and its Activate leaves the focus there), so typing continues in the editor while the
+    ''' list is shown.
     ''' </summary>
     Private Sub ShowCodeCompletion(ByVal offset As Integer)
         CloseCodeCompletion()
@@ -550,6 +551,7 @@ Public Class AviSynthEditor : Inherits Form
         mFormCompletion.SelectItem()
 
         Activate()
+        te.Focus()
     End Sub
 
     ''' <summary>
@@ -889,6 +891,7 @@ Public Class AviSynthEditor : Inherits Form
         mFormParameterInfo.AdjustSize()
         mFormParameterInfo.Show()
         Activate()
+        te.Focus()
     End Sub
 
     Private Sub rtb_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
@@ -1508,9 +1511,16 @@ Public Class AviSynthEditor : Inherits Form
 
     ''' <summary>
     ''' While the list is open, Up and Down move its selection. Enter replaces the typed prefix with
-    ''' the full call template and records the chosen overload.
+    ''' the full call template and records the chosen overload. Escape closes the list and the
+    ''' parameter tip.
     ''' </summary>
     Sub TextArea_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+        If e.KeyData = Keys.Escape Then
+            CloseCodeCompletion()
+            CloseParameterInfo()
+            Exit Sub
+        End If
+
         If Not mFormCompletion Is Nothing Then
             If e.KeyData = Keys.Up Then
                 If mFormCompletion.lb.SelectedIndex > 0 Then
@@ -2183,9 +2193,12 @@ Public Class AviSynthEditor : Inherits Form
 
     ''' <summary>
     ''' Profiles and window placement are saved only here. Clearing Instance stops
-    ''' ParameterConverter from reaching a closed form.
+    ''' ParameterConverter from reaching a closed form. The list and the tip are closed with the
+    ''' editor (Mono leaves owned forms open when their owner closes).
     ''' </summary>
     Private Sub AviSynthEditor_Closed(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Closed
+        CloseCodeCompletion()
+        CloseParameterInfo()
         s.WindowPositions.Save(Me, WindowPositions.Mode.Position Or WindowPositions.Mode.Size)
         s.AviSynthProfiles.SetRange(lbProfiles.Items)
         Instance = Nothing

@@ -21,6 +21,13 @@ Public Class CodeCompletionForm
         lb.Items.AddRange(OOP.g.Filters.ToArray())
     End Sub
 
+    ''' <summary>
+    ''' The tip goes with the list (Mono leaves owned forms open when their owner closes).
+    ''' </summary>
+    Private Sub CodeCompletionForm_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        TheFilterInfo.Close()
+    End Sub
+
     Private _input As String
     Public Property Input() As String
         Get

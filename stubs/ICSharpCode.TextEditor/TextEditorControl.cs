@@ -182,6 +182,8 @@ namespace ICSharpCode.TextEditor
 
         protected override void OnKeyPress(KeyPressEventArgs e)
         {
+            // Mono gives Ctrl+Space as the character 0, Windows as a space (with Ctrl held).
+            if (e.KeyChar == '\0' && ModifierKeys == Keys.Control) e.KeyChar = ' ';
             base.OnKeyPress(e);
             if (e.Handled || KeyEventHandler == null) return;
             foreach (KeyEventHandler handler in KeyEventHandler.GetInvocationList())
