@@ -107,6 +107,12 @@ Public Class PreviewTests
         Dim d100 As Double = Difference(f, 100), d99 As Double = Difference(f, 99)
         Assert.True(d100 < 2, "frame 100 differs from ffmpeg's by " & d100)
         Assert.True(d99 > d100 * 3 + 1, "frame 100 looks like frame 99")
+
+        ' I shows AviSynth's Info() on the frame, I again hides it.
+        Key(f, Keys.I)
+        Assert.True(Difference(f, 100) > 3, "no info on frame 100")
+        Key(f, Keys.I)
+        Assert.True(Difference(f, 100) < 2, "the info stays on frame 100")
     End Sub
 
     ''' <summary>

@@ -94,7 +94,8 @@ Partial Public Class PreviewForm
         pure = script
 
         If mInfo Then
-            script = script & OOP.p.AviSynthInfo & vbCrLf
+            ' On its own line: the script's last line need not end with a line break.
+            script = script & vbCrLf & OOP.p.AviSynthInfo & vbCrLf
         End If
 
         If OOP.p.CreditsStart > 0 Then

@@ -4,7 +4,8 @@
  * (MPEG2Source over the files a .d2v lists, AVISource, DirectShowSource) is measured by ffprobe, the calls
  * Crop, *Resize, Trim (also spliced with +), SeparateFields, SelectEven/Odd, SelectRangeEvery, Decimate and
  * AssumeFPS change its size, frame list and rate, AutoCrop(...) writes AutoCrop.log beside the script from
- * ffmpeg's cropdetect, and frames are decoded by ffmpeg into packed bottom-up 24-bit DIBs. Other calls
+ * ffmpeg's cropdetect, Info() has the frames show the clip's frame number, time, size and rate (those of
+ * the finished clip), and frames are decoded by ffmpeg into packed bottom-up 24-bit DIBs. Other calls
  * (filters, audio, plugin loading) leave the picture geometry alone and are passed over. A script that
  * fails opens, as with AviSynth, as a clip showing the error message. Any other file opens as a plain
  * video source. */
@@ -39,6 +40,7 @@ typedef struct {
     long long snum, sden; /* frame rate of the source, to find a source frame by its time */
     double start;         /* start time of the source's video stream */
     int fields, fieldpos; /* after SeparateFields a unit is a field; the field filter goes at vf[fieldpos] */
+    int info;             /* Info() was called */
     char vf[4096];        /* ffmpeg filters of Crop and *Resize, each followed by ',' */
     Seg *seg;             /* the source units (frames or fields) making up the clip, in order */
     int n, cap;
@@ -532,6 +534,8 @@ static int call(Clip *c, const char *fn, char *args, int depth)
         else if (r > 0) setrate(&c->num, &c->den, (long long)(r * 1000 + 0.5), 1000);
     } else if (!strcasecmp(fn, "autocrop"))
         autocrop(c);
+    else if (!strcasecmp(fn, "info"))
+        c->info = 1;
     return 0;
 }
 
@@ -750,22 +754,40 @@ GetFrame *AVIStreamGetFrameOpen(Avs *a, BITMAPINFOHEADER *want)
     return g;
 }
 
+/* ffmpeg's filter drawing text at the top left in colour, then the filters `then`; the text goes through
+ * the temporary file `file` ("/tmp/avifil32-XXXXXX", made here), which the caller removes. */
+static int drawtext(char *vf, size_t size, char *file, const char *text, const char *colour, const char *then)
+{
+    int fd = mkstemp(file);
+    if (fd < 0) return -1;
+    int ok = write(fd, text, strlen(text)) == (ssize_t)strlen(text);
+    close(fd);
+    snprintf(vf, size, "drawtext=textfile=%s:expansion=none:fontcolor=%s:fontsize=14:x=8:y=8,%s", file, colour, then);
+    return ok ? 0 : -1;
+}
+
 /* The error clip's picture: the message in white on black, drawn by ffmpeg. */
 static char *errorframe(const Avs *a, const char *scale, size_t *len)
 {
     char text[] = "/tmp/avifil32-XXXXXX", vf[256], size[32], *ret = NULL;
-    int fd = mkstemp(text);
-    if (fd < 0) return NULL;
-    if (write(fd, a->error, strlen(a->error)) == (ssize_t)strlen(a->error)) {
+    if (!drawtext(vf, sizeof vf, text, a->error, "white", scale)) {
         snprintf(size, sizeof size, "color=black:s=%dx%d:d=1", a->c.w, a->c.h);
-        snprintf(vf, sizeof vf, "drawtext=textfile=%s:expansion=none:fontcolor=white:fontsize=14:x=8:y=8,%s", text, scale);
         char *argv[] = {"ffmpeg", "-nostdin", "-v", "error", "-f", "lavfi", "-i", size, "-vf", vf, "-frames:v", "1",
                         "-f", "rawvideo", "-pix_fmt", "bgr24", "-", NULL};
         ret = run(argv, 1, len);
     }
-    close(fd);
     unlink(text);
     return ret;
+}
+
+/* Info()'s text for frame pos of the clip, in AviSynth's words. */
+static void infotext(const Clip *c, int pos, char *s, size_t size)
+{
+    long long n = frames(c), ms = (long long)pos * 1000 * c->den / c->num, all = n * 1000 * c->den / c->num;
+    snprintf(s, size, "Frame: %d of %lld\nTime: %02lld:%02lld:%02lld:%03lld of %02lld:%02lld:%02lld:%03lld\n"
+             "Width: %d pixels, Height: %d pixels.\nFrames per second: %.4f (%lld/%lld)\nFieldBased (Separated) Video: %s\n",
+             pos, n, ms / 3600000, ms / 60000 % 60, ms / 1000 % 60, ms % 1000, all / 3600000, all / 60000 % 60, all / 1000 % 60,
+             all % 1000, c->w, c->h, (double)c->num / c->den, c->num, c->den, c->fields ? "YES" : "NO");
 }
 
 /* Frame pos of the clip as a packed DIB (header, then the rows); it stays valid until the next call. */
@@ -774,10 +796,15 @@ void *AVIStreamGetFrame(GetFrame *g, int pos)
     if (!g || pos < 0 || pos >= frames(&g->a->c)) return NULL;
     const Clip *c = &g->a->c;
     int stride = (g->w * 3 + 3) & ~3;
-    char scale[64] = "null";
+    char scale[64] = "null", info[512], vf[768], file[] = "/tmp/avifil32-XXXXXX";
     size_t len;
     if (g->w != c->w || g->h != c->h) snprintf(scale, sizeof scale, "scale=%d:%d", g->w, g->h);
-    unsigned char *rgb = (unsigned char *)(g->a->error[0] ? errorframe(g->a, scale, &len) : ffmpeg(c, unit_at(c, pos), scale, 1, 1, &len));
+    int shows = c->info && !g->a->error[0];
+    if (shows) infotext(c, pos, info, sizeof info);
+    unsigned char *rgb = (unsigned char *)(g->a->error[0] ? errorframe(g->a, scale, &len)
+                         : shows && drawtext(vf, sizeof vf, file, info, "yellow:borderw=1:bordercolor=black", scale) ? NULL
+                         : ffmpeg(c, unit_at(c, pos), shows ? vf : scale, 1, 1, &len));
+    if (shows) unlink(file);
     if (!rgb || len != (size_t)g->w * g->h * 3) { err("ffmpeg gave no frame from ", c->in); free(rgb); return NULL; }
     BITMAPINFOHEADER *b = (BITMAPINFOHEADER *)g->dib;
     *b = (BITMAPINFOHEADER){sizeof *b, g->w, g->topdown ? -g->h : g->h, 1, 24, 0, stride * g->h, 0, 0, 0, 0};
