@@ -143,13 +143,6 @@ Public Class AviSynthTests
                   End Sub)
     End Sub
 
-    ''' <summary>
-    ''' Keys sent with xdotool to the editor's window, as the user types them.
-    ''' </summary>
-    Shared Sub Press(ByVal window As String, ByVal ParamArray keys As String())
-        Process.Start("xdotool", "key --window " & window & " " & String.Join(" ", keys)).WaitForExit()
-    End Sub
-
     <Fact()> Public Sub CodeCompletionFromTheKeyboard()
         DVXApp.Run(GetType(AviSynthTests), NameOf(CodeCompletionBody))
     End Sub
@@ -168,24 +161,24 @@ Public Class AviSynthTests
                   End Sub)
 
         ' Ctrl+Space lists the filters from the typed prefix; the arrows and Enter pick one.
-        Press(window, "F", "l", "u", "ctrl+space")
+        DVXApp.Press(window, "F", "l", "u", "ctrl+space")
         DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() ed.mFormCompletion.lb.Text)) = "FluxSmoothT")
-        Press(window, "Down")
+        DVXApp.Press(window, "Down")
         DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() ed.mFormCompletion.lb.Text)) <> "FluxSmoothT")
-        Press(window, "Up", "Return")
+        DVXApp.Press(window, "Up", "Return")
         DVXApp.WaitFor(Function() text() = "BicubicResize(640,352)" & vbCrLf & "FluxSmoothT()")
         Assert.Null(DVXApp.UI(Function() ed.mFormCompletion))
 
         ' "(" after a filter name shows its parameters while the typing goes on; Escape closes it.
-        Press(window, "Return", "T", "r", "i", "m", "parenleft")
+        DVXApp.Press(window, "Return", "T", "r", "i", "m", "parenleft")
         DVXApp.WaitFor(Function() tip().Contains("int first_frame"))
-        Press(window, "1")
+        DVXApp.Press(window, "1")
         DVXApp.WaitFor(Function() text().EndsWith(vbCrLf & "Trim(1"))
-        Press(window, "Escape")
+        DVXApp.Press(window, "Escape")
         DVXApp.WaitFor(Function() tip() = "")
-        Press(window, "ctrl+space")
+        DVXApp.Press(window, "ctrl+space")
         DVXApp.WaitFor(Function() DVXApp.UI(Function() ed.mFormCompletion) IsNot Nothing)
-        Press(window, "Escape")
+        DVXApp.Press(window, "Escape")
         DVXApp.WaitFor(Function() DVXApp.UI(Function() ed.mFormCompletion) Is Nothing AndAlso tip() = "")
         Assert.EndsWith(vbCrLf & "Trim(1", text())
     End Sub

@@ -227,6 +227,13 @@ Public Class DVXApp
     End Sub
 
     ''' <summary>
+    ''' Sends keys (xdotool's names) to a window of the display, as the user types them.
+    ''' </summary>
+    Public Shared Sub Press(ByVal window As String, ByVal ParamArray keys As String())
+        Process.Start("xdotool", "key --window " & window & " " & String.Join(" ", keys)).WaitForExit()
+    End Sub
+
+    ''' <summary>
     ''' Waits for a top-level window with this exact title on the display; gives its X window id.
     ''' </summary>
     Public Shared Function WaitForWindow(ByVal title As String) As String

@@ -175,8 +175,8 @@ Public Class PreviewTests
     End Sub
 
     ''' <summary>
-    ''' The crop dialog's values reach p and the calculator, the calculator's reach the dialog, a
-    ''' size off the crop mods is marked and the script is written with the crop.
+    ''' The crop dialog's values, typed ones too, reach p and the calculator, the calculator's reach
+    ''' the dialog, a size off the crop mods is marked and the script is written with the crop.
     ''' </summary>
     <Fact()> Public Sub CropDialog()
         DVXApp.Run(GetType(PreviewTests), NameOf(CropDialogBody))
@@ -191,10 +191,14 @@ Public Class PreviewTests
         Dim f As CropForm = DirectCast(DVXApp.UI(Function() Application.OpenForms.OfType(Of CropForm).Single), CropForm)
         Dim values As NumericUpDown() = DirectCast(DVXApp.UI(Function() f.Controls.OfType(Of NumericUpDown).ToArray), NumericUpDown())
         Dim size As Label = DirectCast(DVXApp.UI(Function() f.Controls.OfType(Of Label).Last), Label)
+        Dim window As String = DVXApp.WaitForWindow("Crop")
         DVXApp.UI(Sub()
                       values(0).Value = 8
-                      values(2).Value = 8
+                      values(2).Select()
                   End Sub)
+        ' A typed value counts when the box is left (Tab) or with OK.
+        DVXApp.Press(window, "End", "BackSpace", "8", "Tab")
+        DVXApp.WaitFor(Function() OOP.p.CropRight = 8)
         Assert.Equal({8, 0, 8, 0}, {OOP.p.CropLeft, OOP.p.CropTop, OOP.p.CropRight, OOP.p.CropBottom})
         Assert.Equal("8", DVXApp.UI(Function() Find(OOP.g.Calculator, "tbLeft").Text))
         Assert.Equal("304  (Mod 16)", DVXApp.UI(Function() OOP.g.Calculator.lCropWidth.Text))
@@ -204,9 +208,15 @@ Public Class PreviewTests
         Assert.Equal(Color.Orange, DVXApp.UI(Function() size.BackColor))
         DVXApp.UI(Sub() Find(OOP.g.Calculator, "tbBottom").Text = "10")
         Assert.Equal(10D, DVXApp.UI(Function() values(3).Value))
+        DVXApp.UI(Sub() values(3).Select())
+        DVXApp.Press(window, "End", "BackSpace", "BackSpace", "1", "2")
+        DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() values(3).Text)) = "12")
+        DVXApp.UI(Sub() CType(f.AcceptButton, Button).PerformClick())
+        Assert.Equal(12, OOP.p.CropBottom)
+        Assert.Equal("12", DVXApp.UI(Function() Find(OOP.g.Calculator, "tbBottom").Text))
 
         DVXApp.UI(Sub() OOP.g.WriteAVSScripts(False, ""))
-        Assert.Contains("Crop(8,6,-8,-10)", File.ReadAllText(Path.ChangeExtension(Source, ".avs")))
+        Assert.Contains("Crop(8,6,-8,-12)", File.ReadAllText(Path.ChangeExtension(Source, ".avs")))
     End Sub
 
     ''' <summary>

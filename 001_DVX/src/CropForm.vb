@@ -57,7 +57,7 @@ Public Class CropForm
         Dim l As New Label
         l.Text = Res(name) & ":"
         l.SetBounds(8 + index * 112, top + 3, 50, 20)
-        Dim nud As New NumericUpDown
+        Dim nud As New CropValue
         ' Crop values are kept even (g.FixMod rounds them up to even).
         nud.Increment = 2
         nud.Maximum = max
@@ -122,6 +122,19 @@ Public Class CropForm
     Private Sub bOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles bOK.Click
         Close()
     End Sub
+
+    ''' <summary>
+    ''' A crop value box that takes a typed value when it is validated (the focus leaves it, or OK),
+    ''' as on Windows; Mono's NumericUpDown takes it only on Enter.
+    ''' </summary>
+    Private Class CropValue
+        Inherits NumericUpDown
+
+        Protected Overrides Sub OnValidating(ByVal e As System.ComponentModel.CancelEventArgs)
+            ValidateEditText()
+            MyBase.OnValidating(e)
+        End Sub
+    End Class
 
     Private Sub CropForm_Closed(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Closed
         RemoveHandler g.Calculator.CropChanged, AddressOf CalculatorCropChanged
