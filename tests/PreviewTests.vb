@@ -136,7 +136,7 @@ Public Class PreviewTests
     End Sub
 
     ''' <summary>
-    ''' Home/End mark two ranges (the later one first), Del removes the one at the frame; C is
+    ''' Home/End mark two ranges (the later one first), X and Del remove the one at the frame; C is
     ''' refused while cuts shorten the movie and sets the credits start once they are gone.
     ''' </summary>
     <Fact()> Public Sub CutsAndCredits()
@@ -157,8 +157,13 @@ Public Class PreviewTests
         Assert.Equal("VirtualDub.subset.AddRange(20,30);" & vbCrLf & "VirtualDub.subset.AddRange(100,50);", OOP.p.VirtualDubModScript)
         Assert.Equal("0:03", DVXApp.UI(Function() length.Text))
 
+        ' The X button removes the range the frame lies in: not at the range's end (frame 50, after
+        ' it), at frame 40.
+        Dim delete As Button = DirectCast(Find(f, "bRangeDelete"), Button)
+        DVXApp.UI(Sub() delete.PerformClick())
+        Assert.Equal("VirtualDub.subset.AddRange(20,30);" & vbCrLf & "VirtualDub.subset.AddRange(100,50);", OOP.p.VirtualDubModScript.Trim)
         Key(f, Keys.Up)
-        Key(f, Keys.Delete)
+        DVXApp.UI(Sub() delete.PerformClick())
         Assert.Equal("VirtualDub.subset.AddRange(100,50);", OOP.p.VirtualDubModScript.Trim)
         Assert.Equal("0:02", DVXApp.UI(Function() length.Text))
         KeyWithMessage(f, Keys.C, "Warning")
