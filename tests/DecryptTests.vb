@@ -4,8 +4,8 @@ Imports DVX.OOP
 ''' <summary>
 ''' Action > Decrypt: DVD Decrypter's stand-in copies a DVD and DVX opens the copy. The DVD is a
 ''' folder that dvdauthor makes from an ffmpeg-encoded 16:9 MPEG-2 with an English and a German
-''' AC3 track and chapter marks at 0, 1 and 2 s (dvdauthor puts them on the GOP starts at 0.96 and
-''' 1.92 s); DVD_DRIVE makes it the disc in the drive.
+''' AC3 track, an English subtitle (spumux) and chapter marks at 0, 1 and 2 s (dvdauthor puts them
+''' on the GOP starts at 0.96 and 1.92 s); DVD_DRIVE makes it the disc in the drive.
 ''' </summary>
 Public Class DecryptTests
 
@@ -57,19 +57,58 @@ Public Class DecryptTests
                       ' The first track takes the demuxed English track, its delay from the name.
                       Assert.EndsWith("English - DELAY -5ms.ac3", p.Audio0.File)
                       Assert.Equal(-5, CInt(p.Audio0.Skew))
+                      Assert.Equal("English - dvd_subtitle", CType(p.Subtitles(0), Subtitle).Name)
                   End Sub)
+
+        ' The subtitle ticked and saved, another project opened and this one again: the list shows
+        ' the tick, and a click takes it off.
+        ClickSubtitle()
+        DVXApp.WaitFor(Function() CType(DVXApp.UI(Function() p.Subtitles(0)), Subtitle).Enabled)
+        DVXApp.UI(Sub()
+                      g.Main.SaveProfile(dir & "movie.dvx")
+                      g.Main.ResetStandardProject()
+                      g.Main.OpenProfile(dir & "movie.dvx")
+                  End Sub)
+        DVXApp.WaitFor(AddressOf SubtitleShownTicked)
+        ClickSubtitle()
+        DVXApp.WaitFor(Function() Not CType(DVXApp.UI(Function() p.Subtitles(0)), Subtitle).Enabled AndAlso Not SubtitleShownTicked())
+    End Sub
+
+    Shared Function SubtitleBox() As Rectangle
+        Return CType(DVXApp.UI(Function() g.Main.clbSubtitles.RectangleToScreen(g.Main.clbSubtitles.GetItemRectangle(0))), Rectangle)
+    End Function
+
+    Shared Sub ClickSubtitle()
+        Dim r = SubtitleBox()
+        Process.Start("xdotool", "mousemove " & r.X + 6 & " " & r.Y + r.Height \ 2 & " click 1").WaitForExit()
     End Sub
 
     ''' <summary>
-    ''' A PAL DVD folder (dir/DVD/VIDEO_TS): 3 s of 16:9 MPEG-2 with two AC3 tracks.
+    ''' Whether the screen shows the first subtitle ticked: the tick's dark pixels in its box.
+    ''' </summary>
+    Shared Function SubtitleShownTicked() As Boolean
+        Dim r = SubtitleBox()
+        Using b As New Bitmap(14, r.Height), gr = Graphics.FromImage(b)
+            gr.CopyFromScreen(r.Location, Point.Empty, b.Size)
+            Return (From x In Enumerable.Range(0, b.Width) From y In Enumerable.Range(0, b.Height) Where b.GetPixel(x, y).GetBrightness < 0.25).Count > 5
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' A PAL DVD folder (dir/DVD/VIDEO_TS): 3 s of 16:9 MPEG-2 with two AC3 tracks and a subtitle.
     ''' </summary>
     Shared Sub MakeDVD(ByVal dir As String)
         IO.Directory.CreateDirectory(dir)
         Run("ffmpeg", "-v error -y -f lavfi -i testsrc=d=3:s=720x576:r=25 -f lavfi -i sine=f=440:d=3:r=48000 " &
             "-f lavfi -i sine=f=880:d=3:r=48000 -map 0 -map 1 -map 2 -c:v mpeg2video -b:v 1M -aspect 16:9 " &
-            "-c:a ac3 -b:a 96k -ac 2 -f dvd """ & dir & "movie.mpg""")
+            "-c:a ac3 -b:a 96k -ac 2 -f dvd """ & dir & "plain.mpg""")
+        Run("ffmpeg", "-v error -y -f lavfi -i color=c=black@0:s=720x576,format=rgba,drawbox=x=300:y=500:w=120:h=30:c=white:t=fill " &
+            "-frames:v 1 """ & dir & "sub.png""")
+        IO.File.WriteAllText(dir & "sub.xml", "<subpictures><stream><spu start=""00:00:00.50"" end=""00:00:02.00"" image=""" &
+            dir & "sub.png""/></stream></subpictures>")
+        Run("sh", "-c 'spumux -s 0 """ & dir & "sub.xml"" < """ & dir & "plain.mpg"" > """ & dir & "movie.mpg""'")
         IO.File.WriteAllText(dir & "dvd.xml", "<dvdauthor dest=""" & dir & "DVD""><titleset><titles>" &
-            "<video format=""pal"" aspect=""16:9""/><audio lang=""en""/><audio lang=""de""/>" &
+            "<video format=""pal"" aspect=""16:9""/><audio lang=""en""/><audio lang=""de""/><subpicture lang=""en""/>" &
             "<pgc><vob file=""" & dir & "movie.mpg"" chapters=""0,0:01,0:02""/></pgc></titles></titleset></dvdauthor>")
         Run("dvdauthor", "-x """ & dir & "dvd.xml""")
     End Sub

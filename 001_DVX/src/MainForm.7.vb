@@ -27,6 +27,9 @@ Partial Public Class MainForm
             clbSubtitles.Items.Add(i, i.Enabled)
         Next
 
+        ' Mono's Add paints the new item at once, before it sets its tick, and not again after.
+        clbSubtitles.Invalidate()
+
         _Block_clbSubtitles_ItemCheck = False
     End Sub
 
