@@ -151,7 +151,6 @@ Public Class AviSynthTests
         Start()
         DVXApp.UI(Sub() g.Main.OpenAviSynthEditor())
         Dim ed = AviSynthEditor.Instance
-        Dim window = DVXApp.WaitForWindow("AviSynth Editor")
         Dim text = Function() CStr(DVXApp.UI(Function() ed.te.Document.TextContent))
         Dim tip = Function() CStr(DVXApp.UI(Function() String.Join("|", Application.OpenForms.OfType(Of TipForm).Where(Function(t) t.Visible).Select(Function(t) t.lText.Text))))
         DVXApp.UI(Sub()
@@ -161,24 +160,24 @@ Public Class AviSynthTests
                   End Sub)
 
         ' Ctrl+Space lists the filters from the typed prefix; the arrows and Enter pick one.
-        DVXApp.Press(window, "F", "l", "u", "ctrl+space")
+        DVXApp.Press(ed, "F", "l", "u", "ctrl+space")
         DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() ed.mFormCompletion.lb.Text)) = "FluxSmoothT")
-        DVXApp.Press(window, "Down")
+        DVXApp.Press(ed, "Down")
         DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() ed.mFormCompletion.lb.Text)) <> "FluxSmoothT")
-        DVXApp.Press(window, "Up", "Return")
+        DVXApp.Press(ed, "Up", "Return")
         DVXApp.WaitFor(Function() text() = "BicubicResize(640,352)" & vbCrLf & "FluxSmoothT()")
         Assert.Null(DVXApp.UI(Function() ed.mFormCompletion))
 
         ' "(" after a filter name shows its parameters while the typing goes on; Escape closes it.
-        DVXApp.Press(window, "Return", "T", "r", "i", "m", "parenleft")
+        DVXApp.Press(ed, "Return", "T", "r", "i", "m", "parenleft")
         DVXApp.WaitFor(Function() tip().Contains("int first_frame"))
-        DVXApp.Press(window, "1")
+        DVXApp.Press(ed, "1")
         DVXApp.WaitFor(Function() text().EndsWith(vbCrLf & "Trim(1"))
-        DVXApp.Press(window, "Escape")
+        DVXApp.Press(ed, "Escape")
         DVXApp.WaitFor(Function() tip() = "")
-        DVXApp.Press(window, "ctrl+space")
+        DVXApp.Press(ed, "ctrl+space")
         DVXApp.WaitFor(Function() DVXApp.UI(Function() ed.mFormCompletion) IsNot Nothing)
-        DVXApp.Press(window, "Escape")
+        DVXApp.Press(ed, "Escape")
         DVXApp.WaitFor(Function() DVXApp.UI(Function() ed.mFormCompletion) Is Nothing AndAlso tip() = "")
         Assert.EndsWith(vbCrLf & "Trim(1", text())
     End Sub

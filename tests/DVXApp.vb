@@ -227,10 +227,13 @@ Public Class DVXApp
     End Sub
 
     ''' <summary>
-    ''' Sends keys (xdotool's names) to a window of the display, as the user types them.
+    ''' Sends keys (xdotool's names) to the X window of a form (Mono's Hwnd.whole_window), as the
+    ''' user types them.
     ''' </summary>
-    Public Shared Sub Press(ByVal window As String, ByVal ParamArray keys As String())
-        Process.Start("xdotool", "key --window " & window & " " & String.Join(" ", keys)).WaitForExit()
+    Public Shared Sub Press(ByVal window As Form, ByVal ParamArray keys As String())
+        Dim hwnd = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd").GetMethod("ObjectFromHandle").Invoke(Nothing, {window.Invoke(Function() window.Handle)})
+        Dim id = CType(hwnd.GetType.GetField("whole_window", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(hwnd), IntPtr)
+        Process.Start("xdotool", "key --window " & id.ToInt64 & " " & String.Join(" ", keys)).WaitForExit()
     End Sub
 
     ''' <summary>

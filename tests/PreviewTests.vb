@@ -196,13 +196,12 @@ Public Class PreviewTests
         Dim f As CropForm = DirectCast(DVXApp.UI(Function() Application.OpenForms.OfType(Of CropForm).Single), CropForm)
         Dim values As NumericUpDown() = DirectCast(DVXApp.UI(Function() f.Controls.OfType(Of NumericUpDown).ToArray), NumericUpDown())
         Dim size As Label = DirectCast(DVXApp.UI(Function() f.Controls.OfType(Of Label).Last), Label)
-        Dim window As String = DVXApp.WaitForWindow("Crop")
         DVXApp.UI(Sub()
                       values(0).Value = 8
                       values(2).Select()
                   End Sub)
         ' A typed value counts when the box is left (Tab) or with OK.
-        DVXApp.Press(window, "End", "BackSpace", "8", "Tab")
+        DVXApp.Press(f, "End", "BackSpace", "8", "Tab")
         DVXApp.WaitFor(Function() OOP.p.CropRight = 8)
         Assert.Equal({8, 0, 8, 0}, {OOP.p.CropLeft, OOP.p.CropTop, OOP.p.CropRight, OOP.p.CropBottom})
         Assert.Equal("8", DVXApp.UI(Function() Find(OOP.g.Calculator, "tbLeft").Text))
@@ -214,7 +213,7 @@ Public Class PreviewTests
         DVXApp.UI(Sub() Find(OOP.g.Calculator, "tbBottom").Text = "10")
         Assert.Equal(10D, DVXApp.UI(Function() values(3).Value))
         DVXApp.UI(Sub() values(3).Select())
-        DVXApp.Press(window, "End", "BackSpace", "BackSpace", "1", "2")
+        DVXApp.Press(f, "End", "BackSpace", "BackSpace", "1", "2")
         DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() values(3).Text)) = "12")
         DVXApp.UI(Sub() CType(f.AcceptButton, Button).PerformClick())
         Assert.Equal(12, OOP.p.CropBottom)
