@@ -10,11 +10,13 @@ Imports Microsoft.Win32
 Public Class AviSynthTests
 
     ''' <summary>
-    ''' DVX's start with an AviSynth plug-ins folder (the editor reads user functions there).
+    ''' DVX's start with an AviSynth plug-ins folder holding a user function (the editor reads
+    ''' user functions there).
     ''' </summary>
     Public Shared Sub Start()
         Dim plugins = Path.Combine(Path.GetTempPath, "dvx-plugins-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(plugins)
+        File.WriteAllText(Path.Combine(plugins, "MySharpen.avsi"), "function MySharpen(clip c, float ""amount"") { return c.Sharpen(amount) }")
         Dim key = Registry.LocalMachine.CreateSubKey("SOFTWARE\AviSynth")
         key.SetValue("plugindir2_5", plugins)
         key.Close()
@@ -106,12 +108,14 @@ Public Class AviSynthTests
                       ' Filter names from FilterDefs are the highlighting's keywords.
                       Dim rules = CType(CType(ed.te.Document.HighlightingStrategy, ICSharpCode.TextEditor.Document.DefaultHighlightingStrategy).Rules(0), ICSharpCode.TextEditor.Document.HighlightRuleSet)
                       Assert.True(rules.KeyWords.ContainsKey("FluxSmoothT"))
+                      Assert.True(rules.KeyWords.ContainsKey("MySharpen"))
 
                       ' A new line after "#Noise", then FluxSmoothT inserted from the tree (by plug-in).
                       Dim text = ed.te.Document.TextContent
                       ed.SelectText(text.IndexOf("#Noise") + "#Noise".Length, 0)
                       ed.te.ActiveTextAreaControl.TextArea.ExecuteDialogKey(Keys.Enter)
                       ed.miViewByPlugin.PerformClick()
+                      Assert.Equal("MySharpen", ed.tvFilters.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "User").Nodes(0).Text)
                       Dim node = ed.tvFilters.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "FluxSmooth").Nodes(0)
                       ed.tvFilters.SelectedNode = node
                       GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ed.tvFilters, {EventArgs.Empty})
@@ -137,6 +141,45 @@ Public Class AviSynthTests
                       Assert.StartsWith("#credits", p.AVSCredits)
                       Assert.Equal(movie, p.AVS)
                   End Sub)
+    End Sub
+
+    <Fact()> Public Sub CodeCompletionFromTheKeyboard()
+        DVXApp.Run(GetType(AviSynthTests), NameOf(CodeCompletionBody))
+    End Sub
+
+    Public Shared Sub CodeCompletionBody()
+        Start()
+        DVXApp.UI(Sub() g.Main.OpenAviSynthEditor())
+        Dim ed = AviSynthEditor.Instance
+        Dim text = Function() CStr(DVXApp.UI(Function() ed.te.Document.TextContent))
+        Dim tip = Function() CStr(DVXApp.UI(Function() String.Join("|", Application.OpenForms.OfType(Of TipForm).Where(Function(t) t.Visible).Select(Function(t) t.lText.Text))))
+        DVXApp.UI(Sub()
+                      ed.SetText("BicubicResize(640,352)" & vbCrLf)
+                      ed.te.Focus()
+                      ed.SelectText(24, 0)
+                  End Sub)
+
+        ' Ctrl+Space lists the filters from the typed prefix; the arrows and Enter pick one.
+        DVXApp.Press(ed, "F", "l", "u", "ctrl+space")
+        DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() ed.mFormCompletion.lb.Text)) = "FluxSmoothT")
+        DVXApp.Press(ed, "Down")
+        DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() ed.mFormCompletion.lb.Text)) <> "FluxSmoothT")
+        DVXApp.Press(ed, "Up", "Return")
+        DVXApp.WaitFor(Function() text() = "BicubicResize(640,352)" & vbCrLf & "FluxSmoothT()")
+        Assert.Null(DVXApp.UI(Function() ed.mFormCompletion))
+
+        ' "(" after a filter name shows its parameters while the typing goes on; Escape closes it.
+        DVXApp.Press(ed, "Return", "T", "r", "i", "m", "parenleft")
+        DVXApp.WaitFor(Function() tip().Contains("int first_frame"))
+        DVXApp.Press(ed, "1")
+        DVXApp.WaitFor(Function() text().EndsWith(vbCrLf & "Trim(1"))
+        DVXApp.Press(ed, "Escape")
+        DVXApp.WaitFor(Function() tip() = "")
+        DVXApp.Press(ed, "ctrl+space")
+        DVXApp.WaitFor(Function() DVXApp.UI(Function() ed.mFormCompletion) IsNot Nothing)
+        DVXApp.Press(ed, "Escape")
+        DVXApp.WaitFor(Function() DVXApp.UI(Function() ed.mFormCompletion) Is Nothing AndAlso tip() = "")
+        Assert.EndsWith(vbCrLf & "Trim(1", text())
     End Sub
 
     <Fact()> Public Sub ProfileIsOfferedAfterRestart()

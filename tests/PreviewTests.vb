@@ -107,6 +107,12 @@ Public Class PreviewTests
         Dim d100 As Double = Difference(f, 100), d99 As Double = Difference(f, 99)
         Assert.True(d100 < 2, "frame 100 differs from ffmpeg's by " & d100)
         Assert.True(d99 > d100 * 3 + 1, "frame 100 looks like frame 99")
+
+        ' I shows AviSynth's Info() on the frame, I again hides it.
+        Key(f, Keys.I)
+        Assert.True(Difference(f, 100) > 3, "no info on frame 100")
+        Key(f, Keys.I)
+        Assert.True(Difference(f, 100) < 2, "the info stays on frame 100")
     End Sub
 
     ''' <summary>
@@ -130,7 +136,7 @@ Public Class PreviewTests
     End Sub
 
     ''' <summary>
-    ''' Home/End mark two ranges (the later one first), Del removes the one at the frame; C is
+    ''' Home/End mark two ranges (the later one first), X and Del remove the one at the frame; C is
     ''' refused while cuts shorten the movie and sets the credits start once they are gone.
     ''' </summary>
     <Fact()> Public Sub CutsAndCredits()
@@ -151,8 +157,13 @@ Public Class PreviewTests
         Assert.Equal("VirtualDub.subset.AddRange(20,30);" & vbCrLf & "VirtualDub.subset.AddRange(100,50);", OOP.p.VirtualDubModScript)
         Assert.Equal("0:03", DVXApp.UI(Function() length.Text))
 
+        ' The X button removes the range the frame lies in: not at the range's end (frame 50, after
+        ' it), at frame 40.
+        Dim delete As Button = DirectCast(Find(f, "bRangeDelete"), Button)
+        DVXApp.UI(Sub() delete.PerformClick())
+        Assert.Equal("VirtualDub.subset.AddRange(20,30);" & vbCrLf & "VirtualDub.subset.AddRange(100,50);", OOP.p.VirtualDubModScript.Trim)
         Key(f, Keys.Up)
-        Key(f, Keys.Delete)
+        DVXApp.UI(Sub() delete.PerformClick())
         Assert.Equal("VirtualDub.subset.AddRange(100,50);", OOP.p.VirtualDubModScript.Trim)
         Assert.Equal("0:02", DVXApp.UI(Function() length.Text))
         KeyWithMessage(f, Keys.C, "Warning")
@@ -169,8 +180,8 @@ Public Class PreviewTests
     End Sub
 
     ''' <summary>
-    ''' The crop dialog's values reach p and the calculator, the calculator's reach the dialog, a
-    ''' size off the crop mods is marked and the script is written with the crop.
+    ''' The crop dialog's values, typed ones too, reach p and the calculator, the calculator's reach
+    ''' the dialog, a size off the crop mods is marked and the script is written with the crop.
     ''' </summary>
     <Fact()> Public Sub CropDialog()
         DVXApp.Run(GetType(PreviewTests), NameOf(CropDialogBody))
@@ -187,8 +198,11 @@ Public Class PreviewTests
         Dim size As Label = DirectCast(DVXApp.UI(Function() f.Controls.OfType(Of Label).Last), Label)
         DVXApp.UI(Sub()
                       values(0).Value = 8
-                      values(2).Value = 8
+                      values(2).Select()
                   End Sub)
+        ' A typed value counts when the box is left (Tab) or with OK.
+        DVXApp.Press(f, "End", "BackSpace", "8", "Tab")
+        DVXApp.WaitFor(Function() OOP.p.CropRight = 8)
         Assert.Equal({8, 0, 8, 0}, {OOP.p.CropLeft, OOP.p.CropTop, OOP.p.CropRight, OOP.p.CropBottom})
         Assert.Equal("8", DVXApp.UI(Function() Find(OOP.g.Calculator, "tbLeft").Text))
         Assert.Equal("304  (Mod 16)", DVXApp.UI(Function() OOP.g.Calculator.lCropWidth.Text))
@@ -198,9 +212,15 @@ Public Class PreviewTests
         Assert.Equal(Color.Orange, DVXApp.UI(Function() size.BackColor))
         DVXApp.UI(Sub() Find(OOP.g.Calculator, "tbBottom").Text = "10")
         Assert.Equal(10D, DVXApp.UI(Function() values(3).Value))
+        DVXApp.UI(Sub() values(3).Select())
+        DVXApp.Press(f, "End", "BackSpace", "BackSpace", "1", "2")
+        DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() values(3).Text)) = "12")
+        DVXApp.UI(Sub() CType(f.AcceptButton, Button).PerformClick())
+        Assert.Equal(12, OOP.p.CropBottom)
+        Assert.Equal("12", DVXApp.UI(Function() Find(OOP.g.Calculator, "tbBottom").Text))
 
         DVXApp.UI(Sub() OOP.g.WriteAVSScripts(False, ""))
-        Assert.Contains("Crop(8,6,-8,-10)", File.ReadAllText(Path.ChangeExtension(Source, ".avs")))
+        Assert.Contains("Crop(8,6,-8,-12)", File.ReadAllText(Path.ChangeExtension(Source, ".avs")))
     End Sub
 
     ''' <summary>
