@@ -136,11 +136,15 @@ Public Class CodecTests
 
         ' The encoder drop-down's "First Pass" writes the pass values, then opens the codec's dialog.
         Click(AddressOf EncoderMenu, Res("First Pass"))
-        DVXApp.WaitFor(Function() IO.File.Exists(values) AndAlso IO.File.ReadAllText(values).Contains("desired_size"), 60)
+        ' The text as read then: each value written after it rewrites the file.
+        Dim text As String = ""
+        DVXApp.WaitFor(Function()
+                           text = If(IO.File.Exists(values), IO.File.ReadAllText(values), "")
+                           Return text.Contains("desired_size")
+                       End Function, 60)
 
         ' XviD's "Return ..." value for 10 s at 25 fps: the video's KB plus 0.024 KB a frame.
         Dim expected As Integer = CInt((((bitrate * 10) / 8) / 1.024) + (10 * 25 * 0.024))
-        Dim text As String = IO.File.ReadAllText(values)
         Assert.Matches("name=""desired_size""\s+type=""int"">" & expected & "<", text)
         Assert.Matches("name=""mode""\s+type=""int"">1<", text)
     End Sub
