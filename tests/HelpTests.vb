@@ -44,8 +44,11 @@ Public Class HelpTests
     Public Shared Sub EditGermanBody()
         DVXApp.Start("")
         Dim setup As DVX.SetupForm = DVXApp.WaitForForm(Of DVX.SetupForm)()
+        ' The form is shown before its Load has filled the list and preselected English.
+        Dim languages = DVXApp.Ctl(Of ComboBox)(setup, "cbLanguage")
+        DVXApp.WaitFor(Function() CBool(setup.Invoke(Function() languages.Items.Contains("German"))))
         setup.Invoke(Sub()
-                         DVXApp.Ctl(Of ComboBox)(setup, "cbLanguage").SelectedItem = "German"
+                         languages.SelectedItem = "German"
                          DVXApp.Ctl(Of Button)(setup, "bnOK").PerformClick()
                      End Sub)
         DVXApp.WaitForMain()
