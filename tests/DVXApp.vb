@@ -95,11 +95,23 @@ Public Class DVXApp
     End Sub
 
     ''' <summary>
-    ''' File > Exit, then waits until the program's thread has ended.
+    ''' File > Exit. It returns once the window is closed (the settings are saved while it
+    ''' closes); a window it shows instead (a question, an error) or a window left open fails the
+    ''' test. The program's thread is not waited for: under Mono its loop at times goes on after
+    ''' the main window is gone (it misses the quit it posts to that window).
     ''' </summary>
     Public Shared Sub ExitProgram()
-        DVX.OOP.g.Main.BeginInvoke(New MethodInvoker(AddressOf DVX.OOP.g.Main.ExitDVX))
-        _Thread.Join()
+        Dim main As DVX.MainForm = DVX.OOP.g.Main
+        Dim exited As IAsyncResult = main.BeginInvoke(New MethodInvoker(AddressOf main.ExitDVX))
+        Do Until exited.AsyncWaitHandle.WaitOne(100)
+            Try
+                Dim shown As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal AndAlso f.Visible)
+                If shown IsNot Nothing Then Throw New Xunit.Sdk.XunitException("File > Exit shows """ & shown.Text & """.")
+            Catch ex As InvalidOperationException
+                ' The list of windows changed while it was read.
+            End Try
+        Loop
+        Assert.True(main.IsDisposed, "File > Exit left the window open.")
         DVX.OOP.g.Main = Nothing
     End Sub
 
@@ -183,9 +195,17 @@ Public Class DVXApp
         Dim f As T = Nothing
         WaitFor(Function()
                     f = Application.OpenForms.OfType(Of T).FirstOrDefault
-                    Return f IsNot Nothing AndAlso f.Visible AndAlso f.IsHandleCreated
+                    Return f IsNot Nothing AndAlso Shown(f)
                 End Function)
         Return f
+    End Function
+
+    ''' <summary>
+    ''' Whether the form has raised Shown (Mono's field), after its Load: a form is Visible before
+    ''' its Load has run, and an Invoke reaches it while Mono waits for the window to be mapped.
+    ''' </summary>
+    Private Shared Function Shown(ByVal f As Form) As Boolean
+        Return f.Visible AndAlso CBool(GetType(Form).GetField("shown_raised", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
     End Function
 
     ''' <summary>
@@ -231,6 +251,7 @@ Public Class DVXApp
     ''' user types them.
     ''' </summary>
     Public Shared Sub Press(ByVal window As Form, ByVal ParamArray keys As String())
+        WaitFor(Function() Shown(window))
         Dim hwnd = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd").GetMethod("ObjectFromHandle").Invoke(Nothing, {window.Invoke(Function() window.Handle)})
         Dim id = CType(hwnd.GetType.GetField("whole_window", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(hwnd), IntPtr)
         Process.Start("xdotool", "key --window " & id.ToInt64 & " " & String.Join(" ", keys)).WaitForExit()
@@ -287,7 +308,7 @@ Public Class DVXApp
     Public Shared Function WaitForForm(ByVal typeName As String, Optional ByVal caption As String = Nothing, Optional ByVal seconds As Integer = 30) As Form
         Dim ret As Form = Nothing
         WaitFor(Function()
-                    ret = CType(UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = typeName AndAlso f.Visible AndAlso (caption Is Nothing OrElse f.Text = caption))), Form)
+                    ret = CType(UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = typeName AndAlso Shown(f) AndAlso (caption Is Nothing OrElse f.Text = caption))), Form)
                     Return ret IsNot Nothing
                 End Function, seconds)
         Return ret
