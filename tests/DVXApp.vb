@@ -97,8 +97,9 @@ Public Class DVXApp
     ''' <summary>
     ''' File > Exit. It returns once the window is closed (the settings are saved while it
     ''' closes); a window it shows instead (a question, an error) or a window left open fails the
-    ''' test. The program's thread is not waited for: under Mono its loop at times goes on after
-    ''' the main window is gone (it misses the quit it posts to that window).
+    ''' test. Under Mono the program's loop at times goes on after the main window is gone (it
+    ''' misses the quit it posts to that window); the thread is then ended here, so that no
+    ''' window of it is left to paint beside the next test's.
     ''' </summary>
     Public Shared Sub ExitProgram()
         Dim main As DVX.MainForm = DVX.OOP.g.Main
@@ -112,6 +113,7 @@ Public Class DVXApp
             End Try
         Loop
         Assert.True(main.IsDisposed, "File > Exit left the window open.")
+        If Not _Thread.Join(5000) Then _Thread.Abort()
         DVX.OOP.g.Main = Nothing
     End Sub
 
@@ -252,6 +254,9 @@ Public Class DVXApp
     ''' </summary>
     Public Shared Sub Press(ByVal window As Form, ByVal ParamArray keys As String())
         WaitFor(Function() Shown(window))
+        ' The keys reach the active window, as a user's reach the window they clicked.
+        If Not CBool(window.Invoke(Function() window.ContainsFocus)) Then window.Invoke(New MethodInvoker(AddressOf window.Activate))
+        WaitFor(Function() CBool(window.Invoke(Function() window.ContainsFocus)))
         Dim hwnd = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd").GetMethod("ObjectFromHandle").Invoke(Nothing, {window.Invoke(Function() window.Handle)})
         Dim id = CType(hwnd.GetType.GetField("whole_window", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(hwnd), IntPtr)
         Process.Start("xdotool", "key --window " & id.ToInt64 & " " & String.Join(" ", keys)).WaitForExit()

@@ -20,7 +20,7 @@ Public Class HelpTests
     End Sub
 
     Private Shared Sub Edit(ByVal key As String, ByVal english As String, ByVal translation As String)
-        DVXApp.ClickMenu("Extras", "Translation Editor...")
+        Dim opened = DVXApp.ClickMenu("Extras", "Translation Editor...")
         Dim f As DVX.TranslationEditor = DVXApp.WaitForForm(Of DVX.TranslationEditor)()
         f.Invoke(Sub()
                      f.tbKey.Text = key
@@ -30,6 +30,8 @@ Public Class HelpTests
                      f.bSet.PerformClick()
                      f.bOK.PerformClick()
                  End Sub)
+        ' The editor's loop has ended, so what follows reaches the main window.
+        DVXApp.WaitFor(Function() opened.IsCompleted)
     End Sub
 
     Public Shared Sub EditEnglishBody()
