@@ -20,18 +20,17 @@ Public Class HelpTests
     End Sub
 
     Private Shared Sub Edit(ByVal key As String, ByVal english As String, ByVal translation As String)
-        Dim opened = DVXApp.ClickMenu("Extras", "Translation Editor...")
-        Dim f As DVX.TranslationEditor = DVXApp.WaitForForm(Of DVX.TranslationEditor)()
-        f.Invoke(Sub()
-                     f.tbKey.Text = key
-                     f.tbEnglish.Text = english
-                     Assert.Equal(translation <> "", f.tbTranslation.Enabled)
-                     f.tbTranslation.Text = translation
-                     f.bSet.PerformClick()
-                     f.bOK.PerformClick()
-                 End Sub)
+        Dim r = DVXApp.Dialog(Of DVX.TranslationEditor)(Sub() CodecTests.FindItem(CodecTests.MainMenu, "Translation Editor...").PerformClick(),
+                                                        Sub(f)
+                                                            f.tbKey.Text = key
+                                                            f.tbEnglish.Text = english
+                                                            Assert.Equal(translation <> "", f.tbTranslation.Enabled)
+                                                            f.tbTranslation.Text = translation
+                                                            f.bSet.PerformClick()
+                                                            f.bOK.PerformClick()
+                                                        End Sub)
         ' The editor's loop has ended, so what follows reaches the main window.
-        DVXApp.WaitFor(Function() opened.IsCompleted)
+        DVXApp.WaitFor(Function() r.IsCompleted)
     End Sub
 
     Public Shared Sub EditEnglishBody()
@@ -46,11 +45,8 @@ Public Class HelpTests
     Public Shared Sub EditGermanBody()
         DVXApp.Start("")
         Dim setup As DVX.SetupForm = DVXApp.WaitForForm(Of DVX.SetupForm)()
-        ' The form is shown before its Load has filled the list and preselected English.
-        Dim languages = DVXApp.Ctl(Of ComboBox)(setup, "cbLanguage")
-        DVXApp.WaitFor(Function() CBool(setup.Invoke(Function() languages.Items.Contains("German"))))
         setup.Invoke(Sub()
-                         languages.SelectedItem = "German"
+                         DVXApp.Ctl(Of ComboBox)(setup, "cbLanguage").SelectedItem = "German"
                          DVXApp.Ctl(Of Button)(setup, "bnOK").PerformClick()
                      End Sub)
         DVXApp.WaitForMain()
