@@ -116,6 +116,8 @@ Public Class AviSynthTests
                       ed.te.ActiveTextAreaControl.TextArea.ExecuteDialogKey(Keys.Enter)
                       ed.miViewByPlugin.PerformClick()
                       Assert.Equal("MySharpen", ed.tvFilters.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "User").Nodes(0).Text)
+                      ' Its parameters end at the first ")", before the body on the same line.
+                      Assert.Equal("clip c" & vbCrLf & "float ""amount""", ed.GetParameterText(g.Filters.GetFilter("MySharpen")))
                       Dim node = ed.tvFilters.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "FluxSmooth").Nodes(0)
                       ed.tvFilters.SelectedNode = node
                       GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ed.tvFilters, {EventArgs.Empty})
@@ -141,6 +143,14 @@ Public Class AviSynthTests
                       Assert.StartsWith("#credits", p.AVSCredits)
                       Assert.Equal(movie, p.AVS)
                   End Sub)
+
+        ' Opened again, the editor has the size it was closed with.
+        Dim first = DVXApp.WaitForForm(Of AviSynthEditor)()
+        Dim size = DVXApp.UI(Function() first.Size)
+        DVXApp.UI(Sub() first.Close())
+        ClickMenu(g.Main.Menu, "AviSynth Editor")
+        Dim second = DVXApp.WaitForForm(Of AviSynthEditor)()
+        Assert.Equal(size, DVXApp.UI(Function() second.Size))
     End Sub
 
     <Fact()> Public Sub CodeCompletionFromTheKeyboard()
@@ -180,6 +190,21 @@ Public Class AviSynthTests
         DVXApp.Press(ed, "Escape")
         DVXApp.WaitFor(Function() DVXApp.UI(Function() ed.mFormCompletion) Is Nothing AndAlso tip() = "")
         Assert.EndsWith(vbCrLf & "Trim(1", text())
+
+        ' An item clicked in the list is inserted by Enter, and the typing goes on in the script:
+        ' the keys go to the window that has the focus, as a user's would.
+        DVXApp.Press(ed, "Return", "F", "l", "u", "ctrl+space")
+        DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() ed.mFormCompletion.lb.Text)) = "FluxSmoothT")
+        Dim item = CType(DVXApp.UI(Function()
+                                       Dim lb = ed.mFormCompletion.lb
+                                       Dim r = lb.GetItemRectangle(lb.SelectedIndex + 1)
+                                       Return {lb.Items(lb.SelectedIndex + 1).ToString, lb.PointToScreen(New Point(r.X + 10, r.Y + r.Height \ 2))}
+                                   End Function), Object())
+        Dim at = CType(item(1), Point)
+        Process.Start("xdotool", "mousemove " & at.X & " " & at.Y & " click 1").WaitForExit()
+        DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() ed.mFormCompletion.lb.Text)) = CStr(item(0)))
+        Process.Start("xdotool", "key Return 8").WaitForExit()
+        DVXApp.WaitFor(Function() text().EndsWith(vbCrLf & CStr(item(0)) & "()8"))
     End Sub
 
     <Fact()> Public Sub ProfileIsOfferedAfterRestart()

@@ -105,8 +105,12 @@ Public Class PathsTests
         Try
             Dim pf = OpenPaths()
             DVXApp.UI(Sub() DVXApp.Ctl(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("DVX Help"))
-            DVXApp.Dialog(Of DownloadForm)(Sub() DVXApp.Ctl(Of Button)(pf, "bDownload").PerformClick(), Sub(d) Assert.Equal("DVX Help English.zip", d.Text))
-            DVXApp.WaitFor(Function() CBool(DVXApp.UI(Function() Not Application.OpenForms.OfType(Of DownloadForm).Any)), 10)
+            ' From the local server the download may end, and its dialog close, before it is shown:
+            ' the click's return marks the dialog gone.
+            Dim click = pf.BeginInvoke(New MethodInvoker(AddressOf DVXApp.Ctl(Of Button)(pf, "bDownload").PerformClick))
+            DVXApp.WaitFor(Function() click.IsCompleted, 10)
+            ' The zip is saved under the name the dialog's title shows.
+            Assert.True(IO.File.Exists(CStr(DVXApp.UI(Function() Paths.DownloadDir)) & "DVX Help English.zip"))
 
             ' The zip's folder is kept inside the package's folder.
             Dim installed = CStr(DVXApp.UI(Function() Paths.ApplicationDir)) & "DVX Help/DVX Help English/DVX Help English.chm"

@@ -156,6 +156,8 @@ Public Class PreviewTests
         Next
         Assert.Equal("VirtualDub.subset.AddRange(20,30);" & vbCrLf & "VirtualDub.subset.AddRange(100,50);", OOP.p.VirtualDubModScript)
         Assert.Equal("0:03", DVXApp.UI(Function() length.Text))
+        ' Home is the "..." menu's Range > Start.
+        Assert.Equal("Start" & ControlChars.Tab & "Home", DVXApp.UI(Function() f.cmMain.MenuItems.Cast(Of MenuItem).First(Function(m) m.Text = "Range").MenuItems(0).Text))
 
         ' The X button removes the range the frame lies in: not at the range's end (frame 50, after
         ' it), at frame 40.

@@ -372,6 +372,9 @@ Public Class AviSynthEditor : Inherits Form
     ''' </summary>
     Sub New()
         InitializeComponent()
+        ' The saved size is restored below; scaling it again to another system font (Mono) would
+        ' grow the window at each opening.
+        AutoScale = False
 
         Instance = Me
 
@@ -1407,8 +1410,9 @@ Public Class AviSynthEditor : Inherits Form
         Dim changes As Boolean
 
         ' The pattern omits the leading F, so "function" and "Function" both match. The parameter
-        ' group needs at least one character, so declarations with an empty list are not matched.
-        For Each m As Match In Regex.Matches(s, "unction (?<1>\w+) ?\((?<2>.+)\)")
+        ' group needs at least one character, so declarations with an empty list are not matched. It
+        ' ends at the first ")", so a body on the same line is not taken as parameters.
+        For Each m As Match In Regex.Matches(s, "unction (?<1>\w+) ?\((?<2>[^)\n]+)\)")
             Dim f As New Filter
             Dim plugin As New Plugin
             plugin.Name = Res("User")

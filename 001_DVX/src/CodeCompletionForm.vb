@@ -45,8 +45,10 @@ Public Class CodeCompletionForm
     End Sub
 
     Private Sub lb_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lb.Click
-        ' Focus goes back to the editor text so typing can continue after a click.
+        ' Focus goes back to the editor text so typing can continue after a click; the editor's
+        ' window is activated first, as the click activated the list's.
         If AviSynthEditor.Instance Is Nothing Then Exit Sub
+        AviSynthEditor.Instance.Activate()
         AviSynthEditor.Instance.te.Focus()
     End Sub
 

@@ -58,7 +58,8 @@ Public Class CropForm
         l.Text = Res(name) & ":"
         l.SetBounds(8 + index * 112, top + 3, 50, 20)
         Dim nud As New CropValue
-        ' Crop values are kept even (g.FixMod rounds them up to even).
+        ' The arrows step by 2, so the even values auto crop gives (g.FixMod) stay even; a typed
+        ' value is taken as it is.
         nud.Increment = 2
         nud.Maximum = max
         nud.SetBounds(l.Right, top, 52, 20)
