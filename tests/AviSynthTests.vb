@@ -195,16 +195,13 @@ Public Class AviSynthTests
         ' the keys go to the window that has the focus, as a user's would.
         DVXApp.Press(ed, "Return", "F", "l", "u", "ctrl+space")
         DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() ed.mFormCompletion.lb.Text)) = "FluxSmoothT")
-        Dim item = CType(DVXApp.UI(Function()
-                                       Dim lb = ed.mFormCompletion.lb
-                                       Dim r = lb.GetItemRectangle(lb.SelectedIndex + 1)
-                                       Return {lb.Items(lb.SelectedIndex + 1).ToString, lb.PointToScreen(New Point(r.X + 10, r.Y + r.Height \ 2))}
-                                   End Function), Object())
-        Dim at = CType(item(1), Point)
-        Process.Start("xdotool", "mousemove " & at.X & " " & at.Y & " click 1").WaitForExit()
-        DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() ed.mFormCompletion.lb.Text)) = CStr(item(0)))
+        Dim lb = ed.mFormCompletion.lb
+        Dim index = CInt(DVXApp.UI(Function() lb.SelectedIndex)) + 1
+        Dim name = CStr(DVXApp.UI(Function() lb.Items(index).ToString))
+        DVXApp.ClickItem(lb, index)
+        DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() lb.Text)) = name)
         Process.Start("xdotool", "key Return 8").WaitForExit()
-        DVXApp.WaitFor(Function() text().EndsWith(vbCrLf & CStr(item(0)) & "()8"))
+        DVXApp.WaitFor(Function() text().EndsWith(vbCrLf & name & "()8"))
     End Sub
 
     <Fact()> Public Sub ProfileIsOfferedAfterRestart()

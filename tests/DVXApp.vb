@@ -263,6 +263,14 @@ Public Class DVXApp
     End Sub
 
     ''' <summary>
+    ''' Clicks a list's item with the mouse, near its left end, as a user does.
+    ''' </summary>
+    Public Shared Sub ClickItem(ByVal list As ListBox, ByVal index As Integer)
+        Dim r = CType(UI(Function() list.RectangleToScreen(list.GetItemRectangle(index))), Rectangle)
+        Process.Start("xdotool", "mousemove " & r.X + 6 & " " & r.Y + r.Height \ 2 & " click 1").WaitForExit()
+    End Sub
+
+    ''' <summary>
     ''' Waits for a top-level window with this exact title on the display; gives its X window id.
     ''' </summary>
     Public Shared Function WaitForWindow(ByVal title As String) As String

@@ -79,8 +79,7 @@ Public Class DecryptTests
     End Function
 
     Shared Sub ClickSubtitle()
-        Dim r = SubtitleBox()
-        Process.Start("xdotool", "mousemove " & r.X + 6 & " " & r.Y + r.Height \ 2 & " click 1").WaitForExit()
+        DVXApp.ClickItem(g.Main.clbSubtitles, 0)
     End Sub
 
     ''' <summary>
