@@ -263,10 +263,17 @@ Public Class DVXApp
     End Sub
 
     ''' <summary>
+    ''' Where a list's item lies on the screen.
+    ''' </summary>
+    Public Shared Function ItemBox(ByVal list As ListBox, ByVal index As Integer) As Rectangle
+        Return CType(UI(Function() list.RectangleToScreen(list.GetItemRectangle(index))), Rectangle)
+    End Function
+
+    ''' <summary>
     ''' Clicks a list's item with the mouse, near its left end, as a user does.
     ''' </summary>
     Public Shared Sub ClickItem(ByVal list As ListBox, ByVal index As Integer)
-        Dim r = CType(UI(Function() list.RectangleToScreen(list.GetItemRectangle(index))), Rectangle)
+        Dim r = ItemBox(list, index)
         Process.Start("xdotool", "mousemove " & r.X + 6 & " " & r.Y + r.Height \ 2 & " click 1").WaitForExit()
     End Sub
 

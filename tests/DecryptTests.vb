@@ -74,10 +74,6 @@ Public Class DecryptTests
         DVXApp.WaitFor(Function() Not CType(DVXApp.UI(Function() p.Subtitles(0)), Subtitle).Enabled AndAlso Not SubtitleShownTicked())
     End Sub
 
-    Shared Function SubtitleBox() As Rectangle
-        Return CType(DVXApp.UI(Function() g.Main.clbSubtitles.RectangleToScreen(g.Main.clbSubtitles.GetItemRectangle(0))), Rectangle)
-    End Function
-
     Shared Sub ClickSubtitle()
         DVXApp.ClickItem(g.Main.clbSubtitles, 0)
     End Sub
@@ -86,7 +82,7 @@ Public Class DecryptTests
     ''' Whether the screen shows the first subtitle ticked: the tick's dark pixels in its box.
     ''' </summary>
     Shared Function SubtitleShownTicked() As Boolean
-        Dim r = SubtitleBox()
+        Dim r = DVXApp.ItemBox(g.Main.clbSubtitles, 0)
         Using b As New Bitmap(14, r.Height), gr = Graphics.FromImage(b)
             gr.CopyFromScreen(r.Location, Point.Empty, b.Size)
             Return (From x In Enumerable.Range(0, b.Width) From y In Enumerable.Range(0, b.Height) Where b.GetPixel(x, y).GetBrightness < 0.25).Count > 5
