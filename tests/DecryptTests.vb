@@ -62,7 +62,7 @@ Public Class DecryptTests
 
         ' The subtitle ticked and saved, another project opened and this one again: the list shows
         ' the tick, and a click takes it off.
-        ClickSubtitle()
+        DVXApp.ClickItem(g.Main.clbSubtitles, 0)
         DVXApp.WaitFor(Function() CType(DVXApp.UI(Function() p.Subtitles(0)), Subtitle).Enabled)
         DVXApp.UI(Sub()
                       g.Main.SaveProfile(dir & "movie.dvx")
@@ -70,12 +70,8 @@ Public Class DecryptTests
                       g.Main.OpenProfile(dir & "movie.dvx")
                   End Sub)
         DVXApp.WaitFor(AddressOf SubtitleShownTicked)
-        ClickSubtitle()
-        DVXApp.WaitFor(Function() Not CType(DVXApp.UI(Function() p.Subtitles(0)), Subtitle).Enabled AndAlso Not SubtitleShownTicked())
-    End Sub
-
-    Shared Sub ClickSubtitle()
         DVXApp.ClickItem(g.Main.clbSubtitles, 0)
+        DVXApp.WaitFor(Function() Not CType(DVXApp.UI(Function() p.Subtitles(0)), Subtitle).Enabled AndAlso Not SubtitleShownTicked())
     End Sub
 
     ''' <summary>
