@@ -158,6 +158,9 @@ Public Class DVXApp
         DVX.OOP.g.Main.Invoke(a)
     End Sub
 
+    ''' <summary>
+    ''' Waits until the condition holds; each turn wakes the open windows (Wake).
+    ''' </summary>
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 30)
         Dim t As DateTime = DateTime.Now.AddSeconds(seconds)
         Do
@@ -167,9 +170,42 @@ Public Class DVXApp
             Catch
             End Try
             If DateTime.Now > t Then Throw New TimeoutException("Condition not met in " & seconds & " s")
+            Try
+                For Each f In Application.OpenForms.Cast(Of Form).ToArray
+                    Wake(f)
+                Next
+            Catch
+                ' The list of windows changed while it was read, or a window is being closed.
+            End Try
             Thread.Sleep(100)
         Loop
     End Sub
+
+    ''' <summary>
+    ''' Waits until a dialog closed by code has left its modal loop (its window is then destroyed).
+    ''' Until then the windows below it stay disabled, and Mono ignores a click or a Close there.
+    ''' </summary>
+    Private Shared Sub WaitClosed(ByVal f As Form)
+        WaitFor(Function()
+                    Wake(f)
+                    Return Not f.IsHandleCreated
+                End Function)
+    End Sub
+
+    ''' <summary>
+    ''' Posts the window an empty message on its own thread. Mono's modal loop looks at a dialog
+    ''' closed by code only after the next message it takes, and the Invoke that closed it is none
+    ''' (Mono runs it while it waits for a message), so on a busy machine the loop could go on
+    ''' waiting. A closed dialog is no longer among the open forms.
+    ''' </summary>
+    Private Shared Sub Wake(ByVal f As Form)
+        If f.IsHandleCreated Then f.BeginInvoke(New MethodInvoker(Sub()
+                                                                      If f.IsHandleCreated Then PostMessage.Invoke(Nothing, {f.Handle, WM_NULL, IntPtr.Zero, IntPtr.Zero})
+                                                                  End Sub))
+    End Sub
+
+    Private Shared ReadOnly PostMessage As MethodInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethods(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).First(Function(m) m.Name = "PostMessage" AndAlso m.GetParameters.Length = 4)
+    Private Shared ReadOnly WM_NULL As Object = [Enum].ToObject(PostMessage.GetParameters(1).ParameterType, 0)
 
     ''' <summary>
     ''' Starts `open` on the UI thread without waiting (it may show a modal window), waits for an
@@ -178,6 +214,7 @@ Public Class DVXApp
     Public Shared Function Dialog(Of T As Form)(ByVal open As Action, ByVal act As Action(Of T)) As IAsyncResult
         Dim r As IAsyncResult = DVX.OOP.g.Main.BeginInvoke(open)
         Dim f As T = WaitForForm(Of T)()
+        WaitFor(Function() Ready(f))
         ' A failing act closes the window, or its modal loop would keep the test from ending.
         f.Invoke(Sub()
                      Try
@@ -187,6 +224,7 @@ Public Class DVXApp
                          Throw
                      End Try
                  End Sub)
+        If Not f.Visible Then WaitClosed(f)
         Return r
     End Function
 
@@ -200,6 +238,15 @@ Public Class DVXApp
                     Return f IsNot Nothing AndAlso Shown(f)
                 End Function)
         Return f
+    End Function
+
+    ''' <summary>
+    ''' Whether the dialog has raised Shown and is the active window: the window manager activates
+    ''' a new window a little after it is shown, and until then Mono ignores a Close of the dialog
+    ''' (another dialog is the active window).
+    ''' </summary>
+    Private Shared Function Ready(ByVal f As Form) As Boolean
+        Return Shown(f) AndAlso Form.ActiveForm Is f
     End Function
 
     ''' <summary>
@@ -323,12 +370,12 @@ Public Class DVXApp
 
     ''' <summary>
     ''' Waits for a visible form of the program whose class has this name (Mono's own dialogs, e.g.
-    ''' "MessageBoxForm"), with this caption when one is given.
+    ''' "MessageBoxForm"), with this caption when one is given, that is the active window.
     ''' </summary>
     Public Shared Function WaitForForm(ByVal typeName As String, Optional ByVal caption As String = Nothing, Optional ByVal seconds As Integer = 30) As Form
         Dim ret As Form = Nothing
         WaitFor(Function()
-                    ret = CType(UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = typeName AndAlso Shown(f) AndAlso (caption Is Nothing OrElse f.Text = caption))), Form)
+                    ret = CType(UI(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = typeName AndAlso Ready(f) AndAlso (caption Is Nothing OrElse f.Text = caption))), Form)
                     Return ret IsNot Nothing
                 End Function, seconds)
         Return ret
@@ -340,10 +387,12 @@ Public Class DVXApp
     ''' </summary>
     Public Shared Function AnswerMessageBox(ByVal answer As DialogResult, Optional ByVal caption As String = Nothing, Optional ByVal seconds As Integer = 30) As String
         Dim box As Form = WaitForForm("MessageBoxForm", caption, seconds)
-        Return CStr(box.Invoke(Function()
-                                   box.DialogResult = answer
-                                   Return box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
-                               End Function))
+        Dim text = CStr(box.Invoke(Function()
+                                       box.DialogResult = answer
+                                       Return box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
+                                   End Function))
+        WaitClosed(box)
+        Return text
     End Function
 
     ''' <summary>
@@ -356,6 +405,7 @@ Public Class DVXApp
                        fbd.SelectedPath = path
                        CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fbd), Button).PerformClick()
                    End Sub)
+        WaitClosed(box)
     End Sub
 
     ''' <summary>

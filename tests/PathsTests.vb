@@ -262,15 +262,11 @@ Public Class PathsTests
     End Sub
 
     ''' <summary>
-    ''' Closes the paths dialog and waits until its loop has ended. Mono's modal loop looks at its
-    ''' closed dialog after the next message it takes (the close may have reached it inside a
-    ''' message box's loop), so each turn sends it one.
+    ''' Closes the paths dialog and waits until its loop has ended.
     ''' </summary>
     Private Shared Sub Close(ByVal pf As PathsForm)
         DVXApp.UI(Sub() pf.Close())
-        Do Until OpenClick.AsyncWaitHandle.WaitOne(100)
-            DVXApp.UI(Sub() pf.Refresh())
-        Loop
+        DVXApp.WaitFor(Function() OpenClick.IsCompleted)
     End Sub
 
     ''' <summary>

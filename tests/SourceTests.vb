@@ -131,14 +131,7 @@ Public Class SourceTests
         Locate()
         Dim r = StartDrop(dir & "broken.avi")
 
-        Dim box As Form = Nothing
-        DVXApp.WaitFor(Function()
-                           box = Application.OpenForms.OfType(Of Form).FirstOrDefault(Function(f) f.Text = "DVX Error")
-                           Return box IsNot Nothing
-                       End Function)
-        ' Mono's message box draws its text itself; it keeps it in a field.
-        Assert.Contains("AviSynth Error", box.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Select(Function(f) TryCast(f.GetValue(box), String)))
-        box.Invoke(New MethodInvoker(AddressOf box.Close))
+        Assert.Equal("AviSynth Error", DVXApp.AnswerMessageBox(DialogResult.OK, "DVX Error"))
         Dim preview As PreviewForm = Nothing
         DVXApp.WaitFor(Function()
                            preview = Application.OpenForms.OfType(Of PreviewForm).FirstOrDefault
