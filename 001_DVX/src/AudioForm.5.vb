@@ -433,8 +433,10 @@ Partial Public Class AudioForm
 
     Private Sub bRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bRun.Click
         If mTrack = 0 Then
+            mp.File = p.Audio0.File
             p.Audio0 = mp
         Else
+            mp.File = p.Audio1.File
             p.Audio1 = mp
         End If
 
