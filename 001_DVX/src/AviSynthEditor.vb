@@ -171,6 +171,8 @@ Public Class AviSynthEditor : Inherits Form
                     Return d.FileName
                 End If
             End If
+
+            Return value
         End Function
 
         Overloads Overrides Function GetEditStyle(ByVal context As ITypeDescriptorContext) As UITypeEditorEditStyle
@@ -672,6 +674,7 @@ Public Class AviSynthEditor : Inherits Form
     ''' Inserts the template for the double-clicked filter. Group nodes have no Tag and are ignored.
     ''' </summary>
     Private Sub tvFilters_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tvFilters.DoubleClick
+        If tvFilters.SelectedNode Is Nothing Then Exit Sub
         Dim Filter As Filter = CType(tvFilters.SelectedNode.Tag, Filter)
         If Filter Is Nothing Then Exit Sub
 
@@ -1121,10 +1124,12 @@ Public Class AviSynthEditor : Inherits Form
             p = f.Parameters(i)
 
             If p.Type = AviSynth.Type.Clip Then
-                p.Items.AddRange(GetClips)
+                For Each clip As String In GetClips
+                    AddItem(p, clip)
+                Next
             ElseIf p.Type = AviSynth.Type.Bool Then
-                p.Items.Add("true")
-                p.Items.Add("false")
+                AddItem(p, "true")
+                AddItem(p, "false")
             ElseIf p.Type = AviSynth.Type.Int Then
                 If p.Max - p.Min > 0 Then
                     Dim value As Double = p.Step
@@ -1132,7 +1137,7 @@ Public Class AviSynthEditor : Inherits Form
                     Dim v2 As Double
 
                     For v2 = p.Min To p.Max Step value
-                        p.Items.Add(v2.ToString())
+                        AddItem(p, v2.ToString())
                     Next
                 End If
             ElseIf p.Type = AviSynth.Type.Float Then
@@ -1144,7 +1149,7 @@ Public Class AviSynthEditor : Inherits Form
                     For v2 = p.Min To p.Max Step value
                         ' Floats use the invariant format so the decimal separator is always "."
                         ' whatever the user's locale.
-                        p.Items.Add(v2.ToString(System.Globalization.NumberFormatInfo.InvariantInfo))
+                        AddItem(p, v2.ToString(System.Globalization.NumberFormatInfo.InvariantInfo))
                     Next
                 End If
             End If
@@ -1162,7 +1167,7 @@ Public Class AviSynthEditor : Inherits Form
         ' An optional clip first parameter is normally the implicit clip, so positional arguments
         ' start at parameter 1. For example, "Name(1.0)" puts 1.0 into parameter 1. If the first
         ' argument is a known clip name, as in "Name(src,1.0)", it maps to parameter 0 instead.
-        If f.Parameters(0).Type = AviSynth.Type.Clip AndAlso f.Parameters(0).Optional Then offset = 1
+        If f.Parameters.Count > 0 AndAlso f.Parameters(0).Type = AviSynth.Type.Clip AndAlso f.Parameters(0).Optional Then offset = 1
         If Array.IndexOf(GetClips, s(0)) > -1 Then offset = 0
 
         If s(0) <> "" Then
@@ -1184,6 +1189,10 @@ Public Class AviSynthEditor : Inherits Form
                 End If
             Next
         End If
+    End Sub
+
+    Private Sub AddItem(ByVal p As Parameter, ByVal item As String)
+        If Not p.Items.Contains(item) Then p.Items.Add(item)
     End Sub
 
     ''' <summary>
@@ -1308,6 +1317,7 @@ Public Class AviSynthEditor : Inherits Form
         Dim default2 As String
 
         For Each p In CurrentFilter.Parameters
+            variable2 = False
             item = p.Value
             default2 = p.Default
 
@@ -1488,9 +1498,8 @@ Public Class AviSynthEditor : Inherits Form
     Sub Paste(ByVal s As String)
         Dim start As Integer = GetSelectionStart()
         te.ActiveTextAreaControl.TextArea.InsertString(s)
-        ' Reassigning the whole text raises DocumentChanged, which stores the result in the
-        ' project.
-        te.Document.TextContent = te.Document.TextContent
+        ' DocumentChanged stores the result in the project.
+        DocumentChanged(Nothing, Nothing)
         te.ActiveTextAreaControl.TextArea.Caret.Position = te.Document.OffsetToPosition(start + s.Length)
         te.ActiveTextAreaControl.TextArea.Invalidate()
     End Sub
@@ -1879,7 +1888,8 @@ Public Class AviSynthEditor : Inherits Form
 
     <VBLib.GridSpace.Name("Paste at the selection")> Sub PasteSelection()
         ' A paste raises no KeyUp, so user functions are checked here.
-        Paste(CType(Clipboard.GetDataObject.GetData(GetType(String)), String))
+        Dim text As String = CType(Clipboard.GetDataObject.GetData(GetType(String)), String)
+        If Not text Is Nothing Then Paste(text)
         CheckForUserFunctions()
     End Sub
 
