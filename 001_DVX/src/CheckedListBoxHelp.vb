@@ -17,7 +17,7 @@ Public Class CheckedListBoxHelp
 
 	Public Shared Sub MoveSelectedItemDown(clb As CheckedListBox)
 		Dim i As Integer = clb.SelectedIndex
-		If i < clb.Items.Count - 1 Then
+		If i >= 0 AndAlso i < clb.Items.Count - 1 Then
 			Dim c As Boolean = clb.GetItemChecked(i)
 			' Inserting at i + 2 and then removing i leaves the item at i + 1.
 			clb.Items.Insert(i + 2, clb.SelectedItem)
@@ -29,7 +29,7 @@ Public Class CheckedListBoxHelp
 
 	Public Shared Sub DeleteSelectedItem(clb As CheckedListBox)
 		Dim i As Integer = clb.SelectedIndex
-		clb.Items.Remove(clb.SelectedItem)
+		If i >= 0 Then clb.Items.RemoveAt(i)
 		' Keeps the selection at the same position, or on the last item when the last one was
 		' removed.
 		If clb.Items.Count > i Then
