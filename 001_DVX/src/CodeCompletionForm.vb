@@ -57,11 +57,12 @@ Public Class CodeCompletionForm
 
         Try
             Dim Filter As AviSynth.Filter = lb.SelectedItem
+            If Filter Is Nothing Then TheFilterInfo.Hide() : Exit Sub
             TheFilterInfo.Left = Me.Left + Me.Width
             ' This aligns the tip with the selected row. For example, index 12, TopIndex 8 and
             ' ItemHeight 13 put it 52 pixels below the form top.
             Dim Top As Integer = Me.Top + (lb.SelectedIndex - lb.TopIndex) * lb.ItemHeight
-            ' A negative offset (row scrolled above view, or no selection) is clamped to the form
+            ' A negative offset (row scrolled above view) is clamped to the form
             ' top.
             If Top < Me.Top Then Top = Me.Top
             TheFilterInfo.Top = Top
