@@ -39,7 +39,8 @@ Public Class DirectoryHelp
     Public Overloads Shared Sub Create(ByVal path As String)
         Try
             Directory.CreateDirectory(path)
-        Catch
+        Catch ex As Exception
+            MessageBoxHelp.Show(path & vbCrLf & vbCrLf & ex.Message, OOP.Res("DVX Error"), MessageBoxIcon.Error)
         End Try
     End Sub
 #End Region
