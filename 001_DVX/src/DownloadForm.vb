@@ -30,7 +30,11 @@ Public Class DownloadForm
         TheDownload.Port = OOP.s.ProxyPort
         TheDownload.Username = OOP.s.ProxyUsername
         TheDownload.Password = OOP.s.ProxyPassword
-        TheDownload.Start()
+        Try
+            TheDownload.Start()
+        Catch ex As Exception
+            MessageBoxHelp.Show(ex.Message, OOP.Res("DVX Error"), MessageBoxIcon.Error)
+        End Try
     End Sub
 
     Private Sub Success()
@@ -61,5 +65,9 @@ Public Class DownloadForm
     Private Sub bCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bCancel.Click
         Me.TheDownload.Close()
         Me.Close()
+    End Sub
+
+    Private Sub DownloadForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        Me.TheDownload.Close()
     End Sub
 End Class
