@@ -743,7 +743,9 @@ Public Class [Global]
 		Try
 			' The key is CLSID\{GUID}, so guid comes without braces. A missing key returns False,
 			' and any exception also returns False.
-			If Not Registry.ClassesRoot.OpenSubKey("CLSID\{" & guid.ToUpper & "}") Is Nothing Then Return True
+			Using key As RegistryKey = Registry.ClassesRoot.OpenSubKey("CLSID\{" & guid.ToUpper & "}")
+				If Not key Is Nothing Then Return True
+			End Using
 		Catch ex As Exception
 
 		End Try
@@ -1837,10 +1839,10 @@ Public Class [Global]
 		End If
 
 		' This runs after every path macro has gone in and before the %package:% paths, so package
-		' paths keep their own doubled separators. Any "\\" in the text becomes a single "\",
-		' including the start of a UNC path.
+		' paths keep their own doubled separators. A "\\" in the text becomes a single "\",
+		' except where it starts the text or follows whitespace or a quote, as a UNC path does.
 		If StringHelp.Contains(value, "\\") Then
-			value = value.Replace("\\", "\")
+			value = Regex.Replace(value, "(?<=[^\s""])\\\\", "\")
 		End If
 
 		If StringHelp.Contains(value, "%package:") Then
@@ -2103,12 +2105,15 @@ Public Class [Global]
 		' once the errors are absolute.
 		Array.Sort(all)
 
-		' The result is applied only when the chosen left crop is at most 16. Otherwise p keeps
-		' the last tried crop, three steps past the start, and the calculator is not updated.
+		' The result is applied only when the chosen left crop is at most 16. Otherwise p goes
+		' back to the starting crop, which the calculator already shows.
 		If all(0).Left <= 16 Then
 			p.CropLeft = all(0).Left
 			p.CropRight = all(0).Right
 			g.Calculator.UpdateControls()
+		Else
+			p.CropLeft = initial.Left
+			p.CropRight = initial.Right
 		End If
 	End Sub
 
