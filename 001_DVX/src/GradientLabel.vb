@@ -38,6 +38,7 @@ Public Class GradientLabel
         Dim b As New LinearGradientBrush(New Point(0, 0), New Point(Me.Width, 0), cLeft, cRight)
         Dim r As New Rectangle(0, 0, Me.Width, Me.Height)
         e.Graphics.FillRectangle(b, r)
+        b.Dispose()
 
         Dim brush As New SolidBrush(Me.ForeColor)
         Dim sf As New StringFormat
@@ -47,5 +48,7 @@ Public Class GradientLabel
         Dim textLayoutRectangle As New RectangleF(0, (Me.Height / 2) - (Me.Font.Height / 2), Me.Width, Me.Height)
 
         e.Graphics.DrawString(Me.Text, Me.Font, brush, textLayoutRectangle, sf)
+        brush.Dispose()
+        sf.Dispose()
     End Sub
 End Class
