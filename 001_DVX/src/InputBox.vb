@@ -33,15 +33,18 @@ Public Class InputBox
     End Sub
 
     Shared Function Show(ByVal prompt As String, ByVal inputText As String, ByVal title As String) As String
-        Dim input As New InputBox
+        Using input As New InputBox
 
-        input.lbPrompt.Text = prompt
-        input.tbInput.Text = inputText
-        input.Text = title
+            input.lbPrompt.Text = prompt
+            input.tbInput.Text = inputText
+            input.Text = title
 
-        input.ShowDialog()
+            If input.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+                Return ""
+            End If
 
-        Return input.tbInput.Text
+            Return input.tbInput.Text
+        End Using
     End Function
 
     Shared Function Show(ByVal prompt As String, ByVal title As String) As String
