@@ -15,7 +15,7 @@ Public Class ListBoxHelp
 
 	Public Shared Sub MoveSelectedItemDown(lb As ListBox)
 		Dim i As Integer = lb.SelectedIndex
-		If i < lb.Items.Count - 1 Then
+		If i > -1 AndAlso i < lb.Items.Count - 1 Then
 			' For A,B,C with A selected, inserting at 2 gives A,B,A,C. Removing index 0 then
 			' gives B,A,C.
 			lb.Items.Insert(i + 2, lb.SelectedItem)
@@ -28,7 +28,7 @@ Public Class ListBoxHelp
 		' Any error here is swallowed.
 		Try
 			Dim i As Integer = lb.SelectedIndex
-			lb.Items.Remove(lb.SelectedItem)
+			If i > -1 Then lb.Items.RemoveAt(i)
 			' Keeps the selection at the same position, or on the new last item when the last
 			' one was deleted.
 			If lb.Items.Count > i Then
