@@ -423,8 +423,10 @@ Partial Public Class MainForm
         ' extensions match. A name such as "x120ms.ac3" gives "120", and anything else gives "0".
         If value.Length >= 6 AndAlso Mid(value.ToLower, value.Length - 5, 3) = "ms." Then
             ' The window grows one character left from just before "ms" until it is no longer
-            ' numeric. The first character, which ended the loop, is then dropped.
+            ' numeric. The first character, which ended the loop, is then dropped. A window that
+            ' reaches the start of the name is all digits and is returned whole.
             Do
+                If value.Length - (6 + handle) < 1 Then Return Trim(ret)
                 ret = Mid(value, value.Length - (6 + handle), 1 + handle)
                 handle += 1
             Loop Until Not StringHelp.IsNumeric(ret)
