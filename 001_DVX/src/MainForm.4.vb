@@ -327,7 +327,12 @@ Partial Public Class MainForm
                     End If
 
                     VDScript.Video.AddComment(VDScript.CommentType.Title, "", Filepath.GetName(p.TargetPath))
-                    VDScript.List.Add(GetChapters())
+
+                    If p.Chapters <> "" Then
+                        If Filepath.GetExt(p.TargetPath) = ".ogm" OrElse Filepath.GetExt(p.TargetPath) = ".mkv" Then
+                            VDScript.List.Add(GetChapters())
+                        End If
+                    End If
                 End If
 
                 If p.Split AndAlso Not p.MkvmergeEnabled Then
