@@ -142,9 +142,10 @@ Partial Public Class MainForm
             End If
         End If
 
-        ' Together with the .lst/.vob check above, a substream is accepted only for a .lst file.
+        ' Together with the .lst/.vob check above, a substream is accepted only for a .lst or .vob file.
         If StringHelp.Contains(p.Audio0.BS, "substream") AndAlso _
             Filepath.GetExt(p.Audio0.File) <> ".lst" AndAlso _
+            Filepath.GetExt(p.Audio0.File) <> ".vob" AndAlso _
             ShowTip(Res("ResSubstreamButNoVOB")) Then
 
             g.Highlight(True, tbAudioFile0)
@@ -154,6 +155,7 @@ Partial Public Class MainForm
 
         If StringHelp.Contains(p.Audio1.BS, "substream") AndAlso _
             Filepath.GetExt(p.Audio1.File) <> ".lst" AndAlso _
+            Filepath.GetExt(p.Audio1.File) <> ".vob" AndAlso _
             ShowTip(Res("ResSubstreamButNoVOB")) Then
 
             g.Highlight(True, tbAudioFile1)

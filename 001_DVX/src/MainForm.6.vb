@@ -146,9 +146,9 @@ Partial Public Class MainForm
             Calc.SetAudioBitrateFromFile(p.Audio0)
             p.Audio0.VD = GetFixedVD(p.Audio0.Bitrate, p.Audio0.VD)
 
-            ' For .lst files whose profile BS uses "-core(", the stream chosen in the combo is
+            ' For .lst and .vob files whose profile BS uses "-core(", the stream chosen in the combo is
             ' applied again after the profile load, because the load replaced BS.
-            If Filepath.GetExt(p.Audio0.File) = ".lst" AndAlso StringHelp.Contains(p.Audio0.BS, "-core(") Then
+            If (Filepath.GetExt(p.Audio0.File) = ".lst" OrElse Filepath.GetExt(p.Audio0.File) = ".vob") AndAlso StringHelp.Contains(p.Audio0.BS, "-core(") Then
                 p.Audio0.SetAudiostream(DirectCast(cbAudiostream0.SelectedItem, Audiostream))
             End If
 
@@ -163,7 +163,7 @@ Partial Public Class MainForm
             Calc.SetAudioBitrateFromFile(p.Audio1)
             p.Audio1.VD = GetFixedVD(p.Audio1.Bitrate, p.Audio1.VD)
 
-            If Filepath.GetExt(p.Audio1.File) = ".lst" AndAlso StringHelp.Contains(p.Audio1.BS, "-core(") Then
+            If (Filepath.GetExt(p.Audio1.File) = ".lst" OrElse Filepath.GetExt(p.Audio1.File) = ".vob") AndAlso StringHelp.Contains(p.Audio1.BS, "-core(") Then
                 p.Audio1.SetAudiostream(DirectCast(cbAudiostream1.SelectedItem, Audiostream))
             End If
 
@@ -174,9 +174,9 @@ Partial Public Class MainForm
 #End Region
 
     Sub VerifyAudiostreamSelection0()
-        ' Stream choice is only possible for .lst files with a BS command line. In every other
+        ' Stream choice is only possible for .lst and .vob files with a BS command line. In every other
         ' case the combo is forced to its first entry and locked.
-        If p.Audio0.BS = "" OrElse Filepath.GetExt(p.Audio0.File) <> ".lst" Then
+        If p.Audio0.BS = "" OrElse (Filepath.GetExt(p.Audio0.File) <> ".lst" AndAlso Filepath.GetExt(p.Audio0.File) <> ".vob") Then
             cbAudiostream0.SelectedIndex = 0
             cbAudiostream0.Enabled = False
         Else
@@ -185,7 +185,7 @@ Partial Public Class MainForm
     End Sub
 
     Sub VerifyAudiostreamSelection1()
-        If p.Audio1.BS = "" OrElse Filepath.GetExt(p.Audio1.File) <> ".lst" Then
+        If p.Audio1.BS = "" OrElse (Filepath.GetExt(p.Audio1.File) <> ".lst" AndAlso Filepath.GetExt(p.Audio1.File) <> ".vob") Then
             cbAudiostream1.SelectedIndex = 0
             cbAudiostream1.Enabled = False
         Else
