@@ -455,10 +455,6 @@ Partial Public Class MainForm
                 CreateFiles()
                 g.ShutdownState = ShutdownState.Standby
 
-                If cl.GetArg("/p") = "" Then
-                    g.ShutdownPC()
-                End If
-
                 ' In batch mode Encode runs synchronously on this thread, unlike StartEncode.
                 Encode()
                 g.ShutdownPC()
