@@ -7,28 +7,31 @@ Public Class Muxing
         Try
             If OOP.p.Mux3ivxMP4 Then
                 With New DirectShow.DirectShowWrapper
-                    Dim fileSource = .AddSourceFilter(Filepath.GetDirAndName(OOP.p.TargetPath) & ".avi")
-                    Dim writer = .AddWriterFilter(Filepath.GetDirAndName(OOP.p.TargetPath) & ".mp4")
-                    ' Must match MP43ivxPackage.ClassID.
-                    Dim mp4Muxer = .AddFilter("12C79975-0C8E-46BF-A680-2BAB64E2F4A4")
-                    .Connect(fileSource, mp4Muxer)
-                    .Connect(mp4Muxer, writer)
+                    Try
+                        Dim fileSource = .AddSourceFilter(Filepath.GetDirAndName(OOP.p.TargetPath) & ".avi")
+                        Dim writer = .AddWriterFilter(Filepath.GetDirAndName(OOP.p.TargetPath) & ".mp4")
+                        ' Must match MP43ivxPackage.ClassID.
+                        Dim mp4Muxer = .AddFilter("12C79975-0C8E-46BF-A680-2BAB64E2F4A4")
+                        .Connect(fileSource, mp4Muxer)
+                        .Connect(mp4Muxer, writer)
 
-                    If OOP.p.Audio0.File <> "" Then
-                        Dim audioSource0 = .AddSourceFilter(OOP.p.Audio0.File)
-                        .Connect(audioSource0, mp4Muxer)
-                    End If
+                        If OOP.p.Audio0.File <> "" Then
+                            Dim audioSource0 = .AddSourceFilter(OOP.p.Audio0.File)
+                            .Connect(audioSource0, mp4Muxer)
+                        End If
 
-                    If OOP.p.Audio1.File <> "" Then
-                        Dim audioSource1 = .AddSourceFilter(OOP.p.Audio1.File)
-                        .Connect(audioSource1, mp4Muxer)
-                    End If
+                        If OOP.p.Audio1.File <> "" Then
+                            Dim audioSource1 = .AddSourceFilter(OOP.p.Audio1.File)
+                            .Connect(audioSource1, mp4Muxer)
+                        End If
 
-                    ' Close runs only after WaitForCompletion returns, so the writer is finished
-                    ' before the graph is released.
-                    .Run()
-                    .WaitForCompletion()
-                    .Close()
+                        ' Close runs only after WaitForCompletion returns, so the writer is finished
+                        ' before the graph is released.
+                        .Run()
+                        .WaitForCompletion()
+                    Finally
+                        .Close()
+                    End Try
                 End With
             End If
         Catch ex As Exception
@@ -121,14 +124,23 @@ Public Class Muxing
             End If
 
             ' Each entry is input-file:track-ID. The video is file 0, and the subtitle entries
-            ' refer to file 3.
+            ' refer to the input file that follows the audio files.
             param &= " --track-order 0:0"
 
-            If OOP.p.Audio0.File <> "" Then param &= ",1:1"
-            If OOP.p.Audio1.File <> "" Then param &= ",2:1"
+            Dim fileIndex As Integer = 1
+
+            If OOP.p.Audio0.File <> "" Then
+                param &= "," & fileIndex.ToString & ":1"
+                fileIndex += 1
+            End If
+
+            If OOP.p.Audio1.File <> "" Then
+                param &= "," & fileIndex.ToString & ":1"
+                fileIndex += 1
+            End If
 
             For Each i As Subtitle In OOP.p.Subtitles
-                If i.Enabled Then param &= ",3:" & i.Number.ToString
+                If i.Enabled Then param &= "," & fileIndex.ToString & ":" & i.Number.ToString
             Next
 
             param &= " --title """ & OOP.g.SolveMacros(OOP.p.MkvmergeTitle) & """"
