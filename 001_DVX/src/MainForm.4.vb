@@ -509,11 +509,10 @@ Partial Public Class MainForm
         Dim isStart As Boolean
 
         For Each l As String In StringHelp.SplitLines(p.Chapters)
-            ' isStart flips on every line, blank ones included, so start and name lines are paired
-            ' by position.
-            isStart = Not isStart
-
+            ' isStart flips on non-blank lines only, so blank lines do not shift the pairing of start
+            ' and name lines.
             If l <> "" Then
+                isStart = Not isStart
                 If isStart Then
                     ChapterStart = StringHelp.GetRight(l, "=")
                 Else

@@ -41,7 +41,7 @@ Public Class OptionsChapters
             For Each Line As String In Split(p.Chapters, vbNewLine)
                 If System.Text.RegularExpressions.Regex.Match(Line, "CHAPTER\d\d=.+").Success Then
                     Ch.Add(Line)
-                ElseIf System.Text.RegularExpressions.Regex.Match(Line, "CHAPTER\d\dNAME=.+").Success Then
+                ElseIf System.Text.RegularExpressions.Regex.Match(Line, "CHAPTER\d\dNAME=.*").Success Then
                     Count += 1
                     Dim stringcount As String = Count.ToString
                     If stringcount.Length < 2 Then
@@ -80,10 +80,10 @@ Public Class OptionsChapters
         Dim Row As DataRow
         Dim NewRow As Boolean
         For Each Line As String In StringHelp.SplitLines(chapterFileContent)
-            ' The toggle flips on blank lines too, so a blank line between a time and its name
-            ' shifts every later pairing.
-            NewRow = Not NewRow
+            ' The toggle flips only on non-blank lines, so blank lines do not shift the pairing
+            ' of times and names.
             If Line <> "" Then
+                NewRow = Not NewRow
                 If NewRow Then
                     Row = _Table.NewRow
                     Row(0) = StringHelp.GetRight(Line, "=")
@@ -107,13 +107,13 @@ Public Class OptionsChapters
             ChapterString &= "CHAPTER"
             ChapterString &= ChapterNumberString
             ChapterString &= "="
-            ChapterString &= CType(_Table.Rows(i).Item(0), String)
+            ChapterString &= _Table.Rows(i).Item(0).ToString
             ChapterString &= NewLine
             ChapterString &= "CHAPTER"
             ChapterString &= ChapterNumberString
             ChapterString &= "NAME"
             ChapterString &= "="
-            ChapterString &= CType(_Table.Rows(i).Item(1), String)
+            ChapterString &= _Table.Rows(i).Item(1).ToString
             ChapterString &= NewLine
         Next i
         Return ChapterString
