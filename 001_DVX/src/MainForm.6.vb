@@ -394,7 +394,7 @@ Partial Public Class MainForm
         MenuHelp.Check(DirectCast(sender, MenuItem))
 
         ' _CodecMenu maps each menu item to the encoder it was built for.
-        p.Codec = DirectCast(_CodecMenu.Item(sender), Encoder)
+        p.Codec = DirectCast(VBLib.ObjectHelp.GetClone(_CodecMenu.Item(sender)), Encoder)
         tbbEncoder.ImageIndex = p.Codec.ImageIndex
     End Sub
 

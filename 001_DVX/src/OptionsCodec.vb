@@ -86,8 +86,8 @@ Public Class OptionsCodec : Inherits SettingsBase
     Private Sub cbCodecs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCodecs.SelectedIndexChanged
 
         If Not _Block Then
-            ' A codec picked by the user replaces the clone with the installed-list item itself.
-            _Encoder = CType(cbCodecs.SelectedItem, Encoder)
+            ' A codec picked by the user replaces the clone with a clone of the installed-list item.
+            _Encoder = CType(VBLib.ObjectHelp.GetClone(cbCodecs.SelectedItem), Encoder)
         End If
 
         cbPasses.Items.Clear()
