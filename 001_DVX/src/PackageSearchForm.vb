@@ -73,8 +73,11 @@ Partial Public Class PackageSearchForm
 	''' Clearing the list drops the quick lookup rows, so the full scan's hits replace them.
 	''' </summary>
 	Public Sub SlowSearch(ByVal startDir As String)
+		StopThread()
+		If Not TheThread Is Nothing Then TheThread.Join()
 		SearchStartDir = startDir
 		TheListView.Items.Clear()
+		Files = 0
 
 		TheThread = New Thread(AddressOf SearchThread)
 		TheThread.Start()
@@ -83,15 +86,36 @@ Partial Public Class PackageSearchForm
 	Dim Files As Integer
 
 	Private Sub SearchThread()
+		Dim message As String = ""
 		Try
 			DirectoryHelp.FilePathsCallback(SearchStartDir, AddressOf FilePathsHandler)
+		Catch ex As ThreadAbortException
+		Catch ex As Exception
+			message = ex.Message
+		End Try
 
-			' Reached only when the scan completes; a failure skips this and leaves the label and
-			' counter as they were.
-			lSearch.Text = ""
-			Files = 0
+		' Reached when the scan completes or fails; a cancelled scan skips this.
+		Files = 0
+		Try
+			Me.BeginInvoke(New Action(Of String)(AddressOf SearchFinished), message)
 		Catch
 		End Try
+	End Sub
+
+	Private Sub SearchFinished(ByVal message As String)
+		lSearch.Text = ""
+		If message <> "" Then
+			MessageBox.Show(Me, message)
+		End If
+	End Sub
+
+	Private Sub SetSearchLabel(ByVal path As String)
+		lSearch.Text = path
+	End Sub
+
+	Private Sub AddResultItem(ByVal li As ListViewItem)
+		' A hit that a stopped scan posted before it ended is not shown in the new list.
+		If li.Tag Is TheThread Then TheListView.Items.Add(li)
 	End Sub
 
 
@@ -100,7 +124,7 @@ Partial Public Class PackageSearchForm
 
 		' The label updates only on every 20th file, e.g. files 20, 40 and 60.
 		If Files Mod 20 = 0 Then
-			lSearch.Text = path
+			Me.BeginInvoke(New Action(Of String)(AddressOf SetSearchLabel), path)
 		End If
 
 		If Filepath.GetNameAndExt(path).ToLower = ThePackage.Filename.ToLower Then
@@ -118,7 +142,8 @@ Partial Public Class PackageSearchForm
 				End If
 			End If
 
-			TheListView.Items.Add(li)
+			li.Tag = Thread.CurrentThread
+			Me.BeginInvoke(New Action(Of ListViewItem)(AddressOf AddResultItem), li)
 		End If
 	End Sub
 
