@@ -45,9 +45,10 @@ Public Class Paths
                 Dim path = package.GetPath(False)
 
                 If path = "" Then
-                    Dim pf = New PathsForm()
-                    pf.lbPaths.SelectedItem = package
-                    pf.ShowDialog()
+                    Using pf = New PathsForm()
+                        pf.lbPaths.SelectedItem = package
+                        pf.ShowDialog()
+                    End Using
                     Return False
                 End If
 
@@ -55,9 +56,10 @@ Public Class Paths
                     package.Install()
 
                     If package.GetProblemMessage() <> "" Then
-                        Dim pf = New PathsForm()
-                        pf.lbPaths.SelectedItem = package
-                        pf.ShowDialog()
+                        Using pf = New PathsForm()
+                            pf.lbPaths.SelectedItem = package
+                            pf.ShowDialog()
+                        End Using
                         Return False
                     End If
                 End If
@@ -66,9 +68,10 @@ Public Class Paths
                 If s.WarningWrongPrograms AndAlso package.Version <> "" Then
                     If package.Version <> package.GetVersion() Then
                         If MessageBox.Show(Res("Would you like to continue with the wrong version of the following software:") & " " & package.Name, "DVX", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
-                            Dim pf = New PathsForm()
-                            pf.lbPaths.SelectedItem = package
-                            pf.ShowDialog()
+                            Using pf = New PathsForm()
+                                pf.lbPaths.SelectedItem = package
+                                pf.ShowDialog()
+                            End Using
                             Return False
                         End If
                     End If
