@@ -109,8 +109,10 @@ Public Class PathsForm
             e.Graphics.DrawIcon(CType(SmallIcons.Item(p), Drawing.Icon), e.Bounds.Left, e.Bounds.Top)
         End If
         'Text
-        e.Graphics.DrawString(p.Name, lbPaths.Font, New System.Drawing.SolidBrush(lbPaths.ForeColor), e.Bounds.Left + 16, _
-        e.Bounds.Top + (16 - lbPaths.Font.Height) \ 2)
+        Using textBrush As New System.Drawing.SolidBrush(lbPaths.ForeColor)
+            e.Graphics.DrawString(p.Name, lbPaths.Font, textBrush, e.Bounds.Left + 16, _
+            e.Bounds.Top + (16 - lbPaths.Font.Height) \ 2)
+        End Using
     End Sub
 
     Private Sub lbPaths_MeasureItem(ByVal sender As Object, ByVal e As System.Windows.Forms.MeasureItemEventArgs) Handles lbPaths.MeasureItem
