@@ -84,6 +84,7 @@ Public Class DVXPluginHelp
                 correctClosedOpen = True
             ElseIf length > 1 Then
                 Application.Exit()
+                Environment.Exit(0)
             End If
         End If
 
