@@ -252,7 +252,7 @@ Partial Public Class PreviewForm
 
                 If time > mMovie.Position Then
                     mMovie.Position = time
-                    Exit Sub
+                    Exit For
                 End If
             Next
         Else
@@ -261,7 +261,7 @@ Partial Public Class PreviewForm
 
                 If time < mMovie.Position Then
                     mMovie.Position = time
-                    Exit Sub
+                    Exit For
                 End If
             Next
         End If
@@ -344,26 +344,33 @@ Partial Public Class PreviewForm
             Try
                 Dim penWidth As Integer = .Height - 2
                 Dim heightHalf As Integer = CInt(.Height / 2)
-                Dim g As Graphics = .CreateGraphics
+                Using g As Graphics = .CreateGraphics, pen As New Pen(Color.White, penWidth)
 
-                g.DrawLine(New Pen(Color.White, penWidth), 1, heightHalf, .Width - 1, heightHalf)
+                    g.DrawLine(pen, 1, heightHalf, .Width - 1, heightHalf)
 
-                For Each range As VDScript.Range In VDScript.GetRanges(OOP.p.VirtualDubModScript)
-                    g.DrawLine(New Pen(Color.Orange, penWidth), GetDrawPos(range.StartPosition), heightHalf, GetDrawPos(range.EndPosition), heightHalf)
-                Next
+                    pen.Color = Color.Orange
+                    For Each range As VDScript.Range In VDScript.GetRanges(OOP.p.VirtualDubModScript)
+                        g.DrawLine(pen, GetDrawPos(range.StartPosition), heightHalf, GetDrawPos(range.EndPosition), heightHalf)
+                    Next
 
-                g.DrawLine(New Pen(Color.Blue, penWidth), GetDrawPos(mMovie.Position) - 2, heightHalf, GetDrawPos(mMovie.Position) + 2, heightHalf)
+                    pen.Color = Color.Blue
+                    g.DrawLine(pen, GetDrawPos(mMovie.Position) - 2, heightHalf, GetDrawPos(mMovie.Position) + 2, heightHalf)
 
-                ' The pending cut is drawn only while the current frame is not before its start.
-                If mRangeStart > -1 AndAlso mRangeStart <= mMovie.Position Then
-                    g.DrawLine(New Pen(Color.Red, penWidth), GetDrawPos(mRangeStart) - 2, heightHalf, GetDrawPos(mMovie.Position) + 2, heightHalf)
-                End If
+                    ' The pending cut is drawn only while the current frame is not before its start.
+                    If mRangeStart > -1 AndAlso mRangeStart <= mMovie.Position Then
+                        pen.Color = Color.Red
+                        g.DrawLine(pen, GetDrawPos(mRangeStart) - 2, heightHalf, GetDrawPos(mMovie.Position) + 2, heightHalf)
+                    End If
 
-                If OOP.p.CreditsStart > 0 Then
-                    g.DrawLine(New Pen(Color.Green, penWidth), GetDrawPos(OOP.p.CreditsStart) - 2, heightHalf, GetDrawPos(OOP.p.CreditsStart) + 2, heightHalf)
-                End If
+                    If OOP.p.CreditsStart > 0 Then
+                        pen.Color = Color.Green
+                        g.DrawLine(pen, GetDrawPos(OOP.p.CreditsStart) - 2, heightHalf, GetDrawPos(OOP.p.CreditsStart) + 2, heightHalf)
+                    End If
 
-                g.DrawRectangle(New Pen(Color.Black, 1), 0, 0, .Width - 1, .Height - 1)
+                    pen.Color = Color.Black
+                    pen.Width = 1
+                    g.DrawRectangle(pen, 0, 0, .Width - 1, .Height - 1)
+                End Using
             Catch
             End Try
         End With
@@ -454,7 +461,7 @@ Partial Public Class PreviewForm
     Sub SetRangeEnd()
         If OOP.p.CreditsStart > 0 Then
             Message.Exclamation(OOP.Res("ResCreditsButCutted2"), OOP.Res("Warning"))
-        ElseIf mRangeStart > -1 Then
+        ElseIf mRangeStart > -1 AndAlso mRangeStart <= mMovie.Position Then
             If OOP.p.VirtualDubModScript = "" Then
                 ' AddRange takes a start and a length, not an end. Start 100 with the current
                 ' frame at 150 gives AddRange(100,50).
