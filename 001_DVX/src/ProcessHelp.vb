@@ -53,50 +53,51 @@ Public Class ProcessHelp
 	''' <param name="directory">Starting directory for the process.</param>
 	Public Shared Sub Start(commandline As String, waitForExit As Boolean, priority As Diagnostics.ProcessPriorityClass, windowStyle As Diagnostics.ProcessWindowStyle, directory As String)
 		Try
-			Dim p As New Diagnostics.Process
+			Using p As New Diagnostics.Process
 
-			' Split path and arguments
-			If StringHelp.Contains(commandline, ".EXE") Then commandline = commandline.Replace(".EXE", ".exe")
+				' Split path and arguments
+				If StringHelp.Contains(commandline, ".EXE") Then commandline = commandline.Replace(".EXE", ".exe")
 
-			If StringHelp.Contains(commandline, ".exe") Then
-				' The text up to ".exe", minus a leading quote, becomes the path. The rest,
-				' minus leading quotes and spaces, becomes the arguments. For example, "C:\a
-				' b\x.exe" -i gives C:\a b\x.exe and -i.
-				p.StartInfo.FileName = StringHelp.GetLeft(commandline, ".exe").TrimStart(""""c) & ".exe"
-				p.StartInfo.Arguments = StringHelp.TrimStart(StringHelp.GetRight(commandline, ".exe"), """ ").Trim(" "c)
-			Else
-				' Without ".exe" the whole string is the file name, so no arguments are
-				' passed.
-				p.StartInfo.FileName = commandline
+				If StringHelp.Contains(commandline, ".exe") Then
+					' The text up to ".exe", minus a leading quote, becomes the path. The rest,
+					' minus leading quotes and spaces, becomes the arguments. For example, "C:\a
+					' b\x.exe" -i gives C:\a b\x.exe and -i.
+					p.StartInfo.FileName = StringHelp.GetLeft(commandline, ".exe").TrimStart(""""c) & ".exe"
+					p.StartInfo.Arguments = StringHelp.TrimStart(StringHelp.GetRight(commandline, ".exe"), """ ").Trim(" "c)
+				Else
+					' Without ".exe" the whole string is the file name, so no arguments are
+					' passed.
+					p.StartInfo.FileName = commandline
 
-				' Off Windows only programs start by themselves: a .bat file goes to the command
-				' interpreter, anything else (folder, link, document) to the desktop's opener.
-				If Environment.OSVersion.Platform = PlatformID.Unix Then
-					p.StartInfo.Arguments = """" & commandline.Trim(""""c) & """"
-					p.StartInfo.FileName = If(commandline.ToLower.TrimEnd(""""c).EndsWith(".bat"), "cmd", "xdg-open")
-					p.StartInfo.UseShellExecute = False
-					' Both come from PATH, so their own folder is no working directory: a .bat runs
-					' in its folder, as on Windows, anything else where DVX runs.
-					If directory = "" Then directory = If(p.StartInfo.FileName = "cmd", Filepath.GetDir(commandline.Trim(""""c)), CurDir())
+					' Off Windows only programs start by themselves: a .bat file goes to the command
+					' interpreter, anything else (folder, link, document) to the desktop's opener.
+					If Environment.OSVersion.Platform = PlatformID.Unix Then
+						p.StartInfo.Arguments = """" & commandline.Trim(""""c) & """"
+						p.StartInfo.FileName = If(commandline.ToLower.TrimEnd(""""c).EndsWith(".bat"), "cmd", "xdg-open")
+						p.StartInfo.UseShellExecute = False
+						' Both come from PATH, so their own folder is no working directory: a .bat runs
+						' in its folder, as on Windows, anything else where DVX runs.
+						If directory = "" Then directory = If(p.StartInfo.FileName = "cmd", Filepath.GetDir(commandline.Trim(""""c)), CurDir())
+					End If
 				End If
-			End If
 
-			p.StartInfo.WindowStyle = windowStyle
+				p.StartInfo.WindowStyle = windowStyle
 
-			' Set working directory
-			If directory = "" Then
-				' With no directory given, the program starts in its own folder.
-				p.StartInfo.WorkingDirectory = Filepath.GetDir(p.StartInfo.FileName)
-			Else
-				p.StartInfo.WorkingDirectory = directory
-			End If
+				' Set working directory
+				If directory = "" Then
+					' With no directory given, the program starts in its own folder.
+					p.StartInfo.WorkingDirectory = Filepath.GetDir(p.StartInfo.FileName)
+				Else
+					p.StartInfo.WorkingDirectory = directory
+				End If
 
-			p.Start()
-			' PriorityClass can only be set once the process has started. Normal is left
-			' unchanged.
-			If priority <> Diagnostics.ProcessPriorityClass.Normal Then p.PriorityClass = priority
-			' This blocks the calling thread until the program exits.
-			If waitForExit Then p.WaitForExit()
+				p.Start()
+				' PriorityClass can only be set once the process has started. Normal is left
+				' unchanged.
+				If priority <> Diagnostics.ProcessPriorityClass.Normal Then p.PriorityClass = priority
+				' This blocks the calling thread until the program exits.
+				If waitForExit Then p.WaitForExit()
+			End Using
 		Catch ex As Exception
 			' The command line shown here may already have ".EXE" lowered.
 			MessageBoxHelp.Show(commandline & vbCrLf & vbCrLf & ex.ToString, OOP.Res("DVX Error"), MessageBoxIcon.Error)
