@@ -33,6 +33,7 @@ Public Class Source
         MessageBoxHelp.Show("AviSynth Error", "DVX Error", MessageBoxIcon.Error)
         Dim f As New PreviewForm(Filepath.GetDirAndName(p.Source) + "_Source.avs")
         f.ShowDialog()
+        f.Dispose()
 
         ' Keeps the current profile before the standard profile replaces p.
         OldProfile = p
@@ -201,7 +202,7 @@ Public Class VDScript
         For Each i2 As Char In s
             ' Non-ASCII characters are written as their UTF-8 bytes in \x form. Each of those
             ' bytes is 0x80 or higher, so it always gives two hex digits: é becomes \xc3\xa9.
-            If Convert.ToByte(i2) > 127 Then
+            If Convert.ToInt32(i2) > 127 Then
                 Dim bytes() As Byte
                 Dim aByte As Byte
                 bytes = System.Text.Encoding.UTF8.GetBytes(CStr(i2))
@@ -218,8 +219,8 @@ Public Class VDScript
 
     Private Shared Function FixPaths(ByVal value As String) As String
         ' Doubled backslashes are collapsed first, so an escaped path is not escaped twice:
-        ' C:\\a\b becomes C:\\a\\b.
-        Return value.Replace("\\", "\").Replace("\", "\\")
+        ' C:\\a\b becomes C:\\a\\b. The "\\" that starts a UNC path, after whitespace or a quote, stays.
+        Return System.Text.RegularExpressions.Regex.Replace(value, "(?<=[^\s""])\\\\", "\").Replace("\", "\\")
     End Function
 
     Public Shared Function FixQuotes(ByVal st As String) As String
