@@ -15,13 +15,15 @@ Public Class SourceFilesForm
         ' An empty list closes as Cancel, so SourceFiles is replaced only when at least one file
         ' remains.
         If lbFiles.Items.Count > 0 Then
-            ' Only the first listed file is checked for a comma; a match cancels without saving
+            ' Every listed file is checked for a comma; a match cancels without saving
             ' the list.
-            If StringHelp.Contains(CStr(lbFiles.Items.Item(0)), ",") Then
-                MessageBoxHelp.Show("Filenames with comma are not supported by the DVD2AVI command line interface.", "Warning", MessageBoxIcon.Warning)
-                DialogResult = DialogResult.Cancel
-                Exit Sub
-            End If
+            For Each i As Object In lbFiles.Items
+                If StringHelp.Contains(CStr(i), ",") Then
+                    MessageBoxHelp.Show("Filenames with comma are not supported by the DVD2AVI command line interface.", "Warning", MessageBoxIcon.Warning)
+                    DialogResult = DialogResult.Cancel
+                    Exit Sub
+                End If
+            Next
             ' Files go to SourceFiles in list order, as arranged with Up and Down.
             p.SourceFiles.SetRange(lbFiles.Items)
             DialogResult = DialogResult.OK
