@@ -13,10 +13,10 @@ Public Class StringHelp
   Public Shared Sub ToFile(ByVal path As String, ByVal value As String, ByVal encoding As Encoding)
     Try
       ' File.Create overwrites an existing file. Any exception is caught and ignored, so callers
-      ' get no signal on failure.
-      Dim sw As New StreamWriter(File.Create(path), encoding)
-      sw.Write(value)
-      sw.Close()
+      ' get no signal on failure; the file is closed either way.
+      Using sw As New StreamWriter(File.Create(path), encoding)
+        sw.Write(value)
+      End Using
     Catch
 
     End Try
