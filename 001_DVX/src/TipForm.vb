@@ -13,8 +13,10 @@ Public Class TipForm
     ''' Sizes the whole form, border included, to the measured text plus 5 pixels.
     ''' </summary>
     Public Sub AdjustSize()
-        Dim textSize = lText.CreateGraphics.MeasureString(lText.Text, lText.Font)
-        Width = textSize.Width + 5
-        Height = textSize.Height + 5
+        Using g = lText.CreateGraphics
+            Dim textSize = g.MeasureString(lText.Text, lText.Font)
+            Width = textSize.Width + 5
+            Height = textSize.Height + 5
+        End Using
     End Sub
 End Class
