@@ -72,23 +72,26 @@ Public Class VFW
         ' GETSTATE with a null buffer returns the number of bytes the state needs.
         Dim requiredSize As Integer = ICSendMessage(icHandle, ICM.GETSTATE, 0, 0)
         Dim bufferHandle As IntPtr = Marshal.AllocHGlobal(requiredSize)
+        Try
 
-        If byteArray Is Nothing Then
-            ReDim byteArray(requiredSize - 1)
-        Else
-            ' Copies requiredSize bytes, so a passed byteArray must hold at least that many or
-            ' Marshal.Copy throws.
-            Marshal.Copy(byteArray, 0, bufferHandle, requiredSize)
-            ICSendMessage(icHandle, ICM.SETSTATE, bufferHandle, requiredSize)
-        End If
+            If byteArray Is Nothing Then
+                ReDim byteArray(requiredSize - 1)
+            Else
+                ' Copies requiredSize bytes, so a passed byteArray must hold at least that many or
+                ' Marshal.Copy throws.
+                Marshal.Copy(byteArray, 0, bufferHandle, requiredSize)
+                ICSendMessage(icHandle, ICM.SETSTATE, bufferHandle, requiredSize)
+            End If
 
-        ICSendMessage(icHandle, ICM.CONFIGURE, owner, 0)
-        ICSendMessage(icHandle, ICM.GETSTATE, bufferHandle, requiredSize)
-        ' Copies as many bytes as byteArray holds.
-        Marshal.Copy(bufferHandle, byteArray, 0, byteArray.Length)
+            ICSendMessage(icHandle, ICM.CONFIGURE, owner, 0)
+            ICSendMessage(icHandle, ICM.GETSTATE, bufferHandle, requiredSize)
+            ' Copies as many bytes as both byteArray and the state buffer hold.
+            Marshal.Copy(bufferHandle, byteArray, 0, Math.Min(requiredSize, byteArray.Length))
 
-        ICClose(icHandle)
-        Marshal.FreeHGlobal(bufferHandle)
+        Finally
+            ICClose(icHandle)
+            Marshal.FreeHGlobal(bufferHandle)
+        End Try
 
         Return byteArray
     End Function
