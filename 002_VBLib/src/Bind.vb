@@ -96,7 +96,7 @@ Public Sub SetControls()
             Dim o As Object = f.GetValue(BindingObject)
             Dim p As PropertyInfo
             For Each p In c.GetType.GetProperties
-               If p.Name = CStr(_ControlTypeHoldsProperty.Item(c.GetType)) Then
+               If o IsNot Nothing AndAlso p.Name = CStr(_ControlTypeHoldsProperty.Item(c.GetType)) Then
                   ' Tries a direct assignment first, then the value's TypeConverter, then
                   ' Convert.ChangeType. For example, a String field "5" bound to a TrackBar goes
                   ' to ChangeType and sets Value to 5, while an Integer 5 bound to a TextBox is
