@@ -95,7 +95,7 @@ Public Sub OnKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.Key
       m = GetKey(_Modifier.Item(mi))
       k = GetKey(_Key.Item(mi))
       ' KeyData carries the modifier bits, so Control plus S must both be down to match.
-      If e.KeyData = (m Or k) AndAlso CBool(_Handle.Item(mi)) AndAlso mi.Enabled Then
+      If e.KeyData = (m Or k) AndAlso GetHandle_MenuItemKeyProvider(mi) AndAlso mi.Enabled Then
          mi.PerformClick()
       End If
    Next
