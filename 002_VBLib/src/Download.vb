@@ -32,6 +32,7 @@ Public Class Download
             TheWebRequest = WebRequest.Create(URI)
             If Domain <> "" Then
                 TheWebRequest.Proxy = New WebProxy("http://" & Domain & ":" & Port & "/", True)
+                If Username <> "" Then TheWebRequest.Proxy.Credentials = New NetworkCredential(Username, Password)
             ElseIf Username <> "" Then
                 Dim ourNetorkCredentials As NetworkCredential = New NetworkCredential(Username, Password, Domain)
                 Dim credentials As CredentialCache = New CredentialCache
@@ -41,6 +42,8 @@ Public Class Download
             LocalStream = File.Create(Filename)
             TheWebRequest.BeginGetResponse(AddressOf ResponseCallback, Nothing)
         Catch ex As Exception
+            Close()
+            Throw
         End Try
     End Sub
 
