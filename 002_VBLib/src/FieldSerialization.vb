@@ -20,7 +20,8 @@ Public Class FieldSerialization
             If row.FieldType.IsPrimitive Then
                 fc.Value = row.GetValue(o)
             Else
-                fc.Value = GetObjectData(row.GetValue(o))
+                Dim fieldValue As Object = row.GetValue(o)
+                If fieldValue IsNot Nothing Then fc.Value = GetObjectData(fieldValue)
             End If
             fc.Version = CType(row.GetCustomAttributes(False)(0), VersionAttribute).Version
             lst.Add(fc)
