@@ -209,10 +209,10 @@ Public Class Filepath
 
     Public Shared Function GetDir(ByVal path As String) As String
         If path = "" OrElse path Is Nothing Then Return ""
-        ' Keeps everything up to and including the last separator. A path with no separator is
-        ' returned unchanged.
-        If StringHelp.Contains(path, DirPath.Separator) Then path = StringHelp.GetLeftLast(path, DirPath.Separator) + DirPath.Separator
-        Return path
+        ' Keeps everything up to and including the last separator. A path with no separator has
+        ' no folder part and gives "".
+        If StringHelp.Contains(path, DirPath.Separator) Then Return StringHelp.GetLeftLast(path, DirPath.Separator) + DirPath.Separator
+        Return ""
     End Function
 
     Public Shared Function GetDirAndName(ByVal path As String) As String

@@ -19,6 +19,8 @@ Public Class Filepath
         If path = "" OrElse path Is Nothing Then Return ""
         If StringHelp.Contains(path, CStr(PathBase.Separator())) Then
             path = StringHelp.GetLeftLast(path, CStr(PathBase.Separator())) & CStr(PathBase.Separator())
+        Else
+            path = ""
         End If
         Return path
     End Function
