@@ -78,6 +78,7 @@ Namespace MenuSpace
 					AddHandler menuItem.Click, AddressOf subItem.HandlesMenuClick ' handle clicking..
 					' Each item adds its own KeyDown handler, so items sharing the same KeyData
 					' all run on one keypress.
+					RemoveHandler form.KeyDown, AddressOf subItem.HandlesFormKeyDown ' drop a handler from an earlier build.
 					AddHandler form.KeyDown, AddressOf subItem.HandlesFormKeyDown ' handle shortcut keys.
 				End If
 
@@ -344,7 +345,7 @@ Namespace MenuSpace
 				For i As Integer = 0 To methodparams.Length - 1
 					' Exact type equality is required, so a value of a derived type counts as a
 					' mismatch.
-					If Not methodparams(i).ParameterType.Equals(Me.Parameters.Item(i).GetType()) Then ' check if parameter types match
+					If Not (Me.Parameters.Item(i) Is Nothing OrElse methodparams(i).ParameterType.Equals(Me.Parameters.Item(i).GetType())) Then ' check if parameter types match
 						Me.CreateDefaultParameters() 'method parameters mismatch; set to default parameters where able.
 						Return
 					End If
