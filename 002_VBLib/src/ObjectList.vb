@@ -39,9 +39,10 @@
     Public Function JoinQuotes(ByVal seperator As String) As String
         Dim s As String = ""
         For Each value As String In Me
+            If s <> "" Then s = s & seperator
             s = s & """" & value & """"
         Next
-        Return s.Replace("""""", """" & seperator & """")
+        Return s
     End Function
 
     Public Function ToArray() As String()
