@@ -27,14 +27,15 @@ Public Class StringEditor
 
     ' Methods
     Public Overloads Overrides Function EditValue(ByVal context As ITypeDescriptorContext, ByVal provider As IServiceProvider, ByVal value As Object) As Object
-        Dim myForm As New StringEditorForm
-        myForm.tb.Text = CStr(value)
-        Dim result As DialogResult = myForm.ShowDialog
-        If result = DialogResult.OK Then
-            Return StringHelp.FixBreak(myForm.tb.Text)
-        Else
-            Return CStr(value)
-        End If
+        Using myForm As New StringEditorForm
+            myForm.tb.Text = CStr(value)
+            Dim result As DialogResult = myForm.ShowDialog
+            If result = DialogResult.OK Then
+                Return StringHelp.FixBreak(myForm.tb.Text)
+            Else
+                Return CStr(value)
+            End If
+        End Using
     End Function
 
 
