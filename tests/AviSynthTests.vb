@@ -135,6 +135,16 @@ Public Class AviSynthTests
                       ed.UndoLastEditorAction()
                       Assert.Equal("FluxSmoothT()", Region(p.AVS, "Noise"))
 
+                      ' A string after a variable is quoted again when the call is rewritten.
+                      ed.SelectText(0, 0)
+                      ed.te.ActiveTextAreaControl.TextArea.InsertString("v = ""movie.avi""" & vbCrLf & "AVISource(v, pixel_type=""YV12"")" & vbCrLf)
+                      ed.SelectText(p.AVS.IndexOf("AVISource("), "AVISource(v, pixel_type=""YV12"")".Length)
+                      item = ed.pgParameters.SelectedGridItem
+                      While item.Parent IsNot Nothing : item = item.Parent : End While
+                      entry = item.GridItems.Cast(Of GridItem).First(Function(i) i.Label = "[audio]")
+                      entry.GetType.GetMethod("SetValue").Invoke(entry, {"false", Nothing})
+                      Assert.Contains("pixel_type=""YV12""", p.AVS)
+
                       ' The credits script takes the edits made while it is shown.
                       Dim movie = p.AVS
                       ed.SwitchToCreditsScript()

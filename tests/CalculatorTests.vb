@@ -44,6 +44,25 @@ Public Class CalculatorTests
         Return o.GetType.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(o)
     End Function
 
+    <Fact()> Public Sub SmartCropKeepsTheStartingCropWhenNoCandidateFits()
+        DVXApp.Run(GetType(CalculatorTests), NameOf(SmartCropBody))
+    End Sub
+
+    Public Shared Sub SmartCropBody()
+        DVXApp.Start()
+        DVXApp.UI(Sub()
+                      p.SourceWidth = 720
+                      p.SourceHeight = 576
+                      p.Width = 640
+                      p.Height = 480
+                      p.CropWidthMod = 16
+                      p.CropLeft = 24
+                      p.CropRight = 24
+                      g.SmartCrop()
+                      Assert.Equal({24, 24}, {p.CropLeft, p.CropRight})
+                  End Sub)
+    End Sub
+
     <Fact()> Public Sub SizeAndBitrateFollowEachOtherForTwoContainers()
         DVXApp.Run(GetType(CalculatorTests), NameOf(SizeAndBitrateBody))
     End Sub

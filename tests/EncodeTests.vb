@@ -302,6 +302,18 @@ Public Class EncodeTests
         End Try
     End Sub
 
+    <Fact()> Public Sub JobScriptWritesCharactersBeyondLatin1AsUTF8Bytes()
+        Dim path As String = IO.Path.GetTempFileName
+        Try
+            Dim script As New VDScript
+            script.Open("/tmp/€.avs")
+            script.SaveScript(path)
+            Assert.StartsWith("VirtualDub.Open(""/tmp/\xe2\x82\xac.avs""", IO.File.ReadAllText(path))
+        Finally
+            IO.File.Delete(path)
+        End Try
+    End Sub
+
     <Fact()> Public Sub CommandLineSourceIsEncodedWithoutAClick()
         DVXApp.Run(GetType(EncodeTests), NameOf(CommandLineBody))
     End Sub
@@ -331,8 +343,10 @@ Public Class EncodeTests
             End Try
             Assert.Equal({"video,mpeg4,XVID", "audio,ac3", "audio,ac3"}, Streams(Dir & "source.avi"))
             Assert.True(IO.File.Exists(Dir & "source_DVX.log"))
-            ' Batch mode ends in standby, which the stand-in only records.
-            Assert.Contains("SetSuspendState would put the computer into standby", IO.File.ReadAllText(Dir & "stubs.log"))
+            ' Batch mode ends in standby, which the stand-in only records, after the encode.
+            Dim stubs As String = IO.File.ReadAllText(Dir & "stubs.log")
+            Assert.Contains("SetSuspendState would put the computer into standby", stubs)
+            Assert.True(stubs.IndexOf("SetSuspendState") > stubs.LastIndexOf("VirtualDubMod"), stubs)
         Finally
             Cleanup()
         End Try

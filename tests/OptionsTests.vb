@@ -136,10 +136,14 @@ Public Class OptionsTests
     Public Shared Sub CancelBody()
         DVXApp.Start()
         Dim before = DirectCast(DVXApp.UI(Function() ObjectHelp.GetClone(p)), DVXProject)
+        Dim passes = DVXApp.UI(Function() g.InstalledCodecs.Cast(Of Encoder).Select(Function(c) c.Passes).ToArray)
 
         Dim r = DVXApp.Dialog(Of OptionsForm)(Sub() ClickMenu(OptionsMenu),
             Sub(f)
                 DVXApp.Ctl(Of CheckBox)(Page(f, "Muxing"), "cbMkvmergeEnabled").Checked = True
+                Dim codecs = DVXApp.Ctl(Of ComboBox)(Page(f, "Codec"), "cbCodecs")
+                codecs.SelectedItem = codecs.Items.Cast(Of Encoder).First(Function(c) c.Name = "DivX")
+                DVXApp.Ctl(Of ComboBox)(Page(f, "Codec"), "cbPasses").SelectedItem = 1
                 Page(f, "Demux")
             End Sub)
         ForceFilmInTheDVD2AVIEditor()
@@ -162,10 +166,15 @@ Public Class OptionsTests
                       Assert.DoesNotContain("-FO=1", p.DVD2AVICommandlineDefinition.GetArgs)
                       Assert.False(s.TempFilesDeleteImmediately)
                       Assert.DoesNotContain("mplayer", s.WindowsToHide.ToArray)
+                      Assert.Equal(passes, g.InstalledCodecs.Cast(Of Encoder).Select(Function(c) c.Passes).ToArray)
+                      p.Chapters = vbCrLf & "CHAPTER01=00:00:10.000" & vbCrLf & "CHAPTER01NAME=Intro"
                   End Sub)
 
         WithDialog(OptionsMenu, Sub(f)
                                     Assert.IsType(Of OptionsDemux)(f.ActiveSettingsControl)
+                                    ' A blank line before a chapter leaves its time and name together.
+                                    Dim chapters As Object = DVXApp.Ctl(Of DataGrid)(Page(f, "Chapters"), "dgChapters").DataSource
+                                    Assert.Equal({"00:00:10.000", "Intro"}, {chapters.Rows(0)(0), chapters.Rows(0)(1)})
                                     Click(f, "bCancel")
                                 End Sub)
         WithDialog(SettingsMenu, Sub(f)

@@ -150,6 +150,12 @@ Public Class PreviewTests
     Private Shared Sub CutsAndCreditsSteps()
         Dim f As PreviewForm = OpenPreview()
         Dim length As Control = Find(OOP.g.Calculator, "lbTargetLength")
+        ' An end before the start marks no range.
+        For Each k As Keys In {Keys.Down, Keys.Home, Keys.Up}
+            Key(f, k)
+        Next
+        DVXApp.UI(Function() f.BeginInvoke(Sub() f.Preview_KeyDown(f, New KeyEventArgs(Keys.End))))
+        Assert.Equal("", DVXApp.UI(Function() OOP.p.VirtualDubModScript))
         For Each k As Keys In {Keys.PageDown, Keys.Home, Keys.Down, Keys.Down, Keys.Down, Keys.Down, Keys.Down, Keys.End, _
                                Keys.PageUp, Keys.Up, Keys.Up, Keys.Up, Keys.Home, Keys.Down, Keys.Down, Keys.Down, Keys.End}
             Key(f, k)

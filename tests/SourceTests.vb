@@ -43,6 +43,10 @@ Public Class SourceTests
                       Assert.Equal("0:02", DVXApp.Ctl(Of Label)(g.Calculator, "lbSourceLength").Text)
                       Assert.Equal(50, p.SourceFrames)
                       Assert.Equal({32, 32}, {p.CropTop, p.CropBottom})
+
+                      ' A name that is all delay, typed without a folder, gives it too.
+                      g.Main.tbAudioFile0.Text = "120ms.ac3"
+                      Assert.Equal(120, CInt(p.Audio0.Skew))
                   End Sub)
     End Sub
 

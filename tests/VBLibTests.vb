@@ -44,6 +44,11 @@ Public Class VBLibTests
             Dim newer As SampleNewer = CType(FieldSerialization.Deserialize(GetType(SampleNewer), path), SampleNewer)
             Assert.Equal("movie", newer.Name)
             Assert.Equal(0, newer.Count)
+
+            ' A field left Nothing is saved too, and read back as Nothing.
+            o.Name = Nothing
+            FieldSerialization.Serialize(o, path)
+            Assert.Null(CType(FieldSerialization.Deserialize(GetType(Sample), path), Sample).Name)
         Finally
             File.Delete(path)
         End Try
@@ -62,6 +67,11 @@ Public Class VBLibTests
         Assert.Equal("xab", StringHelp.TrimStart("xxab", "x"))
         Assert.Equal("Ctrl", StringHelp.ToTitleCase("CTRL"))
         Assert.Equal("a b", StringHelp.Join(New Object() {"a", "b"}, " "))
+    End Sub
+
+    <Fact()> Public Sub FilepathOfABareNameHasNoFolder()
+        Assert.Equal("movie", Filepath.GetDirAndName("movie.avi"))
+        Assert.Equal("", VBLib.Filepath.GetDir("movie.avi"))
     End Sub
 
     <Fact()> Public Sub ObjectHelpMakesADeepCopy()
