@@ -1,5 +1,5 @@
 /* Stand-in for the Windows DLL avifil32.dll together with AviSynth's script handler, written for the DVX
- * project (built as libavifil32.so). It serves the AVIFile API calls of 001_DVX/src/AVIFile.vb for the .avs
+ * project (built as libavifil32.so). It serves the AVIFile API calls of DVX/src/AVIFile.vb for the .avs
  * scripts DVX writes (Global.WriteAVSScripts, PreviewForm, CompTest): the clip of the script's source call
  * (MPEG2Source over the files a .d2v lists, AVISource, DirectShowSource) is measured by ffprobe, the calls
  * Crop, *Resize, Trim (also spliced with +), SeparateFields, SelectEven/Odd, SelectRangeEvery, Decimate and

@@ -1,5 +1,5 @@
 /* Stand-in for the Windows DLL msvfw32.dll, written for the DVX project (built as libmsvfw32.so). The
- * Video for Windows codec calls of 001_DVX/src/VFW.vb: a codec counts as installed when its FOURCC is
+ * Video for Windows codec calls of DVX/src/VFW.vb: a codec counts as installed when its FOURCC is
  * named in the environment variable DVX_VFW_CODECS (space separated, e.g. "XVID DIVX", any case). Such a
  * codec has no settings window; its state is a block of bytes kept per open handle. */
 #include <ctype.h>

@@ -1,8 +1,8 @@
 /* Stand-in for the Windows DLL user32.dll, written for the DVX project (built as libuser32.so, which Mono
- * loads beside DVX.exe/VBLib.dll). Covers what 002_VBLib/src/Win32.vb and 001_DVX/src/OOP.vb declare:
+ * loads beside DVX.exe/VBLib.dll). Covers what VBLib/src/Win32.vb and DVX/src/OOP.vb declare:
  * key names for the menu shortcut texts (GenericMenuItem.GetKeyDataDisplay) and the window calls, which
  * find no Windows windows here. Strings are UTF-8 char*, as Mono marshals them for Ansi/Auto.
- * ExitWindowsEx (001_DVX/src/WindowsController.vb, the power-off after an encode) never ends this
+ * ExitWindowsEx (DVX/src/WindowsController.vb, the power-off after an encode) never ends this
  * session: as powrprof's stand-in does, it only says what it would do, on stderr and in DVX_STUB_LOG. */
 #include <stdio.h>
 #include <stdlib.h>

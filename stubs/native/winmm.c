@@ -1,5 +1,5 @@
 /* Stand-in for the Windows DLL winmm.dll, written for the DVX project (built as libwinmm.so). Only
- * mmioStringToFOURCC, which VFW.GetCodecHandle (001_DVX/src/VFW.vb) uses to build codec FOURCCs. */
+ * mmioStringToFOURCC, which VFW.GetCodecHandle (DVX/src/VFW.vb) uses to build codec FOURCCs. */
 #include <ctype.h>
 
 #define MMIO_TOUPPER 0x10
