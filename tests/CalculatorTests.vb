@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports DVX.OOP
 
 ''' <summary>
-''' The calculator and the assistant, with a source loaded (jobs 12 and 13).
+''' The calculator and the assistant, with a source loaded.
 ''' </summary>
 Public Class CalculatorTests
 

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports DVX.OOP
 
 ''' <summary>
-''' The compressibility check, the encoder choice and the codec settings (jobs 15, 16 and 37).
+''' The compressibility check, the encoder choice and the codec settings.
 ''' </summary>
 Public Class CodecTests
 

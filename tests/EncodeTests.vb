@@ -3,7 +3,7 @@ Imports DVX
 Imports DVX.OOP
 
 ''' <summary>
-''' The encode pipeline, test encode and batch mode (issue 11), from the program's start with a small
+''' The encode pipeline, test encode and batch mode, from the program's start with a small
 ''' source made by ffmpeg (320x240, 25 fps, 10 s, detailed enough for the codec to spend the bitrate)
 ''' and two AC3 tracks beside it, muxed as they are ("Mux AC3"). Stand-ins run the outside programs.
 ''' </summary>
@@ -198,7 +198,7 @@ Public Class EncodeTests
                           ' The second track as HE-AAC, which mkvmerge is told is SBR.
                           g.Main.cbAudioProfiles1.SelectedItem = g.Main.cbAudioProfiles1.Items.Cast(Of AudioSettings).First(Function(a) a.Name = "AAC HE 80 KBit/s")
                           p.MkvmergeHeAAC = True
-                          ' The tick in the subtitle list (its handler belongs to the source issue).
+                          ' The tick in the subtitle list.
                           DirectCast(p.Subtitles(0), Subtitle).Enabled = True
                       End Sub)
             Dim log As String = Encode()

@@ -2,7 +2,7 @@ Imports DVX
 Imports DVX.OOP
 
 ''' <summary>
-''' The jobs list (job 34): projects added as jobs from the program, kept over a restart and
+''' The jobs list: projects added as jobs from the program, kept over a restart and
 ''' encoded one after another. Sources are 2 s 160x120 AVIs made by ffmpeg.
 ''' </summary>
 Public Class JobsTests

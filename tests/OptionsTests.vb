@@ -4,7 +4,7 @@ Imports DVX
 Imports DVX.OOP
 
 ''' <summary>
-''' Action > Project Options and Extras > Settings (jobs 23, 24).
+''' Action > Project Options and Extras > Settings.
 ''' </summary>
 Public Class OptionsTests
 

@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 Imports DVX.OOP
 
 ''' <summary>
-''' Plug-ins: the editor compiles the example, the next start loads it and it takes part (jobs 27, 28).
+''' Plug-ins: the editor compiles the example, the next start loads it and it takes part.
 ''' </summary>
 Public Class PluginTests
 

@@ -5,7 +5,7 @@ Imports System.Diagnostics
 Imports DVX
 
 ''' <summary>
-''' Preview window, cuts and credits, crop dialog and external preview (issue 9), each from the
+''' Preview window, cuts and credits, crop dialog and external preview, each from the
 ''' program's start with a small source made by ffmpeg: 320x240, 25 fps, 200 frames, the frame
 ''' number drawn on each frame.
 ''' </summary>

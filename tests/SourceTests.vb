@@ -2,7 +2,7 @@ Imports System.Diagnostics
 Imports DVX
 
 ''' <summary>
-''' Opening and preparing a source (issue 6): index and demux through the stand-ins in
+''' Opening and preparing a source: index and demux through the stand-ins in
 ''' stubs/programs, the AviSynth scripts read by the avifil32 stand-in, audio tracks, subtitles.
 ''' </summary>
 Public Class SourceTests
