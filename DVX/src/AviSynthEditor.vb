@@ -715,21 +715,21 @@ Public Class AviSynthEditor : Inherits Form
             If Not p.Optional Then
                 Select Case p.Type
                     Case AviSynth.Type.String
-                        Dim default2 As String = p.Default
+                        Dim defaultText As String = p.Default
 
-                        If default2 = "" Then
+                        If defaultText = "" Then
                             txt += p.Name + ","
                         Else
-                            txt += Chr(34) + default2 + Chr(34) + ","
+                            txt += Chr(34) + defaultText + Chr(34) + ","
                         End If
                     Case Else
-                        Dim default2 As String = p.Default
+                        Dim defaultText As String = p.Default
 
-                        If default2 = "" Then
-                            default2 = p.Name
+                        If defaultText = "" Then
+                            defaultText = p.Name
                         End If
 
-                        txt += default2 + ","
+                        txt += defaultText + ","
                 End Select
             End If
         Next
@@ -1311,15 +1311,15 @@ Public Class AviSynthEditor : Inherits Form
     ''' </summary>
     Sub SetTextFromCurrentFilter()
         Dim txt As String = CurrentFilter.Name + "("
-        Dim variable2 As Boolean
+        Dim isExpression As Boolean
         Dim p As Parameter
         Dim item As String
-        Dim default2 As String
+        Dim defaultText As String
 
         For Each p In CurrentFilter.Parameters
-            variable2 = False
+            isExpression = False
             item = p.Value
-            default2 = p.Default
+            defaultText = p.Default
 
             ' String values get quotes unless they already start with one or look like a script
             ' expression. An expression here is a known variable, a "variable+..." concatenation,
@@ -1330,30 +1330,30 @@ Public Class AviSynthEditor : Inherits Form
                 Dim variable As String
 
                 For Each variable In variables
-                    If variable = item Then variable2 = True
-                    If item.StartsWith(variable) AndAlso StringHelp.Contains(item, "+") Then variable2 = True
+                    If variable = item Then isExpression = True
+                    If item.StartsWith(variable) AndAlso StringHelp.Contains(item, "+") Then isExpression = True
                 Next
 
                 If StringHelp.Contains(te.Document.TextContent.Replace(" ", ""), "catch(" + StringHelp.GetLeft(item, "+").Replace(" ", "") + ")") Then
-                    variable2 = True
+                    isExpression = True
                 End If
 
                 If StringHelp.Contains(te.Document.TextContent.Replace(" ", ""), "catch(" + item.Trim(" "c) + ")") Then
-                    variable2 = True
+                    isExpression = True
                 End If
 
-                If Not item.StartsWith(ChrW(34)) AndAlso Not variable2 Then
+                If Not item.StartsWith(ChrW(34)) AndAlso Not isExpression Then
                     item = ChrW(34) + item + ChrW(34)
                 End If
 
-                default2 = ChrW(34) + default2 + ChrW(34)
+                defaultText = ChrW(34) + defaultText + ChrW(34)
             End If
 
             ' Optional non-clip parameters are written as name=value, and only when they are set
             ' and differ from the default. Required parameters and clips are written by position
             ' whenever they hold a value.
             If p.Optional AndAlso p.Type <> AviSynth.Type.Clip Then
-                If default2 <> item AndAlso item <> "" Then
+                If defaultText <> item AndAlso item <> "" Then
                     txt += p.Name + "=" + item + ","
                 End If
             ElseIf item <> "" Then

@@ -11,10 +11,10 @@ Partial Public Class MainForm
     ''' shown.
     ''' </summary>
     Function Assistant() As Boolean
-        Dim proze As Integer
+        Dim percent As Integer
         Dim sr As Subtitle
-        Dim unused1 As Boolean
-        Dim unused2 As String
+        Dim pluginShow As Boolean
+        Dim pluginTip As String
 
         ' All highlights are cleared first so only the fields of the current conflict stay marked.
         lblTip.Text = ""
@@ -220,9 +220,9 @@ Partial Public Class MainForm
 
             ' Zero means no compressibility test has run yet.
             If p.Comresibility > 0 Then
-                proze = Calc.GetPercent()
+                percent = Calc.GetPercent()
 
-                If proze < p.AssistantCompTestMin Then
+                If percent < p.AssistantCompTestMin Then
                     If ShowTip(Res("ResCompTestMinimum")) Then
                         g.Highlight(True, g.Calculator.tbsize)
                         g.Highlight(True, g.Calculator.tbbitrate)
@@ -232,7 +232,7 @@ Partial Public Class MainForm
                         g.Calculator.lblpercent.BackColor = Color.Red
                         Return False
                     End If
-                ElseIf proze > p.AssistantCompTestMax Then
+                ElseIf percent > p.AssistantCompTestMax Then
                     If ShowTip(Res("ResCompTestMaximum")) Then
                         g.Highlight(True, g.Calculator.tbsize)
                         g.Highlight(True, g.Calculator.tbbitrate)
@@ -387,10 +387,10 @@ Partial Public Class MainForm
             End If
         End If
 
-        DVXEvents.OnAssistant(unused1, unused2)
+        DVXEvents.OnAssistant(pluginShow, pluginTip)
 
         ' Only fires when the event call leaves the flag set; the second value is used as the tip.
-        If unused1 AndAlso ShowTip(unused2) Then Return False
+        If pluginShow AndAlso ShowTip(pluginTip) Then Return False
 
         ' Kept last so an existing target is reported only once the settings themselves are
         ' consistent.

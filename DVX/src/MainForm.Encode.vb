@@ -18,7 +18,7 @@ Partial Public Class MainForm
         Dim start As New Date
         Dim length As Integer
         Dim script As New VDScript()
-        Dim next_script_path As String
+        Dim outputPath As String
         Dim passes As Integer
 
         length = p.TargetSeconds * Target.GetRate
@@ -239,21 +239,21 @@ Partial Public Class MainForm
                         End If
                     End If
 
-                    next_script_path = Filepath.GetDirAndName(p.TargetPath) + "." + p.Container
+                    outputPath = Filepath.GetDirAndName(p.TargetPath) + "." + p.Container
 
                     ' Any existing file at the output path is deleted or renamed first, so earlier
                     ' output is never overwritten by the save.
-                    MoveNth(next_script_path)
+                    MoveNth(outputPath)
 
                     If p.Split AndAlso Not p.MkvmergeEnabled Then
-                        script.SaveSegmented(next_script_path, p.CDSize)
+                        script.SaveSegmented(outputPath, p.CDSize)
                     Else
-                        script.Save(next_script_path)
+                        script.Save(outputPath)
                     End If
                 Else
-                    next_script_path = Filepath.GetDir(p.Source) + p.Name + "_SecondPass." + p.Container
-                    MoveNth(next_script_path)
-                    script.Save(next_script_path)
+                    outputPath = Filepath.GetDir(p.Source) + p.Name + "_SecondPass." + p.Container
+                    MoveNth(outputPath)
+                    script.Save(outputPath)
                 End If
 
                 Log.Header("VirtualDub script second pass")
@@ -273,7 +273,7 @@ Partial Public Class MainForm
                 ' The size check runs only when this pass wrote the final file. With credits it
                 ' runs after muxing.
                 If p.CreditsStart = 0 Then
-                    oldSize = FileHelp.GetKBytes(next_script_path)
+                    oldSize = FileHelp.GetKBytes(outputPath)
                     Log.Line("Size: " & Math.Round(oldSize / 1024, 1).ToString & " MB")
                     deltaSize = oldSize - (p.Size * 1024)
 
@@ -504,7 +504,7 @@ Partial Public Class MainForm
     End Sub
 
     Function GetChapters() As String
-        Dim ChapterStart As String, ChapterEnd As String, ChapterDisplay As String
+        Dim ChapterStart As String, ChapterName As String, ChapterScript As String
         Dim ChapterStartMS As Integer
         Dim isStart As Boolean
 
@@ -516,19 +516,19 @@ Partial Public Class MainForm
                 If isStart Then
                     ChapterStart = StringHelp.GetRight(l, "=")
                 Else
-                    ChapterEnd = StringHelp.GetRight(l, "=")
+                    ChapterName = StringHelp.GetRight(l, "=")
                     ' The offsets 0, 3, 6 and 9 require a fixed hh:mm:ss.mmm start. Example:
                     ' 00:01:30.500 gives 60000 + 30000 + 500 = 90500 ms.
                     ChapterStartMS = (CInt(ChapterStart.Substring(0, 2)) * 60 * 60 * 1000)
                     ChapterStartMS += (CInt(ChapterStart.Substring(3, 2)) * 60 * 1000)
                     ChapterStartMS += (CInt(ChapterStart.Substring(6, 2)) * 1000)
                     ChapterStartMS += CInt(ChapterStart.Substring(9, 3))
-                    ChapterDisplay += "VirtualDub.video.AddChapter(" & ChapterStartMS.ToString & ",1,""" & VDScript.FixQuotes(ChapterEnd) & """);" & VB.vbCrLf
+                    ChapterScript += "VirtualDub.video.AddChapter(" & ChapterStartMS.ToString & ",1,""" & VDScript.FixQuotes(ChapterName) & """);" & VB.vbCrLf
                 End If
             End If
         Next
 
-        Return ChapterDisplay
+        Return ChapterScript
     End Function
 #End Region
 

@@ -212,7 +212,7 @@ Partial Public Class MainForm
 
 #Region " Target "
 
-    Sub bSkip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bNext.Click
+    Sub bNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bNext.Click
         p.Already += _SkipCurrent
 
         ' Encoding starts only when the tip shows the localized "ResOK" text. Otherwise the

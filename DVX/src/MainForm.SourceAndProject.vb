@@ -417,7 +417,7 @@ Partial Public Class MainForm
 
     Function GetAudioSkew(ByVal value As String) As String
         Dim ret As String = "0"
-        Dim handle As Integer
+        Dim extraChars As Integer
 
         ' Only names whose last six characters start with "ms." are read, so only three-letter
         ' extensions match. A name such as "x120ms.ac3" gives "120", and anything else gives "0".
@@ -426,9 +426,9 @@ Partial Public Class MainForm
             ' numeric. The first character, which ended the loop, is then dropped. A window that
             ' reaches the start of the name is all digits and is returned whole.
             Do
-                If value.Length - (6 + handle) < 1 Then Return Trim(ret)
-                ret = Mid(value, value.Length - (6 + handle), 1 + handle)
-                handle += 1
+                If value.Length - (6 + extraChars) < 1 Then Return Trim(ret)
+                ret = Mid(value, value.Length - (6 + extraChars), 1 + extraChars)
+                extraChars += 1
             Loop Until Not StringHelp.IsNumeric(ret)
 
             Return Trim(ret.Substring(1))

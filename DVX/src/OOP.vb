@@ -331,7 +331,7 @@ Public Module OOP
         Dim startFrames As Integer
         Dim endFrames As Integer
         Dim start As Integer
-        Dim ende As Integer
+        Dim count As Integer
         Dim add As String = ""
 
         Dim vdScript = p.VirtualDubModScript
@@ -339,9 +339,9 @@ Public Module OOP
         For Each line As String In StringHelp.SplitLines(vdScript)
             If StringHelp.Contains(line, "AddRange") Then
                 start = CInt(StringHelp.GetLeft(StringHelp.GetRight(line, "("), ","))
-                ende = CInt(StringHelp.GetLeft(StringHelp.GetRight(line, ","), ")"))
+                count = CInt(StringHelp.GetLeft(StringHelp.GetRight(line, ","), ")"))
                 If add <> "" Then add &= " + "
-                add &= "Trim(" & start.ToString & ", " & (start + ende).ToString & ")"
+                add &= "Trim(" & start.ToString & ", " & (start + count).ToString & ")"
             End If
         Next
 

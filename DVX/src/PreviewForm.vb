@@ -221,7 +221,7 @@ Partial Public Class PreviewForm
         Dim chapters As String() = StringHelp.SplitLines(OOP.p.Chapters)
         Dim newPositions As New ArrayList
         Dim newPosition As Integer
-        Dim time As Integer
+        Dim chapterFrame As Integer
         Dim hour, min, sec, ms As Integer
 
         For Each i As String In chapters
@@ -248,19 +248,19 @@ Partial Public Class PreviewForm
         ' expected in ascending order.
         If direction = ChapterStepDirection.Forward Then
             For i As Integer = 0 To newPositions.Count - 1
-                time = CType(newPositions(i), Integer)
+                chapterFrame = CType(newPositions(i), Integer)
 
-                If time > mMovie.Position Then
-                    mMovie.Position = time
+                If chapterFrame > mMovie.Position Then
+                    mMovie.Position = chapterFrame
                     Exit For
                 End If
             Next
         Else
             For i As Integer = newPositions.Count - 1 To 0 Step -1
-                time = CType(newPositions(i), Integer)
+                chapterFrame = CType(newPositions(i), Integer)
 
-                If time < mMovie.Position Then
-                    mMovie.Position = time
+                If chapterFrame < mMovie.Position Then
+                    mMovie.Position = chapterFrame
                     Exit For
                 End If
             Next
