@@ -332,14 +332,14 @@ End Class
     ''' Each Pass flag is a separate bit, so passes can be combined with Or. By default a value
     ''' goes to all four passes.
     ''' </summary>
-    Public Sub SetStatic(ByVal key As String, ByVal value As Object, Optional ByVal flags As Pass = Pass.First Or Pass.Second Or Pass.Credits Or Pass.CompTest)
+    Public Sub SetStatic(ByVal key As String, ByVal value As Object, Optional ByVal flags As Pass = Pass.All)
         If OOP.g.ContainsFlag(flags, Pass.First) Then StaticFirstPass(key) = value
         If OOP.g.ContainsFlag(flags, Pass.Second) Then StaticSecondPass(key) = value
         If OOP.g.ContainsFlag(flags, Pass.Credits) Then StaticCredits(key) = value
         If OOP.g.ContainsFlag(flags, Pass.CompTest) Then StaticCompTest(key) = value
     End Sub
 
-    Public Sub SetDynamic(ByVal key As String, ByVal value As Object, Optional ByVal flags As Pass = Pass.First Or Pass.Second Or Pass.Credits Or Pass.CompTest)
+    Public Sub SetDynamic(ByVal key As String, ByVal value As Object, Optional ByVal flags As Pass = Pass.All)
         If OOP.g.ContainsFlag(flags, Pass.First) Then DynamicFirstPass(key) = value
         If OOP.g.ContainsFlag(flags, Pass.Second) Then DynamicSecondPass(key) = value
         If OOP.g.ContainsFlag(flags, Pass.Credits) Then DynamicCredits(key) = value
@@ -502,7 +502,7 @@ End Class
     Public Shared Function GetDivXDefaults() As Encoder
         Dim ret As New Encoder("DivX", "Software\DivXNetworks\DivX4Windows", "divx", "0x78766964,0,10000,0", 9, 2, RegRoot.CurrentUser, "vfw", 17)
 
-        ret.SetStatic("Bidirectional Encoding", 1, Pass.First Or Pass.Second Or Pass.Credits Or Pass.CompTest)
+        ret.SetStatic("Bidirectional Encoding", 1, Pass.All)
         ' A later call for the same key overwrites that key only in the passes named in its
         ' flags.
         ret.SetStatic("VBR Mode", 2, Pass.First)

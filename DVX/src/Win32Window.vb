@@ -9,8 +9,8 @@ Public Class Win32Window
 
   ' Shows a Window
   Public Shared Sub Show(ByVal handle As IntPtr)
-    ' Command 9 (SW_RESTORE) shows the window and restores it if it is minimized.
-    ShowWindow(handle, 9)
+    ' SW_RESTORE shows the window and restores it if it is minimized.
+    ShowWindow(handle, SW_RESTORE)
   End Sub
 
   ' Shows a Window based on his title
@@ -21,7 +21,7 @@ Public Class Win32Window
     ' An empty title never matches, because StringHelp.Contains returns False for it.
     For Each handle In GetHandles()
       If StringHelp.Contains(Win32Window.GetTitle(handle), title) = True Then
-        ShowWindow(handle, 9)
+        ShowWindow(handle, SW_RESTORE)
       End If
     Next
 
@@ -29,8 +29,8 @@ Public Class Win32Window
 
   ' Hide a Window
   Public Shared Sub Hide(ByVal handle As IntPtr)
-    ' Command 0 (SW_HIDE) hides the window.
-    ShowWindow(handle, 0)
+    ' SW_HIDE hides the window.
+    ShowWindow(handle, SW_HIDE)
   End Sub
 
   ' Hide a Window based on his title
@@ -40,7 +40,7 @@ Public Class Win32Window
     Dim handle As IntPtr
     For Each handle In GetHandles()
       If StringHelp.Contains(Win32Window.GetTitle(handle), title) = True Then
-        ShowWindow(handle, 0)
+        ShowWindow(handle, SW_HIDE)
       End If
     Next
 

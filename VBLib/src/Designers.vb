@@ -120,9 +120,9 @@ Private Function GetKeyName(ByVal k As Keys) As String
 End Function
 
 Public Function GetString(ByVal modifier As Keys, ByVal key As Keys) As String
-   If key = 0 Then
+   If key = Keys.None Then
       Return ""
-   ElseIf modifier = 0 Then
+   ElseIf modifier = Keys.None Then
       Return GetKeyName(key)
    Else
       ' For example, modifier Control and key S give "Ctrl+S".

@@ -253,7 +253,7 @@ Namespace MenuSpace
 		''' </summary>
 		''' <returns></returns>
 		Public Overridable Function GetKeyDataDisplay() As String
-			If Me.KeyData = 0 Then
+			If Me.KeyData = Keys.None Then
 				Return ""
 			End If
 
