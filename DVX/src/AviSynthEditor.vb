@@ -274,7 +274,7 @@ Public Class AviSynthEditor : Inherits Form
 
         Overloads Overrides Function ConvertFrom(ByVal context As ITypeDescriptorContext, ByVal culture As System.Globalization.CultureInfo, ByVal value As Object) As Object
             If TypeOf value Is String Then
-                Return CType(value, String)
+                Return value
             End If
 
             Return MyBase.ConvertFrom(context, culture, value)
@@ -287,7 +287,7 @@ Public Class AviSynthEditor : Inherits Form
         Overrides Function GetStandardValues(ByVal context As ITypeDescriptorContext) As StandardValuesCollection
             ' The parameter is taken from the grid's selected row through the shared Instance, not
             ' from the context. It needs an open editor with a parameter row selected.
-            Dim p As Parameter = CType(CType(Instance.pgParameters.SelectedGridItem.PropertyDescriptor, FilterPropertyDescriptor).Parameter, Parameter)
+            Dim p As Parameter = CType(Instance.pgParameters.SelectedGridItem.PropertyDescriptor, FilterPropertyDescriptor).Parameter
             Return New StandardValuesCollection(CType(p.Items, ICollection))
         End Function
 
@@ -1438,9 +1438,9 @@ Public Class AviSynthEditor : Inherits Form
                 ' compared case-sensitively. The rest of the text after that name and a space
                 ' becomes the parameter's name.
                 For Each type2 As AviSynth.Type In System.Enum.GetValues(GetType(AviSynth.Type))
-                    If val.StartsWith(CType(type2, System.Enum).ToString) Then
+                    If val.StartsWith(type2.ToString) Then
                         Dim p As New Parameter
-                        p.Name = StringHelp.GetRight(val, CType(type2, System.Enum).ToString + " ")
+                        p.Name = StringHelp.GetRight(val, type2.ToString + " ")
                         p.Type = type2
                         f.Parameters.Add(p)
                     End If
