@@ -67,8 +67,8 @@ Partial Public Class MainForm
 												rbAviSynthMenu8, rbAviSynthMenu9, rbAviSynthMenu10, rbAviSynthMenu11, _
 												rbAviSynthMenu12, rbAviSynthMenu13, rbAviSynthMenu14, rbAviSynthMenu15 _
 													   }
-		For Each AudioRB As RadioButton In g.AVSRadioButtons
-			AddHandler AudioRB.Click, AddressOf AVSRadio_Click
+		For Each avsRadioButton As RadioButton In g.AVSRadioButtons
+			AddHandler avsRadioButton.Click, AddressOf AVSRadio_Click
 		Next
 
 

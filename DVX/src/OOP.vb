@@ -55,23 +55,22 @@ Public Module OOP
     Public Function GetFixedVD(bitrate As Double, vd As String) As String
         If StringHelp.Contains(vd, "0x00000203") Then
             If StringHelp.Contains(vd, "SetMode(0)") Then
-                Dim mbpf As Double = bitrate
                 Dim preset As Integer
                 Dim mode As Integer
 
-                If mbpf > 0 Then
+                If bitrate > 0 Then
                     preset = 80
                     mode = 2
-                ElseIf mbpf > 202 Then
+                ElseIf bitrate > 202 Then
                     preset = 64
                     mode = 2
-                ElseIf mbpf > 234 Then
+                ElseIf bitrate > 234 Then
                     preset = 48
                     mode = 2
-                ElseIf mbpf > 266 Then
+                ElseIf bitrate > 266 Then
                     preset = 160
                     mode = 4
-                ElseIf mbpf > 394 Then
+                ElseIf bitrate > 394 Then
                     preset = 128
                     mode = 3
                 Else
@@ -258,7 +257,6 @@ Public Module OOP
         ret = Replace(ret, "%bitrate%", pr.Bitrate.ToString())
         ret = Replace(ret, "%LanguageID%", VDScript.GetCommentID(pr.Language))
         ret = Replace(ret, "%LanguageString%", VDScript.GetCommendLanguageString(pr.Language))
-        ret = Replace(ret, "%audio_skew%", pr.Skew.ToString())
         ret = Replace(ret, "%audio_skew%", pr.Skew.ToString())
 
         Return g.SolveMacros(ret)
