@@ -1497,9 +1497,8 @@ Public Class AviSynthEditor : Inherits Form
     ''' </summary>
     Sub Paste(ByVal s As String)
         Dim start As Integer = GetSelectionStart()
+        ' InsertString raises DocumentChanged, which stores the result in the project.
         te.ActiveTextAreaControl.TextArea.InsertString(s)
-        ' DocumentChanged stores the result in the project.
-        DocumentChanged(Nothing, Nothing)
         te.ActiveTextAreaControl.TextArea.Caret.Position = te.Document.OffsetToPosition(start + s.Length)
         te.ActiveTextAreaControl.TextArea.Invalidate()
     End Sub

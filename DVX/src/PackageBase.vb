@@ -135,10 +135,11 @@ Public MustInherit Class Package
         Return ""
     End Function
 
-    Private Sub ShowPathsForm()
-        Dim f As New PathsForm
-        f.lbPaths.SelectedItem = Me
-        f.ShowDialog()
+    Friend Sub ShowPathsForm()
+        Using f As New PathsForm
+            f.lbPaths.SelectedItem = Me
+            f.ShowDialog()
+        End Using
     End Sub
 
     Public Function GetVersion() As String

@@ -45,10 +45,7 @@ Public Class Paths
                 Dim path = package.GetPath(False)
 
                 If path = "" Then
-                    Using pf = New PathsForm()
-                        pf.lbPaths.SelectedItem = package
-                        pf.ShowDialog()
-                    End Using
+                    package.ShowPathsForm()
                     Return False
                 End If
 
@@ -56,10 +53,7 @@ Public Class Paths
                     package.Install()
 
                     If package.GetProblemMessage() <> "" Then
-                        Using pf = New PathsForm()
-                            pf.lbPaths.SelectedItem = package
-                            pf.ShowDialog()
-                        End Using
+                        package.ShowPathsForm()
                         Return False
                     End If
                 End If
@@ -68,10 +62,7 @@ Public Class Paths
                 If s.WarningWrongPrograms AndAlso package.Version <> "" Then
                     If package.Version <> package.GetVersion() Then
                         If MessageBox.Show(Res("Would you like to continue with the wrong version of the following software:") & " " & package.Name, "DVX", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.No Then
-                            Using pf = New PathsForm()
-                                pf.lbPaths.SelectedItem = package
-                                pf.ShowDialog()
-                            End Using
+                            package.ShowPathsForm()
                             Return False
                         End If
                     End If
