@@ -84,6 +84,14 @@ Public Class AudioTests
                       Assert.Equal(Dir & "b.ogg", g.Main.tbAudioFile1.Text)
                       Assert.Equal(CInt(p.Audio0.Bitrate + p.Audio1.Bitrate).ToString, g.Calculator.lblAudio.Text)
                   End Sub)
+
+        ' An AC3 track muxed as it is gets the interleave of its bitrate's range.
+        DVXApp.FFmpeg("-f lavfi -i anoisesrc=d=4:c=pink:r=48000:a=0.3 -ac 2 -c:a ac3 -b:a 384k """ & Dir & "c.ac3""")
+        DVXApp.UI(Sub()
+                      g.Main.tbAudioFile1.Text = Dir & "c.ac3"
+                      g.Main.cbAudioProfiles1.SelectedIndex = g.Main.cbAudioProfiles1.FindStringExact("Mux AC3")
+                      Assert.Contains("SetInterleave(1,160,4,", p.Audio1.VD)
+                  End Sub)
     End Sub
 
     <Fact()> Public Sub OptionsCommandLineMacrosPlayAndLink()

@@ -58,21 +58,22 @@ Public Module OOP
                 Dim preset As Integer
                 Dim mode As Integer
 
-                If bitrate > 0 Then
-                    preset = 80
+                ' The highest threshold is tested first, so each bitrate takes the preset of its range.
+                If bitrate > 394 Then
+                    preset = 128
+                    mode = 3
+                ElseIf bitrate > 266 Then
+                    preset = 160
+                    mode = 4
+                ElseIf bitrate > 234 Then
+                    preset = 48
                     mode = 2
                 ElseIf bitrate > 202 Then
                     preset = 64
                     mode = 2
-                ElseIf bitrate > 234 Then
-                    preset = 48
+                ElseIf bitrate > 0 Then
+                    preset = 80
                     mode = 2
-                ElseIf bitrate > 266 Then
-                    preset = 160
-                    mode = 4
-                ElseIf bitrate > 394 Then
-                    preset = 128
-                    mode = 3
                 Else
                     Return vd
                 End If
