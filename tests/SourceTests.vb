@@ -89,6 +89,8 @@ Public Class SourceTests
                              dir & "VTS_01_2.VOB" & vbCrLf & vbCrLf & "Stream_Type=1" & vbCrLf)
         DVXApp.Start()
         Locate()
+        ' Cross-thread control access throws, as under a debugger.
+        Control.CheckForIllegalCrossThreadCalls = True
         Drop(dir & "movie.d2v")
 
         DVXApp.UI(Sub()

@@ -32,14 +32,17 @@ Public Class WaitForm
         Try
 Start:
             Thread.Sleep(300)
-            _Panels(_Index).BackColor = Color.Gray
-            _Index += 1
-            If _Index > _Panels.Length - 1 Then _Index = 0
-            _Panels(_Index).BackColor = Color.LightGreen
+            ' The panels and the form are changed on the thread that made them.
+            Invoke(New MethodInvoker(Sub()
+                                         _Panels(_Index).BackColor = Color.Gray
+                                         _Index += 1
+                                         If _Index > _Panels.Length - 1 Then _Index = 0
+                                         _Panels(_Index).BackColor = Color.LightGreen
+                                     End Sub))
             ' Checked once per 300 ms step, so the form closes within one step of the flag being
             ' cleared.
             If _IsActiv Then GoTo Start
-            Me.Close()
+            Invoke(New MethodInvoker(AddressOf Close))
             ' A message box or dialog above it (e.g. the AviSynth error) disables it, and a disabled
             ' form ignores the close, so it is asked again until it has gone.
             If Visible Then GoTo Start
