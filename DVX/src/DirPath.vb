@@ -10,11 +10,9 @@ Public Class FileHelp
 
     Public Shared Sub Move(ByVal source As String, ByVal target As String)
         Try
-            ' File.Move throws if the target exists, so the target is deleted first. All
-            ' failures are swallowed. If the delete succeeds and the move fails, the old
-            ' target is already gone.
-            FileHelp.Delete(target)
-            File.Move(source, target)
+            ' An existing target is replaced only by a move that succeeds: a missing or locked
+            ' source leaves it as it was. All failures are swallowed.
+            FileIO.FileSystem.MoveFile(source, target, True)
         Catch
         End Try
     End Sub
