@@ -117,6 +117,14 @@ Public Class PluginTests
             Compile(editor, dll)
             Assert.Contains(Res("Please restart DVX"), Answer())
             Assert.True(IO.File.Exists(dll))
+
+            ' File > Open, No to saving the edit, then Cancel in the file dialog: the edit stays.
+            DVXApp.UI(Sub() editor.tec.Document.TextContent &= "' edited" & vbLf)
+            Dim open = editor.BeginInvoke(New MethodInvoker(AddressOf editor.miOpen.PerformClick))
+            DVXApp.AnswerMessageBox(DialogResult.No, Res("Save"))
+            ProjectFileTests.FileDialog(Nothing)
+            DVXApp.WaitFor(Function() open.IsCompleted)
+            Assert.EndsWith("' edited" & vbLf, CStr(DVXApp.UI(Function() editor.tec.Document.TextContent)))
         Finally
             CloseEditor(editor)
         End Try

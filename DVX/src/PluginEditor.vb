@@ -100,9 +100,7 @@ Public Class PluginEditor
         ofd.FileName = _Path
 
 
-        ofd.ShowDialog()
-
-        If ofd.FileName <> "" Then
+        If ofd.ShowDialog() = DialogResult.OK Then
             Me.Open(ofd.FileName)
         End If
     End Sub
