@@ -136,9 +136,13 @@ Public Class PathsTests
             ' The server has no BeSweet download.
             Dim pf = OpenPaths()
             DVXApp.UI(Sub() DVXApp.Ctl(Of ListBox)(pf, "lbPaths").SelectedItem = Paths.GetPackage("BeSweet"))
-            Dim df As DownloadForm = Nothing
-            DVXApp.Dialog(Of DownloadForm)(Sub() DVXApp.Ctl(Of Button)(pf, "bDownload").PerformClick(), Sub(d) df = d)
+            ' The refusal may be shown above the download dialog before that is active.
+            pf.BeginInvoke(New MethodInvoker(AddressOf DVXApp.Ctl(Of Button)(pf, "bDownload").PerformClick))
             DVXApp.WaitFor(Function() Lines(log).Any(Function(l) l IsNot Nothing AndAlso l.Contains("BeSweet.zip") AndAlso l.Contains(" 404 ")), 10)
+            ' The refusal is shown, and no empty download is left behind.
+            Assert.Contains("404", DVXApp.AnswerMessageBox(DialogResult.OK, seconds:=10))
+            Assert.False(IO.File.Exists(CStr(DVXApp.UI(Function() Paths.DownloadDir)) & "BeSweet.zip"))
+            Dim df As DownloadForm = DVXApp.WaitForForm(Of DownloadForm)()
             Threading.Thread.Sleep(500)
             DVXApp.UI(Sub()
                           Assert.True(df.Visible)

@@ -54,7 +54,7 @@ Public Class Download
             RemoteStream = TheWebResponse.GetResponseStream
             RemoteStream.BeginRead(Buffer, 0, Buffer.Length, AddressOf ReadCallback, Nothing)
         Catch ex As Exception
-            Close()
+            Fail(ex)
         End Try
     End Sub
 
@@ -71,8 +71,21 @@ Public Class Download
                 TheForm.Invoke(SuccessDelegate)
             End If
         Catch ex As Exception
-            Close()
+            Fail(ex)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' A failed download is reported on the form and its partial file deleted. A local file
+    ''' already closed means Cancel (or the form's closing) stopped it, which needs no report.
+    ''' </summary>
+    Private Sub Fail(ByVal ex As Exception)
+        Dim failed As Boolean = LocalStream.CanWrite
+        Close()
+        If failed Then
+            File.Delete(Filename)
+            TheForm.Invoke(New MethodInvoker(Sub() MessageBox.Show(TheForm, ex.Message, Application.ProductName + " Error", MessageBoxButtons.OK, MessageBoxIcon.Error)))
+        End If
     End Sub
 
     Public Sub Close()
