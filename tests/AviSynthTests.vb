@@ -256,16 +256,38 @@ Public Class AviSynthTests
         Try
             Start()
             DVXApp.UI(Sub() g.Main.OpenAviSynthEditor())
+            Dim editor As FilterEditor = Nothing
             DVXApp.Dialog(Of FilterEditor)(Sub() AviSynthEditor.Instance.OpenFilterDescriptionEditor(),
                                            Sub(f)
                                                f.lbPlugins.SelectedItem = f.lbPlugins.Items.Cast(Of AviSynth.Plugin).First(Function(pl) pl.Name = "FluxSmooth")
                                                Assert.Equal("FluxSmoothT", f.tbFilterName.Text)
                                                f.tbFilterDescription.Text = "Smooths over time."
-                                               f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                                               editor = f
                                            End Sub)
+            ' Outside the dialog's act a failure ends the test, whose end answers the editor's question.
+            DVXApp.UI(Sub()
+                          ' A Boolean default shows and keeps its text.
+                          editor.lbPlugins.SelectedItem = editor.lbPlugins.Items.Cast(Of AviSynth.Plugin).First(Function(pl) pl.Name = "Decomb")
+                          editor.lbFilters.SelectedItem = editor.lbFilters.Items.Cast(Of AviSynth.Filter).First(Function(fi) fi.Name = "FieldDeinterlace")
+                          editor.lbParams.SelectedIndex = 1
+                          Assert.Equal("true", editor.tbParamDefault.Text)
+                          editor.tbParamDefault.Text = "false"
+                          Assert.Equal("false", editor.tbParamDefault.Text)
+                          ' A dot typed first into Min, and the fields still follow the selection.
+                          editor.lbParams.SelectedIndex = 2
+                          editor.tbParamMin.Text = "."
+                          editor.lbParams.SelectedIndex = 3
+                          Assert.Equal("dthreshold", editor.tbParamName.Text)
+                          ' A new plugin named with a character that no file name holds.
+                          editor.GetType.GetMethod("NewPlugin", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(editor, Nothing)
+                          editor.tbPluginName.Text = "In/Out"
+                          editor.BeginInvoke(New MethodInvoker(AddressOf editor.Close))
+                      End Sub)
             DVXApp.AnswerMessageBox(DialogResult.Yes, "Save")
             DVXApp.WaitFor(Function() CBool(DVXApp.UI(Function() Not Application.OpenForms.OfType(Of FilterEditor).Any)))
             Assert.Contains("<description>Smooths over time.</description>", File.ReadAllText(defs & "/FluxSmooth.xml"))
+            Assert.Contains("<parameter name=""full"" type=""bool"" default=""false""", File.ReadAllText(defs & "/Decomb.xml"))
+            Assert.Contains("<plugin name=""In/Out"">", File.ReadAllText(defs & "/In_Out.xml"))
             DVXApp.WaitFor(Function() CStr(DVXApp.UI(Function() g.Filters.GetFilter("FluxSmoothT").Description)) = "Smooths over time.")
             ' The types are written as the loader reads them.
             Assert.Equal(AviSynth.Type.clip, CType(DVXApp.UI(Function() g.Filters.GetFilter("FluxSmoothT").Parameters(0).Type), AviSynth.Type))

@@ -77,11 +77,11 @@ Public Class FilterEditor
             currentParameter.Optional = cbOptional.Checked
             currentParameter.ParameterList = cbParamList.Checked
             currentParameter.Name = tbParamName.Text
-            ' Double.Parse throws on text that is not an invariant number. This is why the Min,
-            ' Max and Step handlers turn empty text into "0" before calling Save.
-            currentParameter.Min = Double.Parse(tbParamMin.Text, System.Globalization.NumberFormatInfo.InvariantInfo)
-            currentParameter.Max = Double.Parse(tbParamMax.Text, System.Globalization.NumberFormatInfo.InvariantInfo)
-            currentParameter.Step = Double.Parse(tbParamStep.Text, System.Globalization.NumberFormatInfo.InvariantInfo)
+            ' Val reads the number at the start of the text with a dot as decimal separator, so a
+            ' value being typed, such as a lone "." before its digits, reads as 0.
+            currentParameter.Min = Val(tbParamMin.Text)
+            currentParameter.Max = Val(tbParamMax.Text)
+            currentParameter.Step = Val(tbParamStep.Text)
 
             Type = cbParameterType.Text
 
@@ -332,9 +332,10 @@ Public Class FilterEditor
 
         For Each Plugin As Plugin In lbPlugins.Items
 
-            ' One file per plugin, named after the plugin, in FilterDefs under the startup folder.
-            ' An existing file of that name is overwritten.
-            Dim xtw As New System.Xml.XmlTextWriter(CommonDirs.Startup & "FilterDefs\" & Plugin.Name & ".xml", System.Text.Encoding.UTF8)
+            ' One file per plugin, named after the plugin, in FilterDefs under the startup folder;
+            ' characters a file name can't hold (as in the placeholder "???") become "_". An
+            ' existing file of that name is overwritten.
+            Dim xtw As New System.Xml.XmlTextWriter(CommonDirs.Startup & "FilterDefs\" & String.Join("_", Plugin.Name.Split(IO.Path.GetInvalidFileNameChars)) & ".xml", System.Text.Encoding.UTF8)
 
             xtw.Formatting = Xml.Formatting.Indented
             xtw.WriteStartDocument()
@@ -461,10 +462,13 @@ Public Class FilterEditor
 
     Private Sub tbParamDefault_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbParamDefault.TextChanged
 
-        TextBoxHelp.ValidateFloat(tbParamDefault, ".")
-        ' Replacing empty text with "0" raises this handler again, and that pass saves. It also
-        ' keeps Double.Parse in Save from seeing empty Min, Max or Step text.
-        If tbParamDefault.Text = "" Then tbParamDefault.Text = "0"
+        ' Only an Integer or Float default typed by the user is kept to a number; Boolean, String
+        ' and the other defaults, and a default shown by lbParams_SelectedIndexChanged, stay as
+        ' they are. Replacing empty text with "0" raises this handler again, and that pass saves.
+        If Not BlockSave AndAlso (cbParameterType.Text = "Integer" OrElse cbParameterType.Text = "Float") Then
+            TextBoxHelp.ValidateFloat(tbParamDefault, ".")
+            If tbParamDefault.Text = "" Then tbParamDefault.Text = "0"
+        End If
 
         Save()
 
@@ -609,9 +613,9 @@ Public Class FilterEditor
             Dim cm = DirectCast(mi.Parent, ContextMenu)
 
             If cm.SourceControl Is lbPlugins Then
-                ' The file name is built from the list's display text for the selected plugin,
-                ' before that item is removed.
-                FileHelp.Delete(CommonDirs.Startup & "FilterDefs\" & lbPlugins.Text & ".xml")
+                ' The file name is built from the list's display text for the selected plugin, as
+                ' SaveDescr builds it, before that item is removed.
+                FileHelp.Delete(CommonDirs.Startup & "FilterDefs\" & String.Join("_", lbPlugins.Text.Split(IO.Path.GetInvalidFileNameChars)) & ".xml")
                 ' Child lists are emptied first so that the Save below takes no entries of the
                 ' deleted plugin or filter.
                 lbParams.Items.Clear()
