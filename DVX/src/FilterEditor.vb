@@ -332,10 +332,8 @@ Public Class FilterEditor
 
         For Each Plugin As Plugin In lbPlugins.Items
 
-            ' One file per plugin, named after the plugin, in FilterDefs under the startup folder;
-            ' characters a file name can't hold (as in the placeholder "???") become "_". An
-            ' existing file of that name is overwritten.
-            Dim xtw As New System.Xml.XmlTextWriter(CommonDirs.Startup & "FilterDefs\" & String.Join("_", Plugin.Name.Split(IO.Path.GetInvalidFileNameChars)) & ".xml", System.Text.Encoding.UTF8)
+            ' One file per plugin; an existing file of that name is overwritten.
+            Dim xtw As New System.Xml.XmlTextWriter(GetDescrPath(Plugin.Name), System.Text.Encoding.UTF8)
 
             xtw.Formatting = Xml.Formatting.Indented
             xtw.WriteStartDocument()
@@ -420,6 +418,14 @@ Public Class FilterEditor
     End Sub
 
     Dim Changed As Boolean
+
+    ''' <summary>
+    ''' The description file of a plugin, named after the plugin, in FilterDefs under the startup
+    ''' folder. Characters a file name can't hold (as in the placeholder "???") become "_".
+    ''' </summary>
+    Private Function GetDescrPath(ByVal pluginName As String) As String
+        Return CommonDirs.Startup & "FilterDefs\" & String.Join("_", pluginName.Split(IO.Path.GetInvalidFileNameChars)) & ".xml"
+    End Function
 
     Private Sub tbDefault_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbParamDefault.DoubleClick
 
@@ -613,9 +619,9 @@ Public Class FilterEditor
             Dim cm = DirectCast(mi.Parent, ContextMenu)
 
             If cm.SourceControl Is lbPlugins Then
-                ' The file name is built from the list's display text for the selected plugin, as
-                ' SaveDescr builds it, before that item is removed.
-                FileHelp.Delete(CommonDirs.Startup & "FilterDefs\" & String.Join("_", lbPlugins.Text.Split(IO.Path.GetInvalidFileNameChars)) & ".xml")
+                ' The file name is built from the list's display text for the selected plugin,
+                ' before that item is removed.
+                FileHelp.Delete(GetDescrPath(lbPlugins.Text))
                 ' Child lists are emptied first so that the Save below takes no entries of the
                 ' deleted plugin or filter.
                 lbParams.Items.Clear()
